@@ -1,0 +1,57 @@
+Partial Class frmPoles
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents dgPoles As System.Windows.Forms.DataGridView
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents PolesNav As System.Windows.Forms.BindingNavigator
+    Friend WithEvents BindingNavigatorCountItem As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents BindingNavigatorMoveFirstItem As System.Windows.Forms.ToolStripButton
+    Friend WithEvents BindingNavigatorMovePreviousItem As System.Windows.Forms.ToolStripButton
+    Friend WithEvents BindingNavigatorSeparator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents BindingNavigatorPositionItem As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents BindingNavigatorSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents BindingNavigatorMoveNextItem As System.Windows.Forms.ToolStripButton
+    Friend WithEvents BindingNavigatorMoveLastItem As System.Windows.Forms.ToolStripButton
+    Friend WithEvents BindingNavigatorSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents dgSummary As System.Windows.Forms.DataGridView
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents btnBrowse1 As System.Windows.Forms.Button
+    Friend WithEvents txtPhoto As System.Windows.Forms.TextBox
+    Friend WithEvents picPhoto As System.Windows.Forms.PictureBox
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents btnRemPic As System.Windows.Forms.Button
+    Friend WithEvents btnSaveTip As System.Windows.Forms.Button
+    Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents btnOpenTip As System.Windows.Forms.Button
+    Friend WithEvents TabControl2 As System.Windows.Forms.TabControl
+    Friend WithEvents stays As System.Windows.Forms.TabPage
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents chkStayed As System.Windows.Forms.CheckBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Constructions As System.Windows.Forms.TabPage
+    Friend WithEvents dgvConstr As System.Windows.Forms.DataGridView
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents popup1 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ImportPolesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents txtStayAngle As CustomControls.clsxTextBox
+    Friend WithEvents txtStayHt As CustomControls.clsxTextBox
+    Friend WithEvents txtStayDir As CustomControls.clsxTextBox
+    Friend WithEvents lblUplift As System.Windows.Forms.Label
+    Friend WithEvents cmbGotoPole As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents ToolStripLabel1 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ExportPolesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnSpacRules As System.Windows.Forms.Button
+    Friend WithEvents chkExternalTipload As System.Windows.Forms.CheckBox
+    Friend WithEvents HtmlPanel1 As HtmlRenderer.HtmlPanel
+    Friend WithEvents btnResetTip As System.Windows.Forms.Button
+    Friend WithEvents Conductors As System.Windows.Forms.TabPage
+    Friend WithEvents dgvSegs As System.Windows.Forms.DataGridView
+    Friend WithEvents lblMsg As System.Windows.Forms.Label
+End Class

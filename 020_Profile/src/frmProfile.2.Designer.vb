@@ -1,0 +1,50 @@
+Partial Class frmProfile
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MenuStrip1 As MenuStrip
+    Friend WithEvents FileToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents NewToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents OpenToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents EntitiesToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents GroundlineToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents PolesToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents RefreshToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ZoomToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ExtentsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SetVerticalScalingToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents WindowToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SaveToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SaveFileDialog1 As SaveFileDialog
+    Friend WithEvents OpenToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents OpenFileDialog1 As OpenFileDialog
+    Friend WithEvents ClearToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SegmentsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents Timer1 As Timer
+    Friend WithEvents ImportGndDataMenuItem As ToolStripMenuItem
+    Friend WithEvents lblInfo As Label
+    Friend WithEvents lblCoords As Label
+    Friend WithEvents FunctionsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents MeasureToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ViewAllToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents InsertPoleToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents PlanViewToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents RealTimePanToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents timBackup As Timer
+    Friend WithEvents ManualEntryToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents PoleSummaryToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents DetailsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SummaryTableToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ShowTablesToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ContextMenuStrip1 As ContextMenuStrip
+    Friend WithEvents PropertiesToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CondPropertiesToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents lblInfo2 As Label
+    Friend WithEvents ToolStripSeparator1 As ToolStripSeparator
+    Friend WithEvents RealTimePanToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents ZoomExtentsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ZoomWindowToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SpansSummaryTableToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents InsertPoleArrayToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents MoveProfileRightToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CheckAllClearancesToolStripMenuItem As ToolStripMenuItem
+End Class
