@@ -3,7 +3,7 @@ Imports System.IO
 Imports System.Text
 Imports System.Security.Cryptography
 
-Module modEncry
+Public Module modEncry
     '  A common set of values that encodes and decodes the message
 
     Private passPhrase As String = "Big Red Dogs love Pal" ' can be any string

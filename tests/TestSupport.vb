@@ -1,0 +1,55 @@
+Imports System.Reflection
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>Drives the program's modal dialogs from a timer, as a user would answer them.</summary>
+Public Module Ui
+    ''' <summary>Answers each modal window that opens while <paramref name="run"/> runs: the newest open
+    ''' form that was not open before is handed to <paramref name="answer"/>, which closes it.</summary>
+    Public Function Answering(answer As Action(Of Form), run As Action) As List(Of String)
+        Dim seen As New List(Of String)
+        Dim before As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form)())
+        Dim tmr As New Timer With {.Interval = 200}
+        AddHandler tmr.Tick, Sub()
+                                 Dim newest = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) Not before.Contains(f) AndAlso f.Visible AndAlso f.Modal)
+                                 If newest Is Nothing Then Return
+                                 before.Add(newest)
+                                 seen.Add(newest.Text & "|" & String.Join("|", AllControls(newest).Select(Function(c) c.Text)))
+                                 answer(newest)
+                             End Sub
+        tmr.Start()
+        Try
+            run()
+        Finally
+            tmr.Stop()
+            tmr.Dispose()
+        End Try
+        Return seen
+    End Function
+
+    ''' <summary>Closes a dialog by pressing the button whose text is given (OK, Yes, No, Cancel, ...).</summary>
+    Public Sub Press(dlg As Form, buttonText As String)
+        Dim btn = AllControls(dlg).OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = buttonText)
+        If btn IsNot Nothing Then btn.PerformClick() Else dlg.Close()
+    End Sub
+
+    Public Function AllControls(c As Control) As IEnumerable(Of Control)
+        Dim list As New List(Of Control)
+        For Each child As Control In c.Controls
+            list.Add(child)
+            list.AddRange(AllControls(child))
+        Next
+        Return list
+    End Function
+
+    ''' <summary>Sets a Friend/Private shared field of a module of the program (a path the test owns).</summary>
+    Public Sub SetModuleField(anyType As Type, moduleName As String, field As String, value As Object)
+        anyType.Assembly.GetType(moduleName).GetField(field, BindingFlags.Static Or BindingFlags.NonPublic Or BindingFlags.Public).SetValue(Nothing, value)
+    End Sub
+
+    Public Function NewTempDir() As String
+        Dim d = Path.Combine(Path.GetTempPath(), "pnwtest_" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(d)
+        Return d
+    End Function
+End Module
