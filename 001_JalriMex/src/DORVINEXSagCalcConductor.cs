@@ -462,6 +462,14 @@ namespace JalriMex {
     [System.Diagnostics.DebuggerStepThroughAttribute()]
     [System.ComponentModel.DesignerCategoryAttribute("code")]
     [System.Xml.Serialization.XmlTypeAttribute(AnonymousType=true, Namespace="http://tempuri.org/DORVINEXSagCalcXMLSchema.xsd")]
+    public partial class DORVINEXSagCalcConductorOneCaseOfInstallationAfterLoadCalc : AfterLoadCalculationType {
+    }
+    
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("xsd", "4.0.30319.33440")]
+    [System.SerializableAttribute()]
+    [System.Diagnostics.DebuggerStepThroughAttribute()]
+    [System.ComponentModel.DesignerCategoryAttribute("code")]
+    [System.Xml.Serialization.XmlTypeAttribute(AnonymousType=true, Namespace="http://tempuri.org/DORVINEXSagCalcXMLSchema.xsd")]
     public partial class DORVINEXSagCalcConductorOneCaseOfInstallationAfterWindIceLoadCalc : AfterLoadCalculationType {
     }
     

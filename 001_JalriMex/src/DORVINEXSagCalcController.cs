@@ -337,9 +337,9 @@ namespace JalriMex
                             mySagCalculation.theSagAtGivenTCalc.TC = Convert.ToDouble(onetmp);
                             mySagCalculation.theSagAtGivenTCalc.DoCalcSagAtGivenT();
 
-                            AllCalculationType interVarCalc1 = new AllCalculationType();
-                            copycalcToModel(interVarCalc1, mySagCalculation.theSagAtGivenTCalc, true);
-                            stringChartOutCalc.Add(interVarCalc1);
+                            AllCalculationType interVarCalcOrigWt = new AllCalculationType();
+                            copycalcToModel(interVarCalcOrigWt, mySagCalculation.theSagAtGivenTCalc, true);
+                            stringChartOutCalc.Add(interVarCalcOrigWt);
                         }
                     }
                 }

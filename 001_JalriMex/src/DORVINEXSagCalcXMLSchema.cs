@@ -1749,4 +1749,47 @@ public partial class CreepYearTypeCreepYearCalcInput {
     }
 }
 
+[System.CodeDom.Compiler.GeneratedCodeAttribute("xsd", "4.0.30319.33440")]
+[System.SerializableAttribute()]
+[System.Diagnostics.DebuggerStepThroughAttribute()]
+[System.ComponentModel.DesignerCategoryAttribute("code")]
+[System.Xml.Serialization.XmlTypeAttribute(AnonymousType=true, Namespace="http://tempuri.org/DORVINEXSagCalcXMLSchema.xsd")]
+public partial class CreepYearTypeCreepYearCalcOutput : AllCalculationType {
+}
+
+[System.CodeDom.Compiler.GeneratedCodeAttribute("xsd", "4.0.30319.33440")]
+[System.SerializableAttribute()]
+[System.Diagnostics.DebuggerStepThroughAttribute()]
+[System.ComponentModel.DesignerCategoryAttribute("code")]
+[System.Xml.Serialization.XmlTypeAttribute(AnonymousType=true, Namespace="http://tempuri.org/DORVINEXSagCalcXMLSchema.xsd")]
+public partial class CreepYearTypeCreepYearCalcOutputAfterExtrmLoad : AllCalculationType {
+}
+
+[System.CodeDom.Compiler.GeneratedCodeAttribute("xsd", "4.0.30319.33440")]
+[System.SerializableAttribute()]
+[System.Xml.Serialization.XmlTypeAttribute(AnonymousType=true, Namespace="http://tempuri.org/DORVINEXSagCalcXMLSchema.xsd")]
+public enum TensionTypeUnits {
+    
+    /// <remarks/>
+    lbs,
+}
+
+[System.CodeDom.Compiler.GeneratedCodeAttribute("xsd", "4.0.30319.33440")]
+[System.SerializableAttribute()]
+[System.Xml.Serialization.XmlTypeAttribute(AnonymousType=true, Namespace="http://tempuri.org/DORVINEXSagCalcXMLSchema.xsd")]
+public enum SagTypeUnits {
+    
+    /// <remarks/>
+    ft,
+}
+
+[System.CodeDom.Compiler.GeneratedCodeAttribute("xsd", "4.0.30319.33440")]
+[System.SerializableAttribute()]
+[System.Xml.Serialization.XmlTypeAttribute(AnonymousType=true, Namespace="http://tempuri.org/DORVINEXSagCalcXMLSchema.xsd")]
+public enum UnitWeightTypeUnits {
+    
+    /// <remarks/>
+    lbsft,
+}
+
 }

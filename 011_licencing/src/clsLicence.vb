@@ -19,7 +19,7 @@ Partial Public Class clsLicence
             values.Add("body", "Starting;" & Me.mComp & ";" & Me.mThisID & ";" & Now.ToString)
 
             Dim postString As New FormUrlEncodedContent(values)
-            Dim content As HttpResponseMessage = Await httpClient.PostAsync("http://licences.example/response2.php", postString)
+            Dim content As HttpResponseMessage = Await httpClient.PostAsync(LicenceServer, postString)
             Dim responseString As String = Await content.Content.ReadAsStringAsync()
 
         Catch ex As Exception
@@ -41,7 +41,7 @@ Partial Public Class clsLicence
             values.Add("body", "Stopping;" & Me.mComp & ";" & Me.mThisID & ";" & Now.ToString)
 
             Dim postString As New FormUrlEncodedContent(values)
-            Dim content As HttpResponseMessage = Await httpClient.PostAsync("http://licences.example/response2.php", postString)
+            Dim content As HttpResponseMessage = Await httpClient.PostAsync(LicenceServer, postString)
             Dim responseString As String = Await content.Content.ReadAsStringAsync()
 
         Catch ex As Exception

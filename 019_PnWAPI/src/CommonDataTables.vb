@@ -227,6 +227,7 @@ Public Module CommonDataTables
                 IO.File.Copy(USfilename, filename)
                 Dim tWireFiles As New DataTable
                 tWireFiles = ds0.Tables("wirefiles").Copy
+                tWireFiles.TableName = "conductors"
                 ds0.Tables.Remove("wirefiles")
                 ' The schema is written so column types survive the next ReadXml.
                 ds0.WriteXml(clsPnWAPI.PnWDB, XmlWriteMode.WriteSchema)

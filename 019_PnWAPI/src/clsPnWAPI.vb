@@ -475,7 +475,11 @@ Public Class clsPnWAPI
         temp_culture.DateTimeFormat.ShortDatePattern = "dd/MM/yyyy"
         System.Threading.Thread.CurrentThread.CurrentCulture = temp_culture
 
-        Dim s As String = modEncry.Decrypt(sCode)
+        Dim s As String = ""
+        Try
+            s = modEncry.Decrypt(sCode)
+        Catch ex As Exception
+        End Try
 
         s = Trim(s)
 

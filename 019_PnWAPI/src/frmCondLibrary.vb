@@ -15,7 +15,6 @@ Public Class frmCondLibrary
         If ds.HasChanges() And HasBeenUnlocked Then
             Select Case MsgBox("Do you want to save changes?", vbYesNo, "Databases")
                 Case vbYes
-                    ds.Tables("wirefiles").TableName = "conductors"
                     SaveTablestoXML(ds, USfilename)
                     MsgBox("Data has been saved. You will need to restart the program" & vbNewLine &
                            "in order to use the updated data", vbInformation, "Databases")

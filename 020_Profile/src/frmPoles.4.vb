@@ -369,7 +369,7 @@ Partial Public Class frmPoles
         End Try
     End Sub
 
-    Private Sub BindS1PosnChanged()
+    Private Sub GoToPole()
         Try
             ' The summary is rebuilt only when its tab (index 1) is showing, unless bForced
             ' requests it.

@@ -29,8 +29,8 @@ Partial Public Class frmPoles
     ''' 0.
     ''' </summary>
     Dim PoleTypeCol As Short, SummRows As New Collection, PreVal As Single, ConstrList As New Collection, JustClearing As Boolean
-    Dim ID_polesummary As String, CurrCol As Short, RulesFile As Boolean, HtOldValue As Single, bJustloading As Boolean = False
-    Dim FormLoading As Boolean, bForced As Boolean = False, IDOldValue As String
+    Dim ID_polesummary As String
+    Dim FormLoading As Boolean
 
     ''' <summary>
     ''' InitializeComponent must run first, because every WithEvents control field is Nothing until

@@ -25,7 +25,7 @@ Partial Public Class frmProfile
         Dim str As String
         Dim arText() As String
         Dim j As Short
-        Dim clrCol As Color
+        Dim clrCol As System.Drawing.Color
         Dim segrs As DataRow()
         Dim dr As DataRow
         Dim strFr, strTo, poletxt As String
@@ -106,7 +106,7 @@ Partial Public Class frmProfile
                         dr1.Item("label") = tempcolsepd((idx - 1) * 3)
 
                         arText = tempcolsepd((idx - 1) * 3 + 2).Split(";")
-                        clrCol = Color.FromArgb(arText(0), arText(1), arText(2))
+                        clrCol = System.Drawing.Color.FromArgb(arText(0), arText(1), arText(2))
                         dr1.Item("colour") = clrCol.ToArgb
                         dr1.Item("include") = True
                         dt_seg_temps.Rows.Add(dr1)

@@ -3,13 +3,6 @@ Option Compare Text
 Partial Public Class frmProfile
     Inherits System.Windows.Forms.Form
 
-    Private Declare Auto Function BitBlt Lib "gdi32.dll" (
-        ByVal hdcDest As IntPtr, ByVal nXDest As Integer, ByVal nYDest As Integer,
-        ByVal nWidth As Integer, ByVal nHeight As Integer, ByVal hdcSrc As IntPtr,
-        ByVal nXSrc As Integer, ByVal nYSrc As Integer, ByVal dwRop As Integer) As Boolean
-
-    Private Const SRCCOPY As Integer = &HCC0020
-
     ''' <summary>
     ''' Shifts poles and ground levels right by the entered distance, and gndType decides how the
     ''' ground is extended.

@@ -15,8 +15,8 @@ Imports Profile.modCCT
 Imports Profile.modMain
 Imports Profile.modProfileMain
 Imports PnWAPI
-Imports QUABENOCommon.clsQuabeNoData
-Imports QUABENOCommon
+Imports PNWCommon.clsQuabeNoData
+Imports PNWCommon
 Imports Profile.UtilitySetting
 Imports Profile.UserSettings
 Imports Profile.quabenoAPI

@@ -2,11 +2,11 @@ Option Compare Text
 Imports Profile.modProfile
 Imports Profile.common_vars_and_Types
 Imports Profile.frmProfile
-Imports QUABENOCommon.modVarious
-Imports QUABENOCommon.CommonVariables
+Imports PNWCommon.modVarious
+Imports PNWCommon.CommonVariables
 Imports CustomControls.samCustomcontrols
-Imports QUABENOReports
-Imports QUABENOCommon.modCommon
+Imports PNWReports
+Imports PNWCommon.modCommon
 Imports PnWAPI
 Imports Profile.Common_Variables
 Imports LoadMESform
@@ -87,7 +87,7 @@ Partial Public Class frmProfile
             'delete previous 'ccts'
             Lcad.PropPutHandle(hLcDrw, 511, Lccts)
             'the vertical temperature is set in the pnwoptions
-            Dim VT As Single = api.GetQuabeNoOpt("profiler", "uplifttemp")
+            Dim VT As Single = api.GetPnWOpt("profiler", "uplifttemp")
             'check if the temps are actually to be drawn
             For Each dr In drs
                 ' A null strainsect means the section was removed. Its row is dropped, and any
@@ -375,7 +375,7 @@ Partial Public Class frmProfile
             ' In trial mode, only spans whose right pole is at or before TrialPoleChainage are
             ' drawn.
             If TrialMode = False Or (TrialMode = True And rPolech <= TrialPoleChainage) Then
-                Loading7label = api.GetQuabeNoOpt("loading7", "name", "")
+                Loading7label = api.GetPnWOpt("loading7", "name", "")
                 For i = 0 To tempcnt - 1
                     If drTemps(i).Item("include") Then
 
@@ -418,10 +418,10 @@ Partial Public Class frmProfile
                                     If Loading7label <> "" AndAlso drTemps(i).Item("label") = Loading7label Then
                                         ' Loading is set only for this calculation and cleared
                                         ' afterwards, so later spans are calculated unloaded.
-                                        api.Loading = api.GetQuabeNoOpt("loading7", "ice")
+                                        api.Loading = api.GetPnWOpt("loading7", "ice")
                                         api.PartialIce = 1
-                                        windpress = api.GetQuabeNoOpt("loading7", "windcond", "0")
-                                        Icethickness = api.GetQuabeNoOpt("loading7", "k", "0")
+                                        windpress = api.GetPnWOpt("loading7", "windcond", "0")
+                                        Icethickness = api.GetPnWOpt("loading7", "k", "0")
                                         result = api.SagCalc(drTemps(i).Item("temp"), api.CondLoad(cond, windpress, spLen, Icethickness), spLen, VertDiff)
                                         api.Loading = ""
                                     Else
@@ -432,10 +432,10 @@ Partial Public Class frmProfile
                             Case Else
                                 'if the label is the loading7 'ice' then do the ice etc else do the sag from the Stresscalc
                                 If Loading7label <> "" AndAlso drTemps(i).Item("label") = Loading7label Then
-                                    api.Loading = api.GetQuabeNoOpt("loading7", "ice")
+                                    api.Loading = api.GetPnWOpt("loading7", "ice")
                                     api.PartialIce = 1
-                                    windpress = api.GetQuabeNoOpt("loading7", "windcond", "0")
-                                    Icethickness = api.GetQuabeNoOpt("loading7", "k", "0")
+                                    windpress = api.GetPnWOpt("loading7", "windcond", "0")
+                                    Icethickness = api.GetPnWOpt("loading7", "k", "0")
                                     ' The actual tension at this temperature is found from the
                                     ' standard tension and the MES. It is kept on the CCT for
                                     ' display.

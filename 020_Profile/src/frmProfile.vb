@@ -1,8 +1,8 @@
 Imports System.Drawing
 Imports System.Data.OleDb
 Imports System.Math
-Imports QUABENOCommon
-Imports QUABENOCommon.StartupParams
+Imports PNWCommon
+Imports PNWCommon.StartupParams
 Imports System.Collections.Generic
 
 Imports PnWAPI

@@ -68,11 +68,11 @@ Partial Public Class frmSegment
 
 
 #Region "Start/Finish"
-    Private Sub cmbStartPole_DropDownClosed(sender As Object, e As EventArgs)
+    Private Sub cmbStartPole_DropDownClosed(sender As Object, e As EventArgs) Handles cmbStartPole.DropDownClosed
         bUserChanged = True
         Cmb1Clicked()
     End Sub
-    Private Sub cmbStartPole_TextChanged(sender As Object, e As EventArgs)
+    Private Sub cmbStartPole_TextChanged(sender As Object, e As EventArgs) Handles cmbStartPole.TextChanged
         Cmb1Clicked()
     End Sub
     Private Sub Cmb1Clicked()
@@ -280,7 +280,7 @@ Partial Public Class frmSegment
         End Try
     End Function
 
-    Sub cmbFinishPole_DropDownClosed(ByVal sender As Object, ByVal e As EventArgs)
+    Sub cmbFinishPole_DropDownClosed(ByVal sender As Object, ByVal e As EventArgs) Handles cmbFinishPole.DropDownClosed
         bUserChanged = True
         LoadInterm()
         HtsSetup()
@@ -340,7 +340,7 @@ Partial Public Class frmSegment
 
     End Sub
 #End Region
-    Private Sub txtCondCode_DoubleClick(sender As Object, e As EventArgs)
+    Private Sub txtCondCode_DoubleClick(sender As Object, e As EventArgs) Handles txtCondCode.DoubleClick
         Dim condid As String
 
         condid = api.SelCond()
@@ -348,7 +348,7 @@ Partial Public Class frmSegment
         txtCondCode_TextChanged(Nothing, e)
 
     End Sub
-    Private Sub txtCondCode_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub txtCondCode_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles txtCondCode.TextChanged
 
         Dim aCond As clsPnWAPI.CondParameters
 
@@ -370,7 +370,7 @@ Partial Public Class frmSegment
 
 
     End Sub
-    Private Sub _txtOptBelow_1_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub _txtOptBelow_1_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles _txtOptBelow_1.TextChanged
 
         Select Case _txtOptBelow_1.Text
 
@@ -386,7 +386,7 @@ Partial Public Class frmSegment
 
 
 #Region "Movement"
-    Private Sub BindingNavigatorAddNewItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BindingNavigatorAddNewItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BindingNavigatorAddNewItem.Click
         Dim dtr() As DataRow
         Try
             ' MakingNew stops LoadCmbFinish from restoring a finish pole from saved attachment
@@ -413,7 +413,7 @@ Partial Public Class frmSegment
         End Try
     End Sub
 
-    Private Sub BindS1_PositionChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub BindS1_PositionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BindS1.PositionChanged
 
         Dim oneRow As DataRow
         Try

@@ -121,7 +121,7 @@ Partial Public Class frmSegment
         End Try
     End Sub
 
-    Private Sub SaveToolStripButton_Click(sender As Object, e As System.EventArgs)
+    Private Sub SaveToolStripButton_Click(sender As Object, e As System.EventArgs) Handles SaveToolStripButton.Click
         Try
             ErrorProvider1.Clear()
             ' Pending binding and grid edits are committed before validation so the saved values
@@ -264,7 +264,7 @@ Partial Public Class frmSegment
         End Try
     End Function
 
-    Private Sub BindingNavigatorMoveFirstItem_Click(sender As Object, e As System.EventArgs)
+    Private Sub BindingNavigatorMoveFirstItem_Click(sender As Object, e As System.EventArgs) Handles BindingNavigatorMoveFirstItem.Click
         If bUserChanged Then SaveChanges()
     End Sub
 
@@ -277,7 +277,7 @@ Partial Public Class frmSegment
         End If
     End Sub
 
-    Private Sub dgTemps_CellDoubleClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub dgTemps_CellDoubleClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgTemps.CellDoubleClick
         ' The table column ordinal is used as the grid column index, so grid columns must stay in
         ' table order.
         If e.ColumnIndex = dt_seg_temps.Columns.Item("colour").Ordinal Then
@@ -293,7 +293,7 @@ Partial Public Class frmSegment
         End If
     End Sub
 
-    Private Sub dgTemps_CellEndEdit(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub dgTemps_CellEndEdit(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgTemps.CellEndEdit
         Try
             bUserChanged = True
             If e.ColumnIndex = dt_seg_temps.Columns.Item("temp").Ordinal Then
@@ -305,11 +305,11 @@ Partial Public Class frmSegment
         End Try
     End Sub
 
-    Private Sub cmbSegs_TextChanged(sender As Object, e As EventArgs)
+    Private Sub cmbSegs_TextChanged(sender As Object, e As EventArgs) Handles cmbSegs.TextChanged
         BindS1.Position = BindS1.Find("strainsect", cmbSegs.Text)
     End Sub
 
-    Private Sub txtMEStype_TextChanged(sender As Object, e As EventArgs)
+    Private Sub txtMEStype_TextChanged(sender As Object, e As EventArgs) Handles txtMEStype.TextChanged
         'Changed so can be used for AS NZS 3679 poles too, where 0 implies all loads calculated once at MEStype
         If txtMEStype.Text.Length > 0 Then
             ' -2 selects MES, -1 selects individual, and 0 or more is a specified value.
@@ -327,11 +327,11 @@ Partial Public Class frmSegment
         End If
     End Sub
 
-    Private Sub radMES_Click(sender As Object, e As EventArgs)
+    Private Sub radMES_Click(sender As Object, e As EventArgs) Handles radMES.Click
         txtMEStype.Text = "-2"
     End Sub
 
-    Private Sub radSpec_Click(sender As Object, e As EventArgs)
+    Private Sub radSpec_Click(sender As Object, e As EventArgs) Handles radSpec.Click
         If txtSpecMES.ValidSingle Then
             txtMEStype.Text = txtSpecMES.Text
         Else
@@ -341,11 +341,11 @@ Partial Public Class frmSegment
         End If
     End Sub
 
-    Private Sub radInd_Click(sender As Object, e As EventArgs)
+    Private Sub radInd_Click(sender As Object, e As EventArgs) Handles radInd.Click
         txtMEStype.Text = "-1"
     End Sub
 
-    Private Sub BindingNavigatorDeleteItem_Click(sender As Object, e As EventArgs)
+    Private Sub BindingNavigatorDeleteItem_Click(sender As Object, e As EventArgs) Handles BindingNavigatorDeleteItem.Click
         Try
             If dt_segments.Rows.Count > 0 Then
                 Dim ans As MsgBoxResult
@@ -383,7 +383,7 @@ Partial Public Class frmSegment
         End Try
     End Sub
 
-    Private Sub _optBelow_0_Click(sender As Object, e As EventArgs)
+    Private Sub _optBelow_0_Click(sender As Object, e As EventArgs) Handles _optBelow_0.Click, _optBelow_1.Click, _optBelow_2.Click, _optBelow_3.Click, _optBelow_4.Click, chkUseConstr.Click
         Try
             Dim testvalue
             ' HtsSetup runs only when useconstr on the first pole row is null or false. An error,
@@ -403,7 +403,7 @@ Partial Public Class frmSegment
         End Try
     End Sub
 
-    Private Sub cmbTens_TextChanged(sender As Object, e As EventArgs)
+    Private Sub cmbTens_TextChanged(sender As Object, e As EventArgs) Handles cmbTens.TextChanged
         ' Option Compare Text makes this match ignore case. Percentage tension forces the
         ' individual option and MEStype -1.
         If cmbTens.Text = "% span length" Then
@@ -412,7 +412,7 @@ Partial Public Class frmSegment
         End If
     End Sub
 
-    Private Sub cmbFns_SelectedIndexChanged(sender As Object, e As System.EventArgs)
+    Private Sub cmbFns_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles cmbFns.SelectedIndexChanged
         Try
             Select Case cmbFns.Text
                 Case "copy segment"

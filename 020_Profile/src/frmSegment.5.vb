@@ -148,7 +148,7 @@ Partial Public Class frmSegment
             MsgBox(ex.Message, MsgBoxStyle.Information, "Split segment")
         End Try
     End Sub
-    Private Sub dgPoles_CellMouseMove(sender As Object, e As System.Windows.Forms.DataGridViewCellMouseEventArgs)
+    Private Sub dgPoles_CellMouseMove(sender As Object, e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles dgPoles.CellMouseMove
         Try
             If e.ColumnIndex >= 0 Then
                 Debug.Print("col index {0}", e.ColumnIndex)
@@ -167,7 +167,7 @@ Partial Public Class frmSegment
 
     End Sub
     Private Sub dgPoles_CellValueChanged(ByVal sender As Object, _
-                                        ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+                                        ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgPoles.CellValueChanged
         Try
             ' what happens next depends on which column contains changed value
             ' Validate, then update the Table that provides the dgv1 datasource
@@ -259,7 +259,7 @@ Partial Public Class frmSegment
             MsgBox(ex.Message, MsgBoxStyle.Information, "cellvaluechanged")
         End Try
     End Sub
-    Private Sub dgPoles_ColumnAdded(sender As Object, e As System.Windows.Forms.DataGridViewColumnEventArgs)
+    Private Sub dgPoles_ColumnAdded(sender As Object, e As System.Windows.Forms.DataGridViewColumnEventArgs) Handles dgPoles.ColumnAdded
         Try
             ' Sorting is turned off so the rows stay in the order they are bound, and id and chain
             ' are read-only.
@@ -273,7 +273,7 @@ Partial Public Class frmSegment
         End Try
     End Sub
     Private Sub dgPoles_CurrentCellDirtyStateChanged(ByVal sender As Object, _
-                                                           ByVal e As System.EventArgs)
+                                                           ByVal e As System.EventArgs) Handles dgPoles.CurrentCellDirtyStateChanged
         With dgPoles
             If .IsCurrentCellDirty Then
                 ' Committing as soon as the cell is dirty makes check box and dropdown changes
@@ -284,10 +284,10 @@ Partial Public Class frmSegment
         End With
     End Sub
     Private Sub dgPoles_DataError(ByVal sender As Object, _
-                                        ByVal e As System.Windows.Forms.DataGridViewDataErrorEventArgs)
+                                        ByVal e As System.Windows.Forms.DataGridViewDataErrorEventArgs) Handles dgPoles.DataError
         MsgBox(e.Exception.Message, MsgBoxStyle.Information, System.Reflection.MethodBase.GetCurrentMethod.Name)
     End Sub
-    Private Sub btnConstr_Click(sender As Object, e As EventArgs)
+    Private Sub btnConstr_Click(sender As Object, e As EventArgs) Handles btnConstr.Click
         Try
             Dim f1 As New frmConAtt
             With f1
@@ -385,7 +385,7 @@ Partial Public Class frmSegment
 
 
     End Sub
-    Private Sub txtStrSect_Leave(sender As Object, e As EventArgs)
+    Private Sub txtStrSect_Leave(sender As Object, e As EventArgs) Handles txtStrSect.Leave
         Try
             ErrorProvider1.Clear()
             Dim fnd() As DataRow = dt_segments.Select("strainsect='" & Me.txtStrSect.Text & "'")

@@ -59,7 +59,7 @@ Partial Public Class frmSegment
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents Color1 As System.Windows.Forms.ColorDialog
-    Private WithEvents BindS1 As System.Windows.Forms.BindingSource
+    Friend WithEvents BindS1 As System.Windows.Forms.BindingSource
     Friend WithEvents SaveToolStripButton As System.Windows.Forms.ToolStripButton
     Friend WithEvents toolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents txtHts As System.Windows.Forms.TextBox
@@ -120,7 +120,7 @@ Partial Public Class frmSegment
     ''' The array has exactly four entries, so any index outside 0 to 3 throws an
     ''' IndexOutOfRangeException.
     ''' </summary>
-    Dim cols() As Color = {Color.Red, Color.Green, Color.Blue, Color.Yellow} 'previous selection colors for individual segment listbox selection
+    Dim cols() As System.Drawing.Color = {System.Drawing.Color.Red, System.Drawing.Color.Green, System.Drawing.Color.Blue, System.Drawing.Color.Yellow} 'previous selection colors for individual segment listbox selection
 
     Dim MakingNew As Boolean
     Dim NewSegLabel As String

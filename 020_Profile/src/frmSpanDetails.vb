@@ -1,5 +1,5 @@
 Option Compare Text
-Imports QUABENOCommon
+Imports PNWCommon
 Imports PnWAPI
 
 ''' <summary>
@@ -41,7 +41,7 @@ Public Class frmSpanDetails
 
     Private Sub frmSpanDetails_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
-            QUABENOCommon.Util.SetFonts(Me)
+            PNWCommon.Util.SetFonts(Me)
             Me.Icon = CType(api.FormIcon, Icon)
 
             For Each component As String In thelist

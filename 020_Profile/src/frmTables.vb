@@ -1,5 +1,5 @@
 Option Compare Text
-Imports QUABENOCommon
+Imports PNWCommon
 
 ''' <summary>
 ''' Shows one profile table at a time. The grid stays empty until a menu item is clicked, because
@@ -41,7 +41,7 @@ Public Class frmTables
     End Sub
 
     Private Sub frmTables_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        QUABENOCommon.Util.SetFonts(Me)
+        PNWCommon.Util.SetFonts(Me)
         Me.Icon = CType(api.FormIcon, Icon)
     End Sub
 

@@ -1066,11 +1066,11 @@ ByVal DistfromXL As Single, ByVal MaxSag As Single) As Single
         Try
 
 
-            Dim MainSection As New Section
-            Dim SegSection As New Section
+            Dim MainSection As New MigraDoc.DocumentObjectModel.Section
+            Dim SegSection As New MigraDoc.DocumentObjectModel.Section
 
 
-            wholefilename = IO.Path.GetTempFileName & ".pdf"
+            wholefilename = System.IO.Path.GetTempFileName & ".pdf"
 
             m_afrm = afrm
 
@@ -1099,7 +1099,7 @@ ByVal DistfromXL As Single, ByVal MaxSag As Single) As Single
             Const unicode As Boolean = True
 
             ' An instance of the PdfDocumentRenderer is used to render the document.
-            Dim renderer As New PdfDocumentRenderer(unicode, PdfSharp.Pdf.PdfFontEmbedding.Default)
+            Dim renderer As New PdfDocumentRenderer(unicode)
 
             renderer.Document = doc
 
@@ -1111,7 +1111,7 @@ ByVal DistfromXL As Single, ByVal MaxSag As Single) As Single
             'Now add in the options stuff
             If api.GetPnWOpt("misc", "printoptions") Then
                 Dim opts As New PNWDocument("")
-                Dim afile As String = IO.Path.GetTempFileName & ".pdf"
+                Dim afile As String = System.IO.Path.GetTempFileName & ".pdf"
 
                 opts.Add(OptionsWPF.API.Report(False))
                 opts.Render(afile)
@@ -1143,7 +1143,7 @@ ByVal DistfromXL As Single, ByVal MaxSag As Single) As Single
         End Try
     End Sub
 
-    Private Sub AddContent(ByVal asec As Section)
+    Private Sub AddContent(ByVal asec As MigraDoc.DocumentObjectModel.Section)
         Try
             With asec
                 Dim segcct As clsPnWAPI.CondParameters
@@ -1161,7 +1161,7 @@ ByVal DistfromXL As Single, ByVal MaxSag As Single) As Single
 
 
                 Dim logoimage As New Bitmap(My.Resources.logo30mm600dpi)
-                Dim fil As String = IO.Path.GetTempFileName & ".png"
+                Dim fil As String = System.IO.Path.GetTempFileName & ".png"
                 logoimage.Save(fil, System.Drawing.Imaging.ImageFormat.Png)
                 Dim image As Shapes.Image = para.AddImage(fil)
                 image.LockAspectRatio = True
@@ -1183,7 +1183,7 @@ ByVal DistfromXL As Single, ByVal MaxSag As Single) As Single
                     If ww > hh Then
                         Dim bit As New Bitmap(drawbit)
                         bit.RotateFlip(RotateFlipType.Rotate90FlipNone)
-                        vertbit = IO.Path.GetTempFileName & ".png"
+                        vertbit = System.IO.Path.GetTempFileName & ".png"
                         bit.Save(vertbit, System.Drawing.Imaging.ImageFormat.Png)
                     Else
                         vertbit = drawbit
@@ -1354,7 +1354,7 @@ ByVal DistfromXL As Single, ByVal MaxSag As Single) As Single
     End Sub
 
 
-    Private Sub AddContent2(ByVal asec As Section)
+    Private Sub AddContent2(ByVal asec As MigraDoc.DocumentObjectModel.Section)
         Try
             Dim tableT As New DataTable
 

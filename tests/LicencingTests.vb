@@ -1,0 +1,50 @@
+Imports licencing
+
+Public Class LicencingTests
+    ' points the client at a fresh port on 127.0.0.1; with stand-in, the licence-server stand-in listens there
+    Private Shared Function PointAtLocalPort(withStandIn As Boolean) As Net.HttpListener
+        Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        probe.Start()
+        Dim port = CType(probe.LocalEndpoint, Net.IPEndPoint).Port
+        probe.Stop()
+        Environment.SetEnvironmentVariable("PNW_LICENCE_SERVER", "http://127.0.0.1:" & port & "/response2.php")
+        Return If(withStandIn, LicenceServer.Listen(port), Nothing)
+    End Function
+
+    <Fact>
+    Public Sub TheServerRefusesEveryRequestAndTheClientGrantsNothing()
+        Dim server = PointAtLocalPort(True)
+        Try
+            Dim lic As New clsLicence With {.NumberLicences = 3, .ThisID = "PC7", .host = "Acme"}
+            Assert.False(lic.ValidLicence("1234-ABCD"))
+            Assert.False(lic.ClientAllowed.Result)
+            Assert.False(lic.KeepAlive)
+            lic.DeleteThisInstance()
+            Dim lines = File.ReadAllText(lic.DownloadCurrentFile(True)).Split(CChar(vbCr)).Where(Function(s) s.Contains(";"))
+            Assert.Empty(lines)
+            ' start and stop post their stream and return True whatever the server answers
+            Assert.True(lic.start.Result)
+            Assert.True(lic.stop.Result)
+            Dim got = LicenceServer.Received.ToList
+            Assert.Contains(got, Function(s) s.StartsWith("subject=Validate;" & Environment.MachineName & ";1234-ABCD;"))
+            Assert.Contains(got, Function(s) s.StartsWith("subject=Allow;" & Environment.MachineName & ";PC7;Acme;3;"))
+            Assert.Contains(got, Function(s) s.StartsWith("subject=Delete;" & Environment.MachineName & ";PC7;Acme;"))
+            Assert.Contains(got, Function(s) s.StartsWith("subject=Starting;" & Environment.MachineName & ";PC7;"))
+            Assert.Contains(got, Function(s) s.StartsWith("subject=Stopping;" & Environment.MachineName & ";PC7;"))
+        Finally
+            server.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AServerThatCannotBeReachedIsARefusal()
+        PointAtLocalPort(False)
+        Dim lic As New clsLicence With {.NumberLicences = 3, .ThisID = "PC7", .host = "Acme"}
+        Assert.False(lic.ValidLicence("1234-ABCD"))
+        Assert.False(lic.ClientAllowed.Result)
+        Assert.False(lic.KeepAlive)
+        Assert.Equal("", File.ReadAllText(lic.DownloadCurrentFile(True)))
+        Assert.True(lic.start.Result)   ' start returns True from its Catch too
+        Assert.False(lic.stop.Result)
+    End Sub
+End Class
