@@ -17,7 +17,7 @@ Imports System.Globalization
 Imports System.IO
 Imports System.Text.RegularExpressions
 
-Namespace System.Data.OleDb
+Namespace Global.System.Data.OleDb
 
     Friend NotInheritable Class OleDbSchemaGuid
         Public Shared ReadOnly Tables As Guid = New Guid("c8b52229-5cf3-11ce-ade5-00aa0044773d")
@@ -277,8 +277,13 @@ Namespace System.Data.OleDb
             CommandText = cmdText : Me.Connection = connection
         End Sub
 
+        ' [a]]b] names a]b
         Private Shared Function Unquote(name As String) As String
-            Return name.Trim.Trim("["c, "]"c, "`"c).Trim
+            name = name.Trim
+            If name.Length >= 2 AndAlso (name.StartsWith("[") AndAlso name.EndsWith("]") OrElse name.StartsWith("`") AndAlso name.EndsWith("`")) Then
+                name = name.Substring(1, name.Length - 2).Replace("]]", "]")
+            End If
+            Return name.Trim
         End Function
 
         ' splits at commas outside quotes and parentheses
@@ -297,7 +302,7 @@ Namespace System.Data.OleDb
             Return list
         End Function
 
-        Private Const NamePat As String = "(\[[^\]]+\]|`[^`]+`|[^\s(;]+)"
+        Private Const NamePat As String = "(\[(?:[^\]]|\]\])+\]|`[^`]+`|[^\s(;]+)"
 
         Public Function ExecuteNonQuery() As Integer
             Connection.CheckOpen()

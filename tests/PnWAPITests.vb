@@ -71,7 +71,7 @@ Public Class PnWAPITests
         frm.UnlockToolStripMenuItem.PerformClick()
         frm.dgConds("name2", 0).Value = "edited name"
         frm.dgConds.EndEdit()
-        seen = Answering(Sub(d) Press(d, If(d.Text = "Databases" AndAlso seenSave(d), "Yes", "OK")), Sub() frm.Close())
+        seen = Answering(Sub(d) Press(d, If(HasYes(d), "Yes", "OK")), Sub() frm.Close())
         Assert.Contains("edited name", File.ReadAllText(PnWDB))
 
         frm = open()
@@ -80,7 +80,7 @@ Public Class PnWAPITests
         frm.Close()
     End Sub
 
-    Private Shared Function seenSave(d As Form) As Boolean
+    Private Shared Function HasYes(d As Form) As Boolean
         Return AllControls(d).Any(Function(c) c.Text.Replace("&", "") = "Yes")
     End Function
 
@@ -131,7 +131,7 @@ Public Class PnWAPITests
         Assert.Equal(10.0, CDbl(r(0)("limitultimate")))
         Assert.Equal("imported", r(0)("remarks"))
 
-        seen = Answering(Sub(d) Press(d, If(seenSave(d), "No", "OK")), Sub() api.ImporttoDatabase(pnw))
+        seen = Answering(Sub(d) Press(d, If(HasYes(d), "No", "OK")), Sub() api.ImporttoDatabase(pnw))
         Assert.Equal("Import|", seen(0).Substring(0, 7))
         Assert.Equal(3, seen.Count)  ' "replace?", "Import completed", "Data has been saved"
         Assert.Single(rows())

@@ -596,15 +596,15 @@ Public Class Form1
 
 
             Dim str1 As String
-            Dim ini As New IniFile(inif)
+            Dim ini As New PNWCommon.IniReader(PnWAPI.clsPnWAPI.Options("constini"))
             Dim aArr
 
             With ini
                 ' Reads keys 1, 2, 3 and so on until the first empty one, so a gap in the
                 ' numbering ends the list. Each value must be "name;strength". A value without ";"
                 ' or a repeated name throws, and the rest of Form1_Load is then skipped.
-                Do While .GetString("strengthgroups", i, "") <> ""
-                    str1 = .GetString("strengthgroups", i, "")
+                Do While .ReadString("strengthgroups", i, "") <> ""
+                    str1 = .ReadString("strengthgroups", i, "")
                     aArr = str1.Split(";")
 
                     comboGrade.Items.Add(aArr(0))
@@ -667,6 +667,7 @@ Public Class Form1
 
     Private Sub txtCode_TextChanged(sender As Object, e As EventArgs) Handles txtCode.TextChanged
         Try
+            Datalabel()
 
         Catch ex As Exception
             MsgBox("Error in Details1" & vbCrLf & ex.Message, MsgBoxStyle.Information, "Stays")
@@ -719,6 +720,7 @@ Public Class Form1
 
     Private Sub comboGrade_TextChanged(sender As Object, e As EventArgs) Handles comboGrade.TextChanged
         Try
+            Datalabel()
 
         Catch ex As Exception
             MsgBox("Error in Details2" & vbCrLf & ex.Message, MsgBoxStyle.Information, "Stays")

@@ -12,6 +12,7 @@ Module Start
     Friend sCompanyName, sSerialNo As String
     Public Maj, Min, Rev As Integer
     Friend AppName As String = "Poles 'n' Wires"
+    Friend OptionsUnavailable As String = "" ' why the options dialog (WPF) cannot open, when it cannot
     Public Sub Main()
         Dim Args As ReadOnlyCollection(Of String) = Nothing
         Dim ci As New System.Globalization.CultureInfo(Globalization.CultureInfo.CurrentCulture.ToString)
@@ -253,7 +254,11 @@ Module Start
 
                 Api.pPnWDB = PnWAPI.clsPnWAPI.Options("dbpath")
 
-                OptionsWPF.API.Initiate(PnWAPI.clsPnWAPI.Options)
+                Try
+                    OptionsWPF.API.Initiate(PnWAPI.clsPnWAPI.Options)
+                Catch ex As Exception ' WPF cannot load (e.g. under Mono): the program goes on without the options dialog
+                    OptionsUnavailable = ex.Message
+                End Try
                 LoadConds()
                 PnWAPI.clsPnWAPI.StandardTemperature = Api.GetPnWOpt("sagten", "stdtemp")
                 With Api

@@ -533,7 +533,7 @@ Public Class frmCapacitance
             doc.DefaultPageSetup.RightMargin = "1cm"
             fSec = doc.AddSection
             AddContent(fSec)
-            Dim renderer As New PdfDocumentRenderer(True, PdfSharp.Pdf.PdfFontEmbedding.Default)
+            Dim renderer As New PdfDocumentRenderer()
             renderer.Document = doc
             renderer.RenderDocument()
             renderer.PdfDocument.Save(strTempFile)
@@ -601,8 +601,8 @@ Public Class frmCapacitance
                 AddaRow(tbl, "Inductive reactance (Ω/km)", GetValRes("Inductive reactance (Ω/km)").ToString)
                 AddaRow(tbl, "Characteristic impedance (Ω)", GetValRes("Characteristic impedance (Ω)").ToString)
 
-                tbl.SetEdge(0, 0, 2, rowsused, Edge.All, BorderStyle.Single, Unit.FromMillimeter(0.1))
-                tbl.SetEdge(0, rowsused + 1, 2, 5, Edge.All, BorderStyle.Single, Unit.FromMillimeter(0.1))
+                tbl.SetEdge(0, 0, 2, rowsused, Edge.Box Or Edge.Interior, BorderStyle.Single, Unit.FromMillimeter(0.1))
+                tbl.SetEdge(0, rowsused + 1, 2, 5, Edge.Box Or Edge.Interior, BorderStyle.Single, Unit.FromMillimeter(0.1))
 
                 .AddParagraph("", "Title")
             End With

@@ -158,7 +158,7 @@ Public Class frmPoleFoundations
             doc.DefaultPageSetup.RightMargin = "1cm"
             sec = doc.AddSection()
             AddContent(sec)
-            Dim renderer As New PdfDocumentRenderer(True, PdfFontEmbedding.Default)
+            Dim renderer As New PdfDocumentRenderer()
             renderer.Document = doc
             renderer.RenderDocument()
             renderer.PdfDocument.Save(FN)
@@ -246,9 +246,9 @@ Public Class frmPoleFoundations
                 ' Borders rows 0-4 (Length to Factor) across both columns. Row 5 is a blank
                 ' spacer, and the soil rows from row 6 are framed below. Inserting a row shifts
                 ' these indexes.
-                table.SetEdge(0, 0, 2, 5, Edge.All, BorderStyle.Single,
+                table.SetEdge(0, 0, 2, 5, Edge.Box Or Edge.Interior, BorderStyle.Single,
                                   Unit.FromMillimeter(0.1))
-                table.SetEdge(0, 6, 2, 3, Edge.All, BorderStyle.Single,
+                table.SetEdge(0, 6, 2, 3, Edge.Box Or Edge.Interior, BorderStyle.Single,
                                   Unit.FromMillimeter(0.1))
                 .AddParagraph("", "Title")
                 ' Prints the label from the last calculation, not a fresh one, so inputs changed

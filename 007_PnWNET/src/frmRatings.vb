@@ -694,7 +694,7 @@ Public Class frmRatings
             docSection = mdoc.AddSection
             AddContent(docSection)
 
-            Dim renderer As New PdfDocumentRenderer(True, PdfSharp.Pdf.PdfFontEmbedding.Default)
+            Dim renderer As New PdfDocumentRenderer()
 
             renderer.Document = mdoc
             renderer.RenderDocument()

@@ -150,7 +150,7 @@ Public Class frmSagCalc
 			bvSec = doc.AddSection
 			AddContent(bvSec)
 
-			Dim renderer As New MigraDoc.Rendering.PdfDocumentRenderer(True, PdfSharp.Pdf.PdfFontEmbedding.Default) With {.Document = doc}
+			Dim renderer As New MigraDoc.Rendering.PdfDocumentRenderer() With {.Document = doc}
 			renderer.RenderDocument()
 			renderer.PdfDocument.Save(temppath)
 

@@ -41,7 +41,7 @@ Module PoleReport
                 filename = Filenm
             Else
                 ' The ".pdf" extension is what lets Process.Start below choose a PDF viewer.
-                filename = IO.Path.GetTempFileName & ".pdf"
+                filename = System.IO.Path.GetTempFileName & ".pdf"
             End If
             ' AddContent reads these module fields, so they must be assigned before it runs.
             isLS = LS
@@ -54,14 +54,15 @@ Module PoleReport
             ' This defines the "Title" style used by AddContent, so it must run before content is
             ' added.
             PnWCommon2.modMisc.DefineStyles(Document)
-            Document.DefaultPageSetup.PageFormat = PageFormat.A4
-            Document.DefaultPageSetup.LeftMargin = Unit.FromCentimeter(2)
-            Document.DefaultPageSetup.RightMargin = "1cm"
             Section = Document.AddSection()
+            Section.PageSetup = Document.DefaultPageSetup.Clone()
+            Section.PageSetup.PageFormat = PageFormat.A4
+            Section.PageSetup.LeftMargin = Unit.FromCentimeter(2)
+            Section.PageSetup.RightMargin = "1cm"
             AddContent(Section)
 
-            ' True selects Unicode rendering, which the "Ø" factor label needs.
-            Dim renderer As New PdfDocumentRenderer(True, PdfSharp.Pdf.PdfFontEmbedding.Default)
+            ' PDFsharp 6 always renders Unicode, which the "Ø" factor label needs.
+            Dim renderer As New PdfDocumentRenderer()
             renderer.Document = Document
             renderer.RenderDocument()
             renderer.PdfDocument.Save(filename)
@@ -108,7 +109,7 @@ Module PoleReport
                 ' AddImage takes a file path, so the resource bitmap is written to a temp PNG.
                 ' That file must still exist when Printout renders the document.
                 img = New System.Drawing.Bitmap(My.Resources.logo30mm600dpi)
-                tmpfnm = IO.Path.GetTempFileName & ".png"
+                tmpfnm = System.IO.Path.GetTempFileName & ".png"
 
                 img.Save(tmpfnm, System.Drawing.Imaging.ImageFormat.Png)
                 image = para.AddImage(tmpfnm)
@@ -185,7 +186,7 @@ Module PoleReport
                 .AddParagraph("", "Title")
 
                 ' A fresh temp name is used so the logo file is not overwritten before rendering.
-                tmpfnm = IO.Path.GetTempFileName & ".png"
+                tmpfnm = System.IO.Path.GetTempFileName & ".png"
 
                 ' Indexes 1 to 5 map to results rows 1 to 5 in the right-hand columns, and index 0
                 ' is unused. Entries left as "" give blank cells.

@@ -2,7 +2,6 @@ Option Explicit On
 Imports PnWAPI.clsPnWAPI
 Imports PnWCommon
 Imports PnWCommon.Util
-Imports ShowMsg
 
 
 Partial Public Class frmMain
@@ -233,7 +232,7 @@ Partial Public Class frmMain
         BendingMoment2Label.Text = ""
         lblVertResult.Text = ""
     End Sub
-    Private Sub btnClear1_Click(sender As Object, e As EventArgs) Handles btnClear1.Click
+    Private Sub btnClear1_Click(sender As Object, e As EventArgs) Handles btnClear1.Click, btnClear2.Click
 
         ClearRes()
 

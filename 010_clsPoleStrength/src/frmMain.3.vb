@@ -667,7 +667,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub rad20_Click(sender As Object, e As EventArgs) Handles rad50.Click, Radio20Percent.Click
+    Private Sub rad20_Click(sender As Object, e As EventArgs) Handles Radio50Percent.Click, Radio20Percent.Click
         Calckd()
     End Sub
 

@@ -243,7 +243,7 @@ Partial Public Class frmMain
                             ' With SaveToColl the pole is held in aColl for BatchRun to insert
                             ' later. Otherwise it is saved immediately through the API.
                             If SaveToColl = True Then
-                                aColl.Add(ThePole)
+                                aColl.Add(New Dictionary(Of String, String)(ThePole))
                             Else
                                 api.AddPole2DB(ThePole)
                             End If

@@ -2,7 +2,6 @@ Option Compare Text
 
 Imports PnWAPI
 Imports System.ComponentModel
-Imports ShowMsg
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class frmMain
@@ -84,16 +83,16 @@ Partial Public Class frmMain
 
     ' Dimension variables
     Dim GroundLineDiameter As Single  'groundline diam, ft
-    Dim ds1 As Single              'diam at butt of pole, ft Dmin_tip'
-    Dim dd1 As Single              'diam 1 ft. from butt, ft
-    Dim ds2 As Single              'diam at tip of pole, ft
-    Dim dd2 As Single              'diam 1 ft. from tip of pole, ft
-    Dim MOR As Single              'modulus of rupture, lb/ft^2
+    Dim Solid1Size As Single       'solid wall 1 at ground line, m
+    Dim Decay1Size As Single       'decay band 1 at ground line, m
+    Dim Solid2Size As Single       'solid wall 2 at ground line, m
+    Dim Decay2Size As Single       'decay band 2 at ground line, m
+    Dim ModulusOfRupture As Single 'modulus of rupture, Pa
     Dim Dnom_mid As Single         'diam at inflection HAVE
     Dim GroundLineSectionModulus As Single  'ground line plastic modulus, ft^3/
     Dim ShearReinforcementArea As Single    'stress area for shear, ft^2/
-    Dim TipSectionModulus As Single         'total plastic modulus of section, ft^3/
-    Dim lArm As Single             'lever arm between tip load and plastic section
+    Dim SectionModulus As Single            'section modulus at ground line, m^3
+    Dim LeverArm As Single             'lever arm between tip load and plastic section
     Dim z As Single                'distance from ground line to point of determining capacity
     ''' <summary>
     ''' Field initializers run as the form is constructed, so every form instance gets its own API
@@ -114,8 +113,8 @@ Partial Public Class frmMain
     Dim k21_bend As Single    'partial safety factor for structural analysis model
     Dim k21_comp As Single    'partial safety factor for structural analysis model
     Dim k22 As Single         'partial safety factor for load variability
-    Dim Nsw As Single         'number of standard deviations above the mean
-    Dim Nc As Single          'number of standard deviations above the mean
+    Dim SelfWeight As Single  'self weight of the pole, kN
+    Dim CompressionLoad As Single 'factored compression load, kN
     ''' <summary>
     ''' VB array bounds are upper indices, so this holds 5 x 3 x 4 = 60 values, indexed 0-4, 0-2 and
     ''' 0-3. Any loop over it must stop at those bounds, not at the element counts.
@@ -123,22 +122,22 @@ Partial Public Class frmMain
     Dim kd_array(4, 2, 3) As Single
 
     'factored resistances per unit of section
-    Dim Ac As Single               'cross-sectional area at section
+    Dim GroundLineArea As Single               'cross-sectional area at section
     ''' <summary>
     ''' Each factored value is kept as an LC1/LC2 pair, stored side by side in separate fields.
     ''' </summary>
-    Dim PhiNc_LC1 As Single        'factored axial capacity at section,kip
-    Dim PhiNc_LC2 As Single
-    Dim phiM_LC1 As Single         'factored Limit State resisting bending moment at the section (kip- ft)
-    Dim phiM_LC2 As Single
+    Dim PhiNcLoadCase1 As Single        'factored axial capacity at section,kip
+    Dim PhiNcLoadCase2 As Single
+    Dim PhiMLoadCase1 As Single         'factored Limit State resisting bending moment at the section (kip- ft)
+    Dim PhiMLoadCase2 As Single
     Dim phiVtip_LC1 As Single      'factored unsupported shear cap. at tip of pole, kip
     Dim phiVtip_LC2 As Single
     Dim phiTLC1 As Single          'factored Limit State resisting torque at the section
     Dim phiTLC2 As Single
 
     'factored stress
-    Dim M1_LC1 As Single           'critical limit state bending moment at the section (kip-ft)
-    Dim M1_LC2 As Single
+    Dim MomentLoadCase1 As Single           'critical limit state bending moment at the section (kip-ft)
+    Dim MomentLoadCase2 As Single
     Dim v1 As Single               'critical limit state shear force at the ground (kip-ft)
     Dim T1 As Single               'critical limit state torque at the groundline kip
 

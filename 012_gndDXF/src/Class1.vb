@@ -516,9 +516,9 @@ L0:
         id = "Auto" & poleID.ToString
         ' Labels are looked up at the moment a pole line is read. A TEXT entity that comes later
         ' in the file than its line is not found, and the pole keeps its Auto id. A match also
-        ' needs exactly the same x as the line.
+        ' needs exactly the same x as the line. Empty label slots (x 0) are passed over.
         For Each p In Poles
-            If p.X = x1 Then
+            If p.ID IsNot Nothing AndAlso p.X = x1 Then
                 id = p.ID
                 Exit For
             End If

@@ -239,7 +239,7 @@ Public Class frmCondSep
             Dim asec As Section = New Section()
             ' GetTempFileName creates an empty file at the path it returns. The report is saved
             ' beside it with .pdf appended, so the shell can open it by extension.
-            Dim FileName As String = IO.Path.GetTempFileName + ".pdf"
+            Dim FileName As String = System.IO.Path.GetTempFileName + ".pdf"
             'Set Document Information
             With doc.Info
                 .Author = "SylaVia"
@@ -247,15 +247,16 @@ Public Class frmCondSep
             End With
             ' Define styles that are available througout the document
             DefineStyles(doc)
-            doc.DefaultPageSetup.PageFormat = PageFormat.A4
-            'less margin on the left so that the logo can be accommodated better
-            doc.DefaultPageSetup.LeftMargin = Unit.FromCentimeter(2)
-            doc.DefaultPageSetup.RightMargin = "1cm"
             asec = doc.AddSection()
+            asec.PageSetup = doc.DefaultPageSetup.Clone()
+            asec.PageSetup.PageFormat = PageFormat.A4
+            'less margin on the left so that the logo can be accommodated better
+            asec.PageSetup.LeftMargin = Unit.FromCentimeter(2)
+            asec.PageSetup.RightMargin = "1cm"
 
             AddContent(asec)
 
-            Dim pdfRenderer As PdfDocumentRenderer = New PdfDocumentRenderer(True, PdfFontEmbedding.Default)
+            Dim pdfRenderer As PdfDocumentRenderer = New PdfDocumentRenderer()
             pdfRenderer.Document = doc
             pdfRenderer.RenderDocument()
 
@@ -287,7 +288,7 @@ Public Class frmCondSep
                 Dim bm As System.Drawing.Bitmap = New System.Drawing.Bitmap(My.Resources.Resources.logo30mm600dpi)
                 ' MigraDoc takes images by file path, so the logo must stay on disk until
                 ' RenderDocument in Printout has run.
-                FileName = IO.Path.GetTempFileName + ".png"
+                FileName = System.IO.Path.GetTempFileName + ".png"
                 bm.Save(FileName, System.Drawing.Imaging.ImageFormat.Png)
                 Dim logo As Shapes.Image = p.AddImage(FileName)
                 logo.LockAspectRatio = True

@@ -334,12 +334,13 @@ Public Class frmBatchTip
                 .Title = "Batch Tipload Report"
             End With
             DefineStyles(doc1)
-            With doc1.DefaultPageSetup
+            sec1 = doc1.AddSection
+            sec1.PageSetup = doc1.DefaultPageSetup.Clone()
+            With sec1.PageSetup
                 .PageFormat = PageFormat.A4
                 .LeftMargin = Unit.FromCentimeter(2)
                 .RightMargin = "1cm"
             End With
-            sec1 = doc1.AddSection
 
             With sec1
                 ' Use standard template paragraphs...
@@ -359,7 +360,7 @@ Public Class frmBatchTip
                 Dim bMap30mm As New Bitmap(My.Resources.logo30mm600dpi)
                 ' AddImage takes a file path, so the logo resource is written to a temporary PNG
                 ' first.
-                Dim tempLogo30mm As String = IO.Path.GetTempFileName + ".png"
+                Dim tempLogo30mm As String = System.IO.Path.GetTempFileName + ".png"
                 bMap30mm.Save(tempLogo30mm, System.Drawing.Imaging.ImageFormat.Png)
 
                 Dim img30mm As Shapes.Image = o.AddImage(tempLogo30mm)
@@ -403,7 +404,7 @@ Public Class frmBatchTip
 
     Private Sub FinishPrintout(ByVal aFile As String)
         Try
-            Dim renderer As New PdfDocumentRenderer(True, PdfFontEmbedding.Default)
+            Dim renderer As New PdfDocumentRenderer()
             renderer.Document = doc1
             renderer.RenderDocument()
             renderer.PdfDocument.Save(aFile)

@@ -609,11 +609,11 @@ Public Class clsPnWAPI
 
     Public Function CalcUplift(ByVal Span As Single, ByVal Vertical As Single, ByVal Sag As Single, ByVal ActTens As Single, ByVal CondMass As Single) As List(Of Single)
 
-        Return mCalcUplift(Conv_ft2m(Span, True), Conv_ft2m(Vertical, True), Conv_ft2m(Sag, True), Conv_lbs2kN(ActTens, True), Conv_lbsp10002kgpm(CondMass))
+        Return mCalcUplift(Conv_ft2m(Span, True), Conv_ft2m(Vertical, True), Conv_ft2m(Sag, True), Conv_lbs2kN(ActTens, True), Conv_lbsp10002kgpm(CondMass)).ConvertAll(Function(v) Conv_kN2lbs(v))
     End Function
 
     Public Function Sag2Time(ByVal sSag As Single, ByVal Num As Short) As Single
-        Sag2Time = mSag2Time(sSag, Num)
+        Sag2Time = mSag2Time(Conv_ft2m(sSag, True), Num)
     End Function
 
 

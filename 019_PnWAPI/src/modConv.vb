@@ -83,11 +83,11 @@ Friend Module modConv
     End Function
 
     Public Function Conv_psi2pa(what As Single) As Single
-        'From Pounds per Square Inch to Pascals
+        'From Pounds per Square Inch to Gigapascals (the modulus unit of metric rows and of the sag-tension module)
         If clsPnWAPI.Metric Then
             Return what
         Else
-            Return [Math].Round((what / 0.0001450326), 3)
+            Return [Math].Round((what / 0.0001450326) / 1000000000.0, 3)
         End If
     End Function
 

@@ -481,6 +481,10 @@ AndAlso cct2.Latt = strsel.Latt AndAlso cct2.Ratt = strsel.Ratt AndAlso cct2.LPo
     End Sub
 
 
+    Private Sub Tiploader(sender As Object, e As System.ComponentModel.DoWorkEventArgs)
+        GenerateTiploadsEX()
+    End Sub
+
     Private Sub GenerateTiploadsEX()
 
         Dim Tip As String

@@ -31,7 +31,7 @@ Public Class frmTipLoadCases
 
             End With
             'use ref in opt section which should have been built when the job was opened or when apply was clicked in the config dialog
-            For Each loading In loadsect
+            For Each loading As String In loadsect
                 Dim loadname As String = modProfile.api.GetPnWOpt(loading, "name", "")
                 If loadname.Length > 0 Then
                     ' With no stored "selected" key the default "-1" converts to True, so the case

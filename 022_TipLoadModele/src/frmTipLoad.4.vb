@@ -167,7 +167,7 @@ Partial Public Class frmTipLoad
                 .Width = 100
                 .Name = "tension spec"
                 ' The "mes" column must already exist in dgCcts, because DataSource is set above.
-                .DisplayIndex = dgCcts.Columns.Item("mes").DisplayIndex + 1
+                .DisplayIndex = dgCcts.Columns.Item("MES").DisplayIndex + 1
             End With
             dgCcts.Columns.Add(dgvc)
             TensionTypecol = dgCcts.Columns.Item("tension spec").Index
@@ -323,7 +323,7 @@ Partial Public Class frmTipLoad
             AddHandler checkboxHeader231.CheckedChanged, AddressOf checkboxHeader231_CheckedChanged
             '------------------------------------------
             Icon = api.FormIcon()
-            If Not TrialMode() Then BackgroundImage = Nothing
+            If Not TrialMode Then BackgroundImage = Nothing
 
             ' Stay count and attachment heights start at zero each time the form is set up.
             api.NumStays = 0

@@ -98,7 +98,7 @@ Partial Public Class frmTipLoad
                     s = api.SelCond()
                     If s.Length > 0 Then
                         dgCcts(e.ColumnIndex, e.RowIndex).Value = s
-                        dgCcts("conductor", e.RowIndex).Value = dgCcts("conductor", e.RowIndex).Value.ToString.ToUpper
+                        dgCcts("Conductor", e.RowIndex).Value = dgCcts("Conductor", e.RowIndex).Value.ToString.ToUpper
                     End If
                 Case "Attach Ht"
                     f = New frmAttHt

@@ -63,7 +63,7 @@ Partial Public Class frmTipLoad
 
                 If bRound Then
                     Dim size As Short = 4
-                    .CreateGraphics.FillEllipse(Brushes.Red, (spaceW / 2 - size), (spaceW / 2 - size), (size * 2), (size * 2))
+                    .CreateGraphics.FillEllipse(Brushes.Red, CSng(spaceW / 2 - size), CSng(spaceW / 2 - size), CSng(size * 2), CSng(size * 2))
                 Else
                     Dim radx As Single
                     Dim rady As Single
@@ -199,15 +199,15 @@ Partial Public Class frmTipLoad
                 Plant1FixedLoad = 0
             End If
             If chkPlant2.Checked AndAlso cmbPlant2.Text <> "Select one" Then
-                Plant2 = PlantDB(cmbPlant2.Text)
+                clsPnWAPI.Plant2 = PlantDB(cmbPlant2.Text)
                 PlantAttHt2 = txtPlantAttHt2.ToSingle
                 PlantDir2 = txtPlantDir2.ToSingle
                 offset = Diam_at_ht(txtPlantAttHt2.ToSingle) / 2
-                Plant2.Offset += offset
+                clsPnWAPI.Plant2.Offset += offset
                 Plant2Include = True
                 DrawPlant(txtPlantDir2.ToSingle)
             Else
-                Plant2 = Nothing
+                clsPnWAPI.Plant2 = Nothing
                 Plant2Include = False
             End If
 

@@ -66,7 +66,7 @@ Partial Public Class frmTipLoad
 
             End With
             pn.Width = 2
-            pn.Color = Color.Black
+            pn.Color = System.Drawing.Color.Black
         Catch ex As Exception
         End Try
     End Sub
@@ -163,14 +163,14 @@ Partial Public Class frmTipLoad
 
                     ' Section length always follows the span. The mes value is only filled when it
                     ' is still blank.
-                    dgCcts("sectlen", e.RowIndex).Value = dgCcts("span length", e.RowIndex).Value
+                    dgCcts("sectlen", e.RowIndex).Value = dgCcts("Span Length", e.RowIndex).Value
 
-                    If IsDBNull(dgCcts("mes", e.RowIndex).Value) Then
-                        dgCcts("mes", e.RowIndex).Value = dgCcts("span length", e.RowIndex).Value
+                    If IsDBNull(dgCcts("MES", e.RowIndex).Value) Then
+                        dgCcts("MES", e.RowIndex).Value = dgCcts("Span Length", e.RowIndex).Value
                     End If
 
                 Case "conductor"
-                    dgCcts("conductor", e.RowIndex).Value = dgCcts("conductor", e.RowIndex).Value.ToString.ToUpper
+                    dgCcts("Conductor", e.RowIndex).Value = dgCcts("Conductor", e.RowIndex).Value.ToString.ToUpper
 
                 Case Else
             End Select
@@ -468,29 +468,29 @@ Partial Public Class frmTipLoad
                 ' Defaults are written only into the grid's new-entry row, and the writes go to
                 ' the current cell's row.
                 If arow.IsNewRow Then
-                    dgCcts("include", rowindex).Value = True
+                    dgCcts("Include", rowindex).Value = True
                     dgCcts("iceperc", rowindex).Value = 1
                     dgCcts("vertical", rowindex).Value = 0
 
-                    dgCcts("conductor", rowindex).Value = api.GetPnWOpt("misc", "defcond", "")
-                    dgCcts("num conductors", rowindex).Value = api.GetPnWOpt("tiploads", "numconds", "3")
+                    dgCcts("Conductor", rowindex).Value = api.GetPnWOpt("misc", "defcond", "")
+                    dgCcts("Num Conductors", rowindex).Value = api.GetPnWOpt("tiploads", "numconds", "3")
 
-                    dgCcts("span length", rowindex).Value = api.GetPnWOpt("sagten", "defspan", "100")
+                    dgCcts("Span Length", rowindex).Value = api.GetPnWOpt("sagten", "defspan", "100")
 
 
 
-                    dgCcts("mes", rowindex).Value = api.GetPnWOpt("sagten", "defspan", "100")
+                    dgCcts("MES", rowindex).Value = api.GetPnWOpt("sagten", "defspan", "100")
                     dgCcts("sectlen", rowindex).Value = api.GetPnWOpt("sagten", "defspan", "100")
 
                     dgCcts("tensvalue", rowindex).Value = api.GetPnWOpt("sagten", "deftension", "10")
                     If bStressStrain Then dgCcts("tension spec", rowindex).Value = "Tension"
-                    If Not IsDBNull(dgCcts("conductor", rowindex).Value) Then
+                    If Not IsDBNull(dgCcts("Conductor", rowindex).Value) Then
 
                     End If
 
                     ' The default attachment sits below the pole top, so 10.65 - 0.15 = 10.5. A
                     ' blank height makes CSng throw, which goes to the message below.
-                    dgCcts("attach ht", rowindex).Value = Math.Round(CSng(txtHt.Text) - CSng(api.GetPnWOpt("profiler", "defbelowtip", ".15")), 3)
+                    dgCcts("Attach Ht", rowindex).Value = Math.Round(CSng(txtHt.Text) - CSng(api.GetPnWOpt("profiler", "defbelowtip", ".15")), 3)
 
 
                 End If
@@ -517,7 +517,7 @@ Partial Public Class frmTipLoad
             Dim arow As DataGridViewRow = dgCcts.Rows(e.RowIndex)
 
 
-            Dim checkcols = {"mes", "conductor", "sectlen", "span length", "vertical", "angle", "tensvalue"}
+            Dim checkcols = {"MES", "Conductor", "sectlen", "Span Length", "vertical", "Angle", "tensvalue"}
 
             Debug.Print("row {0} newrow {1} cnt {2}", e.RowIndex, arow.IsNewRow, dt_Tip.Rows.Count)
 
@@ -535,7 +535,7 @@ Partial Public Class frmTipLoad
                 Next
 
                 ' The conductor code must be one of the known codes in CondSource.
-                If Not CondSource.Contains(arow.Cells("conductor").Value) Then
+                If Not CondSource.Contains(arow.Cells("Conductor").Value) Then
                     MsgBox("Not a valid Conductor Code. Correct before proceeding.", MsgBoxStyle.Information, "Tipload")
                     e.Cancel = True
 

@@ -3,8 +3,6 @@ Imports System.Data.OleDb
 Partial Public Class frmTipLoad
     Inherits System.Windows.Forms.Form
 
-    Const CR = ControlChars.NewLine
-
     ''' <summary>
     ''' Losing focus on the form or on the grid saves the current load selection.
     ''' </summary>

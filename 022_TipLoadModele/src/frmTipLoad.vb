@@ -196,7 +196,7 @@ Partial Public Class frmTipLoad
     ''' Adding a key a Visual Basic Collection already holds throws an ArgumentException, so every
     ''' name added here must be unique.
     ''' </summary>
-    Dim LoadNames As Collection
+    Dim LoadNames As New Collection
     #Region " to change name constants and definitions; currently uses these prefixes: "
     'CN_    for constants, e.g. not instances
     'AR_    for array, must be converted to string at save
@@ -235,10 +235,10 @@ Partial Public Class frmTipLoad
     ''' Same Int16 limit as CurrRow.
     ''' </summary>
     Dim iRow As Int16
-    Dim BS1 As BindingSource
+    Dim BS1 As New BindingSource
 
     'REM ## data table of loads
-    Dim dt_type As DataTable
+    Dim dt_type As New DataTable
     ''' <summary>
     ''' Same Int16 limit as CurrRow.
     ''' </summary>
@@ -246,7 +246,7 @@ Partial Public Class frmTipLoad
     Dim bRound As Boolean
 
     REM ###  sttrings to calclate
-    Dim cols_headers() As String
+    Dim cols_headers() As String = cols_Showing2
 
     ''' <summary>
     ''' A Boolean field starts as False, so the form behaves as if it is not clearing until the flag

@@ -90,24 +90,24 @@ Module modMiscTipLd
         'read the options in, and create a new doc and add all the pages from the first two into this, write that and show it.
         Try
             Dim doc As New Document(), fpath As String
-            Dim thissection As Section = New Section()
+            Dim thissection As MigraDoc.DocumentObjectModel.Section = New MigraDoc.DocumentObjectModel.Section()
             ' The ".pdf" suffix lets Process.Start open the file with the viewer registered for
             ' PDF.
-            Dim tempname As String = IO.Path.GetTempFileName() & ".pdf"
+            Dim tempname As String = System.IO.Path.GetTempFileName() & ".pdf"
             theForm = TheForm0
             With doc.Info
                 .Author = "SylaVia"
                 .Title = "Sag calculations"
             End With
             modMisc.DefineStyles(doc)
-            doc.DefaultPageSetup.PageFormat = PageFormat.A4
-            doc.DefaultPageSetup.LeftMargin = Unit.FromCentimeter(2)
-            doc.DefaultPageSetup.RightMargin = "1cm"
             thissection = doc.AddSection
+            thissection.PageSetup = doc.DefaultPageSetup.Clone()
+            thissection.PageSetup.PageFormat = PageFormat.A4
+            thissection.PageSetup.LeftMargin = Unit.FromCentimeter(2)
+            thissection.PageSetup.RightMargin = "1cm"
             AddContent(thissection)
 
-            ' True makes the renderer encode text as Unicode.
-            Dim myrenderer = New PdfDocumentRenderer(True, PdfSharp.Pdf.PdfFontEmbedding.Default)
+            Dim myrenderer = New PdfDocumentRenderer()
             myrenderer.Document = doc
             myrenderer.RenderDocument()
             myrenderer.PdfDocument.Save(tempname)
@@ -117,7 +117,7 @@ Module modMiscTipLd
             Dim myOptDoc, myTmpdoc As PdfDocument
             If api.GetPnWOpt("misc", "printoptions") Then
                 Dim myOptReport As PNWDocument = New PNWDocument("")
-                Dim myOptTmp As String = IO.Path.GetTempFileName() & ".pdf"
+                Dim myOptTmp As String = System.IO.Path.GetTempFileName() & ".pdf"
                 myOptReport.Add(OptionsWPF.API.Report(False))
                 myOptReport.Render(myOptTmp)
                 ' Import mode is needed so pages can be added to another PdfDocument.
@@ -162,14 +162,14 @@ Module modMiscTipLd
     ''' Builds every part of the report into the section. Errors are caught here and shown, so
     ''' Printout still renders and opens whatever was added before the failure.
     ''' </summary>
-    Private Sub AddContent(ByVal asec As Section)
+    Private Sub AddContent(ByVal asec As MigraDoc.DocumentObjectModel.Section)
 
         Dim strData As String = ""
         Dim thisRow As DataRow
         Dim i As Short
         Dim j As Short
 
-        Dim thissec As Section = asec, thisTable As Table, strText As String
+        Dim thissec As MigraDoc.DocumentObjectModel.Section = asec, thisTable As Table, strText As String
         ' Put the text in a string variable
         Dim logoPath As String, cell As Cell
         Dim intCol, intRow As Short

@@ -1,0 +1,182 @@
+Imports System.Reflection
+Imports PnWAPI
+Imports PnWAPI.clsPnWAPI
+Imports clsPoleStrength
+
+''' <summary>010 pole strength (frmMain) on the shipped species: Spotted gum SPG, MOR = fb = 100 MPa,
+''' fc 60 MPa, MSF 0.25 / 0.5, density 1150, mid taper 8 mm/m, rhoc 0.86.</summary>
+Public Class PoleStrengthTests
+
+    Private Shared ReadOnly Data As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "SylaVia", "polesnwires")
+    Private Const G As Double = 9.80665
+
+    ''' <summary>Starts the API as 007 does on a copy of the shipped data (trial licence values) and
+    ''' opens the window on an 11 m pole sunk 1.8 m (9.2 m above ground), solid round 300 mm, SPG.</summary>
+    Private Shared Function Open(ByRef api As clsPnWAPI) As frmMain
+        Dim dir = NewTempDir()
+        For Each f In {"pnw.ini", "pnwdb.xml"}
+            File.Copy(Path.Combine(Data, f), Path.Combine(dir, f))
+        Next
+        clsPnWAPI.Options("polesnwiresinipath") = Path.Combine(dir, "pnw.ini")
+        clsPnWAPI.Options("version") = "8.0"
+        clsPnWAPI.Metric = True
+        For Each c In {CondDB, CondDB_orig, StructuresDB, StructuresDB_orig, SpeciesDB, PlantDB, ConstrDB}
+            c.Clear()
+        Next
+        api = New clsPnWAPI("blahblah")
+        api.pPnWDB = Path.Combine(dir, "pnwdb.xml")
+        ' as 007 fills it when it runs in trial mode
+        If Not PNWCommon.Util.LicColl.Contains("serial") Then PNWCommon.Util.LicColl.Add("TRIAL MODE", "serial")
+        Dim frm As New frmMain()
+        frm.Show()
+        Application.DoEvents()
+        frm.cmbSpec.Text = "SPG"
+        GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm.cmbSpec, {EventArgs.Empty})
+        frm.RadioButton1.Checked = True
+        frm.Sec1.Text = "300"
+        frm.txtLen.Text = "11" : frm.txtSunk.Text = "1.8"
+        Return frm
+    End Function
+
+    Private Shared Function Num(l As Label) As Double
+        Return Double.Parse(l.Text, Globalization.CultureInfo.CurrentCulture)
+    End Function
+
+    ''' <summary>The PDFs a job left in the temporary folder (its own dialogs answered OK).</summary>
+    Private Shared Function NewPdfs(run As Action) As List(Of String)
+        Dim before As New HashSet(Of String)(Directory.GetFiles(Path.GetTempPath(), "*.pdf"))
+        Answering(Sub(d) Press(d, "OK"), run)
+        Return Directory.GetFiles(Path.GetTempPath(), "*.pdf").Where(Function(f) Not before.Contains(f)).ToList()
+    End Function
+
+    <Fact>
+    Public Sub WorkingStressAndLimitStateOnASolidRoundPole()
+        Dim api As clsPnWAPI = Nothing
+        Dim frm = Open(api)
+        Assert.Equal("9.2", frm.txtHt.Text)
+        frm.btnCalc1.PerformClick()
+        ' Z = pi D^3 / 32 = 2.6507e-3 m3; M = Z x MSF x MOR: wind 0.5 -> 132.54 kNm, no wind 0.25 -> 66.27 kNm
+        Dim z = Math.PI * 0.3 ^ 3 / 32
+        Assert.Equal(z * 0.5 * 100000.0, Num(frm.BendingMoment1Label), 1)
+        Assert.Equal(z * 0.25 * 100000.0, Num(frm.BendingMoment2Label), 1)
+        Assert.Equal(z * 0.5 * 100000.0 / 9.2, Num(frm.lblResult1), 1)   ' 14.41 kN
+        Assert.Equal(z * 0.25 * 100000.0 / 9.2, Num(frm.lblResult2), 1)  ' 7.20 kN
+
+        api.SetPnWOpt("misc", "debugmode", "yes")
+        frm.TabControl1.SelectedIndex = 1
+        frm.btnCalc2.PerformClick()
+        ' mid diameter 300 - 8 x 9.2 / 2 = 263.2 mm; k20 = kd = k21 = k22 = 1; phi 0.9; k1 = 1 and 0.57
+        Dim dm = 0.2632
+        Dim k12 = 200 / (0.86 * 1.15 * 9.2 / dm) ^ 2                  ' slenderness 34.6 > 20
+        Dim nc = 1.2 * (Math.PI / 4 * dm ^ 2 * 9.2 * 1150 * G / 1000 + 2000 * G / 1000)  ' 30.3 kN
+        Dim area = Math.PI * 300 ^ 2 / 4                               ' mm2
+        For Each c In {New With {.k1 = 1.0, .lbl = frm.lblResult1, .bm = frm.BendingMoment1Label},
+                       New With {.k1 = 0.57, .lbl = frm.lblResult2, .bm = frm.BendingMoment2Label}}
+            Dim phiNc = 0.9 * c.k1 * k12 * 60 * area / 1000
+            Dim phiM = 0.9 * c.k1 * 100 * z * 1000000000.0 / 1000000.0
+            Dim m = phiM * (1 - nc / phiNc)                            ' 227.2 and 124.7 kNm
+            Assert.Equal(m / 9.2, Num(c.lbl), 1)
+            Assert.InRange(Num(c.bm), m - 1, m + 1)
+        Next
+        Assert.Equal(k12 * 60 * area / 1000, Num(frm.lblVertResult), 0)  ' 709.8 kN
+        Dim calcs = Application.OpenForms.OfType(Of frmCalcs)().Single()
+        Assert.Contains("k12", calcs.TextBox1.Text)
+        calcs.Close()
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub DecayLargerThanTheRadiusIsRefused()
+        Dim api As clsPnWAPI = Nothing
+        Dim frm = Open(api)
+        frm.RadioButton3.Checked = True
+        frm.Sec2.Text = "100" : frm.Sec3.Text = "100"   ' solid 100 + decay 100 > radius 150
+        Dim seen = Answering(Sub(d) Press(d, "OK"), Sub() frm.btnCalc1.PerformClick())
+        Assert.Single(seen)
+        Assert.Equal("0", frm.lblResult1.Text)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ReportWritesAPdfAndSavePoleAddsAStructure()
+        Dim api As clsPnWAPI = Nothing
+        Dim frm = Open(api)
+        frm.TabControl1.SelectedIndex = 1
+        frm.btnCalc2.PerformClick()
+        frm.txtID.Text = "PS-TEST"
+        Try
+            PNWCommon.modVarious.TrialMode = False
+            Dim pdfs = NewPdfs(Sub() frm.PrintReportToolStripMenuItem.PerformClick())
+            Using doc = PdfSharp.Pdf.IO.PdfReader.Open(pdfs.Single(), PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
+                Assert.Equal(1, doc.PageCount)
+            End Using
+
+            Dim seen = Answering(Sub(d) Press(d, If(d.Text = "Save pole", If(AllControls(d).Any(Function(c) c.Text = "Permanent"), "Permanent", "OK"), "OK")),
+                                 Sub() frm.SavePoleToDatabaseToolStripMenuItem.PerformClick())
+            Assert.Equal(2, seen.Count)
+        Finally
+            PNWCommon.modVarious.TrialMode = False
+        End Try
+        Dim ds As New DataSet
+        ds.ReadXml(PnWDB)
+        Dim row = ds.Tables("Structures1").Select("code = 'PS-TEST'").Single()
+        Assert.Equal(frm.lblResult1.Text, row("limitultimate"))
+        Assert.Equal("9.2", row("defHeight"))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub BatchInsertsEveryPoleOfTheSheetIntoTheV6DatabaseAndMergesTheReports()
+        Dim api As clsPnWAPI = Nothing
+        Open(api).Close()
+        Dim dir = NewTempDir()
+        ' the sheet: heading row, then ID, length, height, sunk, species, HARD/SOFT, GL diameter, solid 1, solid 2, decay 1, remarks
+        Dim sheet = Path.Combine(dir, "poles.xlsx")
+        Dim book As New NPOI.XSSF.UserModel.XSSFWorkbook()
+        Dim ws = book.CreateSheet("Sheet1")
+        Dim rows = {New Object() {"ID", "Length", "Height", "Sunk", "Species", "Type", "GL diam", "Solid1", "Solid2", "Decay1", "Remarks"},
+                    New Object() {"B1", 11, 9.2, 1.8, "SPG", "HARD", 300, 150, Nothing, Nothing, "first"},
+                    New Object() {"B2", 12.5, 10.6, 1.9, "BBT", "SOFT", 280, 140, Nothing, Nothing, "second"}}
+        For r = 0 To rows.Length - 1
+            Dim row = ws.CreateRow(r)
+            For c = 0 To rows(r).Length - 1
+                If TypeOf rows(r)(c) Is String Then row.CreateCell(c).SetCellValue(CStr(rows(r)(c)))
+                If rows(r)(c) IsNot Nothing AndAlso Not TypeOf rows(r)(c) Is String Then row.CreateCell(c).SetCellValue(CDbl(rows(r)(c)))
+            Next
+        Next
+        Using fs = File.Create(sheet)
+            book.Write(fs)
+        End Using
+        ' the v6 database (Jet .mdb; its stand-in keeps the tables as DataSet XML)
+        Dim mdb = Path.Combine(dir, "v6.mdb")
+        Dim v6 As New DataSet("v6")
+        Dim t = v6.Tables.Add("Structures1")
+        For Each c In {"code", "description", "defLength", "defSunk1", "defHeight", "material", "weightTotal", "limitLong", "limitDownload", "Favourite", "diamAvLong", "geometry", "setName", "remarks"}
+            t.Columns.Add(c, GetType(String))
+        Next
+        v6.WriteXml(mdb, XmlWriteMode.WriteSchema)
+
+        Dim frm As New frmMain With {.BatchExcelFile = sheet, .v6DBfile = mdb, .SaveToColl = True}
+        frm.Show()
+        Application.DoEvents()
+        Dim pdfs As List(Of String)
+        Try
+            PNWCommon.modVarious.bRunSilent = True
+            pdfs = NewPdfs(Sub() frm.BatchRun())
+        Finally
+            PNWCommon.modVarious.bRunSilent = False
+        End Try
+        Assert.True(frm.BatchFinished)
+
+        Dim back As New DataSet
+        back.ReadXml(mdb, XmlReadMode.ReadSchema)
+        Dim saved = back.Tables("Structures1").Rows.Cast(Of DataRow)().ToList()
+        Assert.Equal({"B1", "B2"}, saved.Select(Function(r) CStr(r("code"))).ToArray())
+        Assert.Equal({"first", "second"}, saved.Select(Function(r) CStr(r("remarks"))).ToArray())
+        Assert.All(saved, Sub(r) Assert.Equal(3, CStr(r("limitLong")).Split(","c).Length))
+        Using doc = PdfSharp.Pdf.IO.PdfReader.Open(pdfs.Single(), PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
+            Assert.Equal(2, doc.PageCount)
+        End Using
+    End Sub
+
+End Class
