@@ -1,6 +1,5 @@
 Imports PnWAPI
 Imports PnWAPI.clsPnWAPI
-Imports cls2Stays
 
 ''' <summary>004 stay calculator (Form1) on the shipped database and strength groups (constants.ini).</summary>
 Public Class StaysTests
@@ -8,7 +7,7 @@ Public Class StaysTests
     Private Shared ReadOnly Data As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "SylaVia", "polesnwires")
 
     ''' <summary>Starts the API as 007 does on a copy of the shipped data and opens the stays window.</summary>
-    Private Shared Function Open() As Form1
+    Private Shared Function Open() As cls2Stays.Form1
         Dim dir = NewTempDir()
         For Each f In {"pnw.ini", "pnwdb.xml"}
             File.Copy(Path.Combine(Data, f), Path.Combine(dir, f))
@@ -21,14 +20,24 @@ Public Class StaysTests
         Next
         Dim api As New clsPnWAPI("blahblah")
         api.pPnWDB = Path.Combine(dir, "pnwdb.xml")
-        Dim frm As Form1 = Nothing
+        Dim frm As cls2Stays.Form1 = Nothing
         Dim seen = Answering(Sub(d) Press(d, "OK"), Sub()
-                                                         frm = New Form1()
+                                                         frm = New cls2Stays.Form1()
                                                          frm.Show()
                                                          Application.DoEvents()
                                                      End Sub)
         Assert.Empty(seen)
         Return frm
+    End Function
+
+    ''' <summary>Runs a job, answering its message boxes OK, and returns their texts (Mono's message box paints its text).</summary>
+    Friend Shared Function Said(run As Action) As List(Of String)
+        Dim texts As New List(Of String)
+        Answering(Sub(d)
+                      texts.Add(CStr(d.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)?.GetValue(d)))
+                      Press(d, "OK")
+                  End Sub, run)
+        Return texts
     End Function
 
     ''' <summary>Runs a report and returns the PDF files it left in the temporary folder.</summary>
@@ -75,17 +84,14 @@ Public Class StaysTests
 
         ' both stays on one side of the back bearing: no balance
         frm.txtDir2.Text = "170"
-        Dim seen = Answering(Sub(d) Press(d, "OK"), Sub() frm.Button1.PerformClick())
-        Assert.Single(seen)
+        Assert.Equal({"Stay configuration is not valid"}, Said(Sub() frm.Button1.PerformClick()))
         Assert.Equal("", frm.lblR1.Text)
         ' a stay within 90 deg of the load
         frm.txtDir2.Text = "60"
-        seen = Answering(Sub(d) Press(d, "OK"), Sub() frm.Button1.PerformClick())
-        Assert.Single(seen)
+        Assert.Equal({"Stay 2 is less than 90° from tipload direction"}, Said(Sub() frm.Button1.PerformClick()))
         ' a box left empty
         frm.txtG2.Text = ""
-        seen = Answering(Sub(d) Press(d, "OK"), Sub() frm.Button1.PerformClick())
-        Assert.Single(seen)
+        Assert.Equal({"Please complete all data"}, Said(Sub() frm.Button1.PerformClick()))
         Assert.Equal("", frm.lblR1.Text)
         frm.Close()
     End Sub
@@ -128,7 +134,9 @@ Public Class StaysTests
         frm.btnCalc0.PerformClick()
         Try
             PNWCommon.modVarious.TrialMode = True
-            Assert.Empty(NewPdfs(Sub() frm.btnRep0.PerformClick()))
+            Dim before = Directory.GetFiles(Path.GetTempPath(), "*.pdf").Length
+            Assert.Equal({"This function is not available in Trial mode"}, Said(Sub() frm.btnRep0.PerformClick()))
+            Assert.Equal(before, Directory.GetFiles(Path.GetTempPath(), "*.pdf").Length)
             PNWCommon.modVarious.TrialMode = False
             Dim pdfs = NewPdfs(Sub() frm.btnRep0.PerformClick())
 

@@ -163,9 +163,9 @@ Partial Public Class frmSagTenUS
             MsgBox(ex.Message, MsgBoxStyle.Information, System.Reflection.MethodBase.GetCurrentMethod.Name)
         End Try
     End Sub
-    Private Sub GetaLoadCase()
+    Private Sub GetaLoadCase(Optional loadx As String = "")
         Try
-            Dim loadx As String = datapath & "\loadings\" + cmbLoadNames.Text & ".xml"
+            If loadx = "" Then loadx = datapath & "\loadings\" + cmbLoadNames.Text & ".xml"
             ' The tables are cleared first so that ReadXml does not merge this load case into the
             ' tables of the previous one.
             dsLoadings.Tables.Clear()

@@ -52,7 +52,7 @@ Partial Public Class frmSagTenUS
                     ' Segment labels are the temperature with a "d" suffix, e.g. tc 60 gives
                     ' "60d", and GetSelectedTemps uses them as dictionary keys. A null tc throws,
                     ' and the empty Catch stops the remaining rows.
-                    Me.dgvResults2.Item("label", irow).Value = Me.dgvResults2.Item("tc", irow).Value.ToString & "d"
+                    Me.dgvResults2.Item("label", irow).Value = Me.dgvResults2.Item("TC", irow).Value.ToString & "d"
                 Next
             End If
         Catch ex As Exception
@@ -158,7 +158,8 @@ Partial Public Class frmSagTenUS
                 .ShowDialog()
             End With
             If Me.OpenFileDialog1.FileName <> "" Then
-                MsgBox("not finsihed")
+                Me.lblLoad.Text = "Load case in use: " & System.IO.Path.GetFileNameWithoutExtension(Me.OpenFileDialog1.FileName)
+                GetaLoadCase(Me.OpenFileDialog1.FileName)
 
             End If
 
@@ -178,7 +179,7 @@ Partial Public Class frmSagTenUS
                 .FileName = mFileName
 
                 Dim LoadingsDir As String = CType(PnWAPI.clsPnWAPI.Options, Dictionary(Of String, Object)).Item("PolesnwiresIniPath")
-                LoadingsDir = IO.Path.GetDirectoryName(LoadingsDir)
+                LoadingsDir = System.IO.Path.GetDirectoryName(LoadingsDir)
                 .InitialDirectory = LoadingsDir & "\loadings"
 
 
@@ -689,7 +690,7 @@ Partial Public Class frmSagTenUS
 
         dtInfo = SaveInfo()
         ' The table is written to a temporary file and read back to get its XML as a string.
-        tempf = IO.Path.GetTempFileName
+        tempf = System.IO.Path.GetTempFileName
 
         dtInfo.WriteXml(tempf)
         sr = New StreamReader(tempf)
@@ -709,8 +710,8 @@ Partial Public Class frmSagTenUS
                     If CBool(drow.Cells("include").Value) Then
                         Dim atline As frmSagTenUS.aLine
                         atline.label = CStr(drow.Cells("label").Value)
-                        atline.tension = CSng(drow.Cells("h final").Value)
-                        atline.weight = CSng(drow.Cells("effectiveweight").Value)
+                        atline.tension = CSng(drow.Cells("H final").Value)
+                        atline.weight = CSng(drow.Cells("effectiveWeight").Value)
                         ' Labels are dictionary keys. Two included rows with the same label, in
                         ' either grid, make Add throw; the message is shown and rows after it are
                         ' not returned.

@@ -101,12 +101,13 @@ Friend Issag10_v2_compatible As Boolean
 
 
 ''' <summary>
-''' Names and order follow the final report columns. colDisplayName pairs with this array by index,
+''' Names and order follow the final report columns, spelt as those columns are (grid lookups by
+''' name are case-sensitive under Mono). colDisplayName pairs with this array by index,
 ''' so both arrays must keep the same length and order.
 ''' </summary>
 Friend colname() As String =  _
-    {"tc", "wind", "ice", "k", "effectiveweight", "sagft final", "h final", _
-                    "sagft", "h"}
+    {"TC", "Wind", "ice", "k", "effectiveWeight", "sagft final", "H final", _
+                    "SagFt", "H"}
 
 
 Friend colDisplayName() As String = _
@@ -767,20 +768,21 @@ Public Sub SetUpDTs()
                     .Title = "Sag Tension Report"
                 End With
 
-                DefineStyles(doc1)
-                doc1.DefaultPageSetup.PageFormat = PageFormat.A4
-                doc1.DefaultPageSetup.LeftMargin = Unit.FromCentimeter(2)
-                doc1.DefaultPageSetup.RightMargin = "1cm"
+                PnWCommon2.modMisc.DefineStyles(doc1)
             End If
 
             ' Add a section.
             Dim sec As Section = New Section
             sec = doc1.AddSection()
+            sec.PageSetup = doc1.DefaultPageSetup.Clone()
+            sec.PageSetup.PageFormat = PageFormat.A4
+            sec.PageSetup.LeftMargin = Unit.FromCentimeter(2)
+            sec.PageSetup.RightMargin = "1cm"
 
         AddContent(sec)
 
             If (IsMessenger And Not FirsttimeThrough) Or Not IsMessenger Then
-                Dim rend As PdfDocumentRenderer = New PdfDocumentRenderer(True, PdfSharp.Pdf.PdfFontEmbedding.Automatic)
+                Dim rend As PdfDocumentRenderer = New PdfDocumentRenderer()
                 rend.Document = doc1
                 rend.RenderDocument()
                 rend.PdfDocument.Save(aFile)
@@ -864,7 +866,7 @@ Public Sub SetUpDTs()
                 ResultsGrid.Columns(1).ReadOnly = False
                 For ctr As Short = 0 To ResultsGrid.Rows.Count - 1
                     ' ResultsGrid needs a column named "label"; e.g. a tc of 60 gives "60d".
-                    ResultsGrid("label", ctr).Value = ResultsGrid("tc", ctr).Value.ToString & "d"
+                    ResultsGrid("label", ctr).Value = ResultsGrid("TC", ctr).Value.ToString & "d"
                 Next
         Else
         End If
@@ -892,82 +894,6 @@ Public Sub SetUpDTs()
             MsgBox(ex.Message, MsgBoxStyle.Information, System.Reflection.MethodBase.GetCurrentMethod.Name)
         End Try
     End Sub
-
-    Private Sub DefineStyles(ByVal adocument As MigraDoc.DocumentObjectModel.Document)
-
-    Try
-
-            ' Get the predefined style Normal.
-            Dim stl As Style = adocument.Styles("Normal")
-        ' Because all styles are derived from Normal, the next line changes the 
-        ' font of the whole document. Or, more exactly, it changes the font of
-        ' all styles and paragraphs that do not redefine the font.
-        stl.Font.Name = "Times New Roman"
-            stl.Font.Size = 12
-
-        ' Heading1 to Heading9 are predefined styles with an outline level. An outline level
-        ' other than OutlineLevel.BodyText automatically creates the outline (or bookmarks) 
-        ' in PDF.
-
-        stl = adocument.Styles("Heading1")
-            stl.Font.Name = "Tahoma"
-            stl.Font.Size = 14
-            stl.Font.Bold = True
-            stl.Font.Color = Colors.DarkBlue
-            stl.ParagraphFormat.PageBreakBefore = True
-            stl.ParagraphFormat.SpaceAfter = 6
-
-            stl = adocument.Styles("Heading2")
-            stl.Font.Size = 12
-            stl.Font.Bold = True
-            stl.ParagraphFormat.PageBreakBefore = False
-            stl.ParagraphFormat.SpaceBefore = 6
-            stl.ParagraphFormat.SpaceAfter = 6
-
-            stl = adocument.Styles("Heading3")
-            stl.Font.Size = 10
-            stl.Font.Bold = True
-            stl.Font.Italic = True
-            stl.ParagraphFormat.SpaceBefore = 6
-            stl.ParagraphFormat.SpaceAfter = 3
-
-        stl = adocument.Styles("Header")
-            stl.ParagraphFormat.AddTabStop("16cm", MigraDoc.DocumentObjectModel.TabAlignment.Right)
-
-            stl = adocument.Styles("Footer")
-            stl.ParagraphFormat.AddTabStop("8cm", MigraDoc.DocumentObjectModel.TabAlignment.Center)
-            stl.ParagraphFormat.AddTabStop("16.5cm", MigraDoc.DocumentObjectModel.TabAlignment.Right)
-            stl.Font.Size = 8
-
-
-        ' Create a new style called TextBox based on style Normal
-        stl = adocument.Styles.AddStyle("TextBox", "Normal")
-            stl.ParagraphFormat.Alignment = ParagraphAlignment.Justify
-            stl.ParagraphFormat.Borders.Width = 2.5
-            stl.ParagraphFormat.Borders.Distance = "3pt"
-            stl.ParagraphFormat.Shading.Color = Colors.SkyBlue
-
-        stl = adocument.Styles.AddStyle("Title", "Normal")
-            stl.ParagraphFormat.Font.Color = Colors.Blue
-            stl.ParagraphFormat.Alignment = ParagraphAlignment.Center
-            stl.ParagraphFormat.SpaceAfter = "1cm"
-            stl.Font.Size = 16
-
-            stl = adocument.Styles.AddStyle("Norm-bold", "Normal")
-            stl.Font.Bold = True
-
-            stl = adocument.Styles.AddStyle("Norm-c", "Normal")
-            stl.ParagraphFormat.Alignment = ParagraphAlignment.Center
-
-            stl = adocument.Styles.AddStyle("Norm-sml", "Normal")
-            stl.Font.Size = 10
-
-        Catch ex As Exception
-            MsgBox(ex.Message, MsgBoxStyle.Information, "Print report; styles")
-        End Try
-
-    End Sub
-
 
     Private Sub AddContent(ByVal asec As Section)
         'Paragraph

@@ -418,7 +418,7 @@ Public Class frmFront
             sw.WriteLine("64 bit " & Environment.Is64BitOperatingSystem.ToString)
             sw.WriteLine("program directory:" & Application.StartupPath)
             sw.WriteLine("serial " & LicColl("serial"))
-            sw.WriteLine("AS expiry date " & LicColl("asdate"))
+            sw.WriteLine("AS expiry date " & If(LicColl.Contains("asdate"), LicColl("asdate"), "")) ' a trial licence has none
             sw.Close()
             File.Copy(log, newfolder & "\" & Path.GetFileName(log))
             ' CreateFromDirectory throws if the target zip already exists, so any old file is

@@ -13,6 +13,10 @@ Module modCommon
     ''' The conductors of the database (clsPnWAPI.CondParameters) keyed by code; filled by LoadConds.
     ''' </summary>
     Public CondsDB As New Collection
+    ''' <summary>
+    ''' The open Sag Tension form (frmSagTen sets and clears it).
+    ''' </summary>
+    Public aSagFrm As frmSagTen
 
     Public Sub LoadConds()
         CondsDB = modVarious.ExtractCondsInfoFromCollection()

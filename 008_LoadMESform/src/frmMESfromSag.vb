@@ -48,7 +48,8 @@ Public Class frmMESfromSag
     Private Sub DataGridView1_DataError(sender As Object, e As DataGridViewDataErrorEventArgs) Handles DataGridView1.DataError
         MsgBox("There is an invalid value in the span lengths table", vbInformation, "MES")
     End Sub
-    Private Sub DataGridView1_RowValidated(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.RowValidated
+    Private Sub DataGridView1_RowValidated(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.RowValidated, DataGridView1.CellValueChanged
+        ' Mono's grid raises no RowValidated; CellValueChanged gives the same sums as each entry commits.
         Dim Sumlen As Single        'This is the total length
         Dim Sum3len As Single       'This is the sum of the lengths cubed
         Dim row As DataGridViewRow

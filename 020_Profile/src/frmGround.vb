@@ -6,6 +6,10 @@ Public Class frmGround
         Try
             PNWCommon.Util.SetFonts(Me)
             Me.Icon = api.FormIcon
+            ' The code names the columns in lower case; Mono finds grid columns by exact name.
+            For Each col As DataGridViewColumn In dg1.Columns
+                col.Name = col.Name.ToLower
+            Next
 
             ' Case2 hides no columns, so this empty list leaves the loop with nothing to do.
             Dim fields() As String = {}
@@ -126,8 +130,8 @@ Public Class frmGround
                 End Select
                 ' Clearances take the stored profiler defaults only when left blank, so values the
                 ' user typed are kept.
-                If dg1.Item("Clearance1", r).Value.ToString = "" Then dg1.Item("Clearance1", r).Value = api.GetPnWOpt("profiler", "clear1")
-                If dg1.Item("Clearance2", r).Value.ToString = "" Then dg1.Item("Clearance2", r).Value = api.GetPnWOpt("profiler", "clear2")
+                If dg1.Item("clearance1", r).Value.ToString = "" Then dg1.Item("clearance1", r).Value = api.GetPnWOpt("profiler", "clear1")
+                If dg1.Item("clearance2", r).Value.ToString = "" Then dg1.Item("clearance2", r).Value = api.GetPnWOpt("profiler", "clear2")
             End If
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information, "Enter details")
