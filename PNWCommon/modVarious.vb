@@ -40,6 +40,20 @@ Namespace PNWCommon
             Return png
         End Function
 
+        ''' <summary>
+        ''' The conductors of the database (PnWAPI.clsPnWAPI.CondDB_orig, of CondParameters) in a new
+        ''' collection keyed by code, so adding to it leaves the API's collection as it is. The API is
+        ''' reached by name, since PnWAPI references this library.
+        ''' </summary>
+        Public Function ExtractCondsInfoFromCollection() As Collection
+            Dim api As Type = Type.GetType("PnWAPI.clsPnWAPI, PnWAPI", True)
+            Dim result As New Collection
+            For Each cond In CType(api.GetField("CondDB_orig").GetValue(Nothing), Collection)
+                result.Add(cond, cond.Code)
+            Next
+            Return result
+        End Function
+
         ''' <summary>A value of the program options file pnw.ini (JSON), or def when missing.</summary>
         Friend Function GetPnWIniValue(ByVal sect As String, ByVal key As String, ByVal def As Object) As Object
             Dim datapath = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\SylaVia\polesnwires"

@@ -57,13 +57,15 @@ Public Class CondSepTests
 
     <Fact>
     Public Sub PrintIsRefusedInTrialAndOtherwiseWritesAPdf()
-        ' what 007's start puts in place: the version, and in trial the serial "TRIAL MODE"
-        If Not clsPnWAPI.Options.ContainsKey("version") Then clsPnWAPI.Options("version") = "7.3"
-        If Not PNWCommon.Util.LicColl.Contains("serial") Then PNWCommon.Util.LicColl.Add("TRIAL MODE", "serial")
+        ' what 007's start puts in place (taken out again at the end): the version, and in trial the serial "TRIAL MODE"
+        Dim addVersion = Not clsPnWAPI.Options.ContainsKey("version"), addSerial = Not PNWCommon.Util.LicColl.Contains("serial")
+        If addVersion Then clsPnWAPI.Options("version") = "7.3"
+        If addSerial Then PNWCommon.Util.LicColl.Add("TRIAL MODE", "serial")
         Dim frm = Open()
         frm.txtX.Text = "1" : frm.txtY.Text = "0.5" : frm.txtX1.Text = "1" : frm.txtY1.Text = "0.5"
         frm.cmdSag.PerformClick()
-        Dim pdfs = Function() Directory.GetFiles(Path.GetTempPath(), "*.pdf").ToList()
+        ' the report lands in the temp folder under a new name; its title tells it from other PDFs there
+        Dim pdfs = Function() Directory.GetFiles(Path.GetTempPath(), "*.pdf").Where(Function(f) File.ReadAllText(f).Contains("/Title(Conductor Spacing)")).ToList()
         Dim before = pdfs()
         Dim wasTrial = PNWCommon.modVarious.TrialMode
         Try
@@ -77,9 +79,11 @@ Public Class CondSepTests
             ' only the PDF viewer may fail to start here (no desktop opener)
             Assert.DoesNotContain(seen, Function(s) s.StartsWith("Print report; content|"))
             Dim pdf = Assert.Single(pdfs().Except(before))
-            Assert.Equal("%PDF", File.ReadAllText(pdf).Substring(0, 4))
+            Assert.StartsWith("%PDF", File.ReadAllText(pdf))
         Finally
             PNWCommon.modVarious.TrialMode = wasTrial
+            If addVersion Then clsPnWAPI.Options.Remove("version")
+            If addSerial Then PNWCommon.Util.LicColl.Remove("serial")
         End Try
         frm.Close()
     End Sub

@@ -13,6 +13,7 @@ Public Class MESTests
             dgv.NotifyCurrentCellDirty(True)
             dgv.EndEdit()
         Next
+        dgv.CurrentCell = dgv.Rows(dgv.NewRowIndex).Cells(0)   ' on to the next row, as Enter does
         ' sqrt((100^3 + 200^3 + 300^3) / 600) = 244.949
         Assert.Equal("600", frm.txttotallength.Text)
         Assert.Equal("244.949", frm.txtMES.Text)

@@ -27,19 +27,22 @@ Public Class PnWNETTests
             Next
             LicColl.Clear()
             TrialMode = False
-            started = Answering(Sub(dlg)
+            started = Told(Sub() Start.Main(), Sub(dlg)
                                     If TypeOf dlg Is activation Then
                                         Press(dlg, "Run in trial mode")
                                     ElseIf TypeOf dlg Is frmFront Then
                                         Dim front = CType(dlg, frmFront)
                                         frontSeen.Add("trial=" & TrialMode.ToString)
                                         frontSeen.AddRange(front.GroupBox1.Controls.OfType(Of Button)().Where(Function(b) b.Enabled AndAlso b.Visible).Select(Function(b) b.Text))
-                                        front.OptionsToolStripMenuItem1.PerformClick()
-                                        front.Close()
+                                        ' after this answer returns (a dialog opened inside it would not be answered)
+                                        front.BeginInvoke(Sub()
+                                                              front.OptionsToolStripMenuItem1.PerformClick()
+                                                              front.Close()
+                                                          End Sub)
                                     Else
                                         Press(dlg, "OK")
                                     End If
-                                End Sub, Sub() Start.Main())
+                                End Sub)
         End If
         Options("polesnwiresinipath") = DataPath & "\pnw.ini"
         Options("optionsinipath") = DataPath & "\options.ini"
@@ -53,6 +56,20 @@ Public Class PnWNETTests
         LoadConds()
         TrialMode = True
     End Sub
+
+    ''' <summary>
+    ''' Runs act, answering each dialog with OK (or with answer); gives "title|message" of each (Mono
+    ''' draws a message box's text itself, so it is read from the box).
+    ''' </summary>
+    Private Shared Function Told(act As Action, Optional answer As Action(Of Form) = Nothing) As List(Of String)
+        Dim said As New List(Of String)
+        Answering(Sub(d)
+                      Dim f = d.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                      said.Add(d.Text & "|" & If(f Is Nothing, "", CStr(f.GetValue(d))))
+                      If answer Is Nothing Then Press(d, "OK") Else answer(d)
+                  End Sub, act)
+        Return said
+    End Function
 
     Private Shared Sub CloseAll()
         For Each f In Application.OpenForms.Cast(Of Form)().ToList()
@@ -88,8 +105,8 @@ Public Class PnWNETTests
     <Fact>
     Public Sub TheStartWithNoLicenceOffersTrialAndOpensTheFrontInTrialMode()
         Program()
-        Assert.StartsWith("Poles 'n' Wires Activation|", started.First(Function(s) s.Contains("Run in trial mode")))
-        Assert.Contains(started, Function(s) s.StartsWith("Poles 'n' Wires|") AndAlso s.Contains("Profile Module"))  ' the front window
+        Assert.Equal("Poles 'n' Wires Activation|", started.First())
+        Assert.Contains("Poles 'n' Wires|", started)  ' the front window
         ' the trial licence values allow every module; the front opens in trial mode
         Assert.Equal({"trial=True", "Pole Strength", "Tipload Module", "Profile Module", "Stay calculator", "Stringing Tables"}.OrderBy(Function(s) s), frontSeen.OrderBy(Function(s) s))
         Assert.Equal("TRIAL MODE", LicColl("company"))
@@ -168,7 +185,7 @@ Public Class PnWNETTests
 
         ' a span that is not a number: the calculation reports it and shows nothing
         frm.txtSpan.Text = "x"
-        Dim seen = Answering(Sub(d) Press(d, "OK"), Sub() frm.btnCalc1.PerformClick())
+        Dim seen = Told(Sub() frm.btnCalc1.PerformClick())
         Assert.Single(seen)
         frm.Close()
     End Sub
@@ -192,11 +209,11 @@ Public Class PnWNETTests
 
         ' a conductor above the chord gives a negative sag: refused
         frm.txtinSpan.Text = "11"
-        Dim seen = Answering(Sub(d) Press(d, "OK"), Sub() frm.Button1.PerformClick())
+        Dim seen = Told(Sub() frm.Button1.PerformClick())
         Assert.Contains(seen, Function(s) s.Contains("negative value for the Sag"))
         Assert.Equal("", frm.lblRes1.Text)
         ' printing is refused in trial mode
-        seen = Answering(Sub(d) Press(d, "OK"), Sub() frm.Button2.PerformClick())
+        seen = Told(Sub() frm.Button2.PerformClick())
         Assert.Contains(seen, Function(s) s.StartsWith("Trial|This function is not available in Trial mode"))
         frm.Close()
     End Sub
@@ -219,7 +236,7 @@ Public Class PnWNETTests
         frm.txtDiam.Text = "x"
         frm.Button1.PerformClick()
         Assert.Equal("Invalid value", frm.ErrorProvider1.GetError(frm.txtDiam))
-        Dim seen = Answering(Sub(d) Press(d, "OK"), Sub() frm.btnPrint.PerformClick())
+        Dim seen = Told(Sub() frm.btnPrint.PerformClick())
         Assert.Contains(seen, Function(s) s.StartsWith("Trial|"))
         frm.Close()
     End Sub
@@ -248,10 +265,10 @@ Public Class PnWNETTests
 
         ' spacings that cannot form a triangle are refused
         frm.txtlen13.Text = "3"
-        Dim seen = Answering(Sub(d) Press(d, "OK"), Sub() frm.Button1.PerformClick())
+        Dim seen = Told(Sub() frm.Button1.PerformClick())
         Assert.Contains(seen, Function(s) s.Contains("Invalid Inter-phase distances"))
         Assert.Equal(0, frm.dgvResult.Rows.Count)
-        seen = Answering(Sub(d) Press(d, "OK"), Sub() frm.SaveToolStripMenuItem.PerformClick())
+        seen = Told(Sub() frm.SaveToolStripMenuItem.PerformClick())
         Assert.Contains(seen, Function(s) s.StartsWith("Trial|"))
         frm.Close()
     End Sub
@@ -286,9 +303,9 @@ Public Class PnWNETTests
 
         ' a design temperature not above ambient is refused
         frm.txtcondTemp.Text = "30"
-        Dim seen = Answering(Sub(d) Press(d, "OK"), Sub() frm.Button1.PerformClick())
+        Dim seen = Told(Sub() frm.Button1.PerformClick())
         Assert.Contains(seen, Function(s) s.Contains("Check parameters are valid"))
-        seen = Answering(Sub(d) Press(d, "OK"), Sub() frm.PrintToolStripMenuItem.PerformClick())
+        seen = Told(Sub() frm.PrintToolStripMenuItem.PerformClick())
         Assert.Contains(seen, Function(s) s.StartsWith("Trial|"))
         frm.Close()
     End Sub
@@ -302,7 +319,7 @@ Public Class PnWNETTests
         frm.Show()
         frm.cmbWS.SelectedItem = "Distribution"
         Assert.Equal("Distribution", frm.cmbWS.Text)
-        Dim seen = Answering(FileThenOK(pnw), Sub() frm.btnGo.PerformClick())
+        Dim seen = Told(Sub() frm.btnGo.PerformClick(), FileThenOK(pnw))
         Assert.Contains(seen, Function(s) s.Contains("3 records exported"))
         frm.Close()
         Dim header = File.ReadAllText(pnw)
@@ -317,7 +334,7 @@ Public Class PnWNETTests
         Dim db = Path.Combine(dir, "pnwdb.xml")
         ds.WriteXml(db, XmlWriteMode.WriteSchema)
         PnWDB = db
-        seen = Answering(Sub(d) Press(d, "OK"), Sub() Api.ImporttoDatabase(pnw))
+        seen = Told(Sub() Api.ImporttoDatabase(pnw))
         Assert.Contains(seen, Function(s) s.Contains("3 records added"))
         Dim back As New DataSet
         back.ReadXml(db)
@@ -351,9 +368,10 @@ Public Class PnWNETTests
         Dim front As New frmFront
         front.Show()
         Dim answers As New Queue(Of String)({xls, dxf})
-        Dim seen = Answering(Sub(d)
-                                 If answers.Count > 0 AndAlso AllControls(d).OfType(Of ComboBox)().Any() Then FileThenOK(answers.Dequeue())(d) Else Press(d, "OK")
-                             End Sub, Sub() front.SuveyToDXFToolStripMenuItem.PerformClick())
+        Dim seen = Told(Sub() front.SuveyToDXFToolStripMenuItem.PerformClick(),
+                        Sub(d)
+                            If answers.Count > 0 AndAlso AllControls(d).OfType(Of ComboBox)().Any() Then FileThenOK(answers.Dequeue())(d) Else Press(d, "OK")
+                        End Sub)
         Assert.Contains(seen, Function(s) s.StartsWith("Survey to DXF|Finished"))
         Dim drawing = File.ReadAllText(dxf)
         Assert.Equal(2, System.Text.RegularExpressions.Regex.Matches(drawing, "\bPOINT\b").Count)
@@ -375,7 +393,7 @@ Public Class PnWNETTests
         front.Show()
         ' Save Option file: a copy of pnw.ini, named in options.ini as the current option file
         Dim saved = Path.Combine(dir, "heavy.ini")
-        Answering(FileThenOK(saved), Sub() front.SaveOptionsToolStripMenuItem.PerformClick())
+        Told(Sub() front.SaveOptionsToolStripMenuItem.PerformClick(), FileThenOK(saved))
         Assert.Equal(File.ReadAllText(Path.Combine(dir, "pnw.ini")), File.ReadAllText(saved))
         Dim ini As New IniReader(Path.Combine(dir, "options.ini"))
         Assert.Equal("heavy", ini.ReadString("misc", "currentoptionsfile"))
@@ -383,13 +401,13 @@ Public Class PnWNETTests
         ' Load Option file: a saved set ([saved options]) is imported key by key; the licence type stays
         Dim set2 = Path.Combine(dir, "light.ini")
         File.WriteAllText(set2, "[saved options]" & vbCrLf & "name=light" & vbCrLf & "[sagten]" & vbCrLf & "defspan=95" & vbCrLf & "[misc]" & vbCrLf & "licencetype=1" & vbCrLf)
-        Answering(FileThenOK(set2), Sub() front.LoadOptionSetToolStripMenuItem.PerformClick())
+        Told(Sub() front.LoadOptionSetToolStripMenuItem.PerformClick(), FileThenOK(set2))
         Api.LoadOpts()
         Assert.Equal("95", Api.GetPnWOpt("sagten", "defspan"))
         Assert.Equal("0", Api.GetPnWOpt("misc", "licencetype"))
         Assert.Equal("light", ini.ReadString("misc", "currentoptionsfile"))
         ' a plain option file replaces pnw.ini, the licence type again kept
-        Answering(FileThenOK(saved), Sub() front.LoadOptionSetToolStripMenuItem.PerformClick())
+        Told(Sub() front.LoadOptionSetToolStripMenuItem.PerformClick(), FileThenOK(saved))
         Api.LoadOpts()
         Assert.Equal("80", Api.GetPnWOpt("sagten", "defspan"))
         Assert.Equal("0", Api.GetPnWOpt("misc", "licencetype"))
@@ -401,12 +419,12 @@ Public Class PnWNETTests
         Program()
         Dim front As New frmFront
         front.Show()
-        Dim seen = Answering(Sub(d) Press(d, "OK"), Sub() front.AboutToolStripMenuItem.PerformClick())
+        Dim seen = Told(Sub() front.AboutToolStripMenuItem.PerformClick())
         Assert.Contains(seen, Function(s) s.StartsWith("Poles 'n' Wires|Poles 'n' Wires 7") AndAlso s.Contains("Version 7.0.0.0"))
 
         ' Email Support: a zip of pnw.ini, the database and the version log goes to the mail stand-in
         Dim before = Directory.GetFiles(Path.GetTempPath(), "mail_*.eml").ToList()
-        seen = Answering(Sub(d) Press(d, "OK"), Sub() front.EmailSupportToolStripMenuItem.PerformClick())
+        seen = Told(Sub() front.EmailSupportToolStripMenuItem.PerformClick())
         Assert.Empty(seen)
         Dim mail = File.ReadAllText(Directory.GetFiles(Path.GetTempPath(), "mail_*.eml").Except(before).Single())
         Assert.Contains("To: support@supportdesk.example", mail)
@@ -419,7 +437,7 @@ Public Class PnWNETTests
         End Using
 
         ' File ▸ Open is refused in trial mode
-        seen = Answering(Sub(d) Press(d, "OK"), Sub() front.OpenToolStripMenuItem.PerformClick())
+        seen = Told(Sub() front.OpenToolStripMenuItem.PerformClick())
         Assert.Contains(seen, Function(s) s.StartsWith("Trial|"))
         front.Close()
     End Sub

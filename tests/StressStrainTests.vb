@@ -26,11 +26,11 @@ Public Class StressStrainTests
         Directory.CreateDirectory(Path.Combine(IniDir, "loadings"))
         Options("polesnwiresinipath") = Path.Combine(IniDir, "pnw.ini")
         Options("version") = "8.0"
-        For Each c In {CondDB, CondDB_orig}
+        For Each c In {CondDB, CondDB_orig, StructuresDB, StructuresDB_orig, SpeciesDB, PlantDB, ConstrDB}
             c.Clear()
         Next
         Dim api As New clsPnWAPI("blahblah")
-        api.pPnWDB = Path.Combine(IniDir, "pnwdb.xml")
+        Console.WriteLine("DBG " & String.Join(";", Msgs(Sub() api.pPnWDB = Path.Combine(IniDir, "pnwdb.xml"))))
         Assert.True(CondDB.Contains(Drake))   ' 019 read the wire files too
         PNWCommon.modVarious.TrialMode = False
         If ct IsNot Nothing Then
@@ -126,12 +126,18 @@ Public Class StressStrainTests
             frm.Close()
         End Try
     End Sub
+    ''' <summary>019's sag (through the window's own API, started when the window first opens).</summary>
+    Private Shared Function SagCalc(h As Single, w As Single, span As Single) As Single
+        Return modClsCT.api.SagCalc(h, w, span, 0)
+    End Function
+
     <Fact>
     Public Sub StringingTableExportWritesTheSagsOfTheApiAndIsRefusedInTrial()
         Dim frm = Open()
         Try
             Msgs(Sub() frm.btnCalc.PerformClick())
             Dim xls = Path.Combine(NewTempDir(), "str.xls")
+            frm.TabControl1.SelectedTab = frm.TabPage3
             frm.txtSave.Text = xls
             frm.txtMin.Text = "100" : frm.txtMax.Text = "300" : frm.txtInc.Text = "100"
             Assert.Equal({"Stringing tables|File saved"}, Msgs(Sub() frm.btnCalc1.PerformClick()))
@@ -143,7 +149,7 @@ Public Class StressStrainTests
                 For Each r In spans
                     For c = 0 To report.Count - 1
                         ' initial tension and weight of each temperature row, through 019's SagCalc
-                        Dim sag = Math.Round(modClsCT.api.SagCalc(Num(report(c).Cells("H").Value), Num(report(c).Cells("effectiveWeight").Value), CSng(r.GetCell(0).ToString()), 0), 2)
+                        Dim sag = Math.Round(SagCalc(Num(report(c).Cells("H").Value), Num(report(c).Cells("effectiveWeight").Value), CSng(r.GetCell(0).ToString())), 2)
                         Assert.Equal(sag, r.GetCell(c + 1).NumericCellValue, 2)
                     Next
                 Next
@@ -165,6 +171,7 @@ Public Class StressStrainTests
     Public Sub SavedLoadingsGoUnderLoadingsAndBrowsingToThemShowsTheirLimits()
         Dim frm = Open()
         Try
+            frm.TabControl1.SelectedTab = frm.TabPage2
             Dim limits = DirectCast(frm.dgLoadings.DataSource, DataTable)
             limits.Rows(0)("limit") = 55
             Assert.Empty(Msgs(Sub() frm.btnSaveLoadings.PerformClick(), Choose("light55.xml")))

@@ -13,7 +13,9 @@ Public Class StringingTablesTests
         Next
         Options("polesnwiresinipath") = Path.Combine(dir, "pnw.ini")
         Metric = True
-        CondDB.Clear() : CondDB_orig.Clear()
+        For Each c In {CondDB, CondDB_orig, StructuresDB, StructuresDB_orig, SpeciesDB, PlantDB, ConstrDB}
+            c.Clear()
+        Next
         Dim api As New clsPnWAPI("blahblah")
         api.pPnWDB = Path.Combine(dir, "pnwdb.xml")
         StandardTemperature = api.GetPnWOpt("sagten", "stdtemp")
@@ -86,6 +88,7 @@ Public Class StringingTablesTests
     Public Sub Format2WritesTensionSagAndTimeOfTheRulingSpan()
         Dim frm = Open()
         Dim xls = Path.Combine(NewTempDir(), "f2.xls")
+        frm.TabControl1.SelectedIndex = 1
         frm.txtCode2.Text = "BANANA" : frm.txtTens2.Text = "10" : frm.cmbTens2.Text = "%CBL"
         frm.txtMES2.Text = "80"
         frm.txtTempMin2.Text = "0" : frm.txtTempMax2.Text = "40" : frm.txtTempInc2.Text = "20"

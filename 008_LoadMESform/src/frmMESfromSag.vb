@@ -48,8 +48,8 @@ Public Class frmMESfromSag
     Private Sub DataGridView1_DataError(sender As Object, e As DataGridViewDataErrorEventArgs) Handles DataGridView1.DataError
         MsgBox("There is an invalid value in the span lengths table", vbInformation, "MES")
     End Sub
-    Private Sub DataGridView1_RowValidated(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.RowValidated, DataGridView1.CellValueChanged
-        ' Mono's grid raises no RowValidated; CellValueChanged gives the same sums as each entry commits.
+    Private Sub DataGridView1_RowValidated(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.RowValidated, DataGridView1.RowLeave
+        ' Mono's grid raises no RowValidated; its RowLeave comes once the row's entry is committed.
         Dim Sumlen As Single        'This is the total length
         Dim Sum3len As Single       'This is the sum of the lengths cubed
         Dim row As DataGridViewRow

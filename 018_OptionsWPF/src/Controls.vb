@@ -3,7 +3,7 @@ Option Compare Text
 Imports System.Windows
 Imports System.Windows.Controls
 Imports System.Windows.Documents
-Imports QUABENOCommon
+Imports PNWCommon
 
 Partial Module Controls
     Function Section(data) As TabItem
@@ -65,7 +65,7 @@ Partial Module Controls
         For Each item In data("options")
             ' item("ini") holds the ini file key and section name, and item("id") is the option
             ' key within that section.
-            Dim value = QUABENOCommon.Util.GetIniOption(API.IniFiles(item("ini")(0)), item("ini")(1), item("id"))
+            Dim value = GetIniOption(API.IniFiles(item("ini")(0)), item("ini")(1), item("id"))
             ' Option Compare Text makes these type checks ignore case, and any unlisted type
             ' becomes a text box.
             If item("type") = "checkbox" Then
@@ -85,7 +85,7 @@ Partial Module Controls
     Function TextOption(data As Object, value As String) As TableRow
         Dim iniName = data("ini")(0)
         Dim sectionName = data("ini")(1)
-        Dim tb As New TextBox() With {.Text = value, .Style = QUABENOCommon.StylesDict.Styles("textbox")}
+        Dim tb As New TextBox() With {.Text = value, .Style = PNWCommon.StylesDict.Styles("textbox")}
 
         AddHandler tb.TextChanged,
             Sub()
