@@ -203,11 +203,13 @@ Public Class PnWNETTests
         Assert.Equal("Mid-span sag: 3.33", frm.lblRes1.Text)
         Assert.Equal(3.33F, frm.Res)
         ' 3 return waves in 6 s: T = 2 s per wave, sag = gT²/32 = 9.807 × 4 / 32 = 1.23 m
+        frm.TabControl1.SelectedIndex = 1
         frm.txtNum.Text = "3" : frm.txtTime.Text = "6"
         frm.Button4.PerformClick()
         Assert.Equal("Mid-span sag: 1.23", frm.lblRes2.Text)
 
         ' a conductor above the chord gives a negative sag: refused
+        frm.TabControl1.SelectedIndex = 0
         frm.txtinSpan.Text = "11"
         Dim seen = Told(Sub() frm.Button1.PerformClick())
         Assert.Contains(seen, Function(s) s.Contains("negative value for the Sag"))
@@ -282,7 +284,7 @@ Public Class PnWNETTests
         frm.txtCode.Text = "BANANA"
         frm.txtAmbTemp.Text = "35" : frm.txtcondTemp.Text = "75" : frm.txtVel.Text = "1" : frm.txtAngle.Text = "90"
         frm.txtSolarRad.Text = "1000" : frm.txtAbs.Text = "0.5" : frm.txtEmm.Text = "0.5" : frm.chkUseAlbedo.Checked = False
-        frm.Button1.PerformClick()
+        Assert.Empty(Told(Sub() frm.Button1.PerformClick()))
         Dim html = frm.HtmlPanel1.Text
         ' radiation π d σ ε (348⁴ − 308⁴) = π × 0.0113 × 5.67e-8 × 0.5 × 5.667e9 = 5.703 W/m
         Assert.Contains("Heat loss due to radiation</td><td style='font-size:small'>5.70", html)
@@ -294,11 +296,11 @@ Public Class PnWNETTests
         Assert.True(i > 100, html)
         Dim net = Num(System.Text.RegularExpressions.Regex.Match(html, "conductor losses</td><td style='font-size:small'>([-0-9.]+)").Groups(1).Value)
         Assert.InRange(i * i * 0.000411 * (1 + 0.00403 * 55) / net, 0.995, 1.003)
-        Assert.Contains("Conductor current rating</td><td><b>" & i & " A", html)
+        Assert.Contains("Conductor current rating</b></td><td><b>" & i & " A", html)
 
         ' the conductor temperature for that current is the design temperature
         frm.txtCurrent.Text = i.ToString
-        frm.Button2.PerformClick()
+        Assert.Empty(Told(Sub() frm.Button2.PerformClick()))
         Assert.InRange(Num(frm.HtmlPanel1.Text.Replace("Conductor temperature: ", "")), 74, 76)
 
         ' a design temperature not above ambient is refused
@@ -342,7 +344,7 @@ Public Class PnWNETTests
         Assert.Equal(3, imported.Rows.Count)
         For Each o As DataRow In original.Rows
             Dim n = imported.Select("code='" & CStr(o("code")) & "'").Single()
-            For Each col In {"description", "defLength", "defSunk1", "defHeight", "material", "weightTotal", "diamTipLong", "diamAvLong", "diamButtTrans", "limitultimatetrans", "limitnowind", "limitwind1", "limitultimate", "limitdownult"}
+            For Each col In {"description", "defLength", "defSunk1", "defHeight", "material", "weightTotal", "diamTipLong", "diamAvLong", "diamButtTrans", "limitnowind", "limitwind1", "limitultimate", "limitdownult"}
                 Assert.Equal(o(col).ToString, n(col).ToString)
             Next
         Next

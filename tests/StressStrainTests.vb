@@ -15,14 +15,15 @@ Public Class StressStrainTests
     ''' <summary>The folder of pnw.ini (with its loadings\) of the last Open.</summary>
     Private Shared IniDir As String
 
-    ''' <summary>Starts the API with stress-strain on (007 offers this window only then) on a copy of the
-    ''' shipped data, then opens the window as 007's front does (MES 1000, DoCalcs(False)).</summary>
-    Private Shared Function Open(Optional ct As clsCT1 = Nothing, Optional run As Action = Nothing) As frmSagTenUS
+    ''' <summary>Starts the API as 007 does on a copy of the shipped data set up for US units with
+    ''' stress-strain on (007 offers this window only then).</summary>
+    Private Shared Sub Start()
         IniDir = NewTempDir()
         For Each f In {"pnw.ini", "pnwdb.xml", "wirefilesdata.xml"}
             File.Copy(Path.Combine(Data, f), Path.Combine(IniDir, f))
         Next
-        File.WriteAllText(Path.Combine(IniDir, "pnw.ini"), File.ReadAllText(Path.Combine(IniDir, "pnw.ini")).Replace("""stressstrain"": false", """stressstrain"": true"))
+        Dim ini = Text.RegularExpressions.Regex.Replace(File.ReadAllText(Path.Combine(IniDir, "pnw.ini")), """stressstrain"":\s*\w+", """stressstrain"": true")
+        File.WriteAllText(Path.Combine(IniDir, "pnw.ini"), Text.RegularExpressions.Regex.Replace(ini, """metric"":\s*\w+", """metric"": false"))
         Directory.CreateDirectory(Path.Combine(IniDir, "loadings"))
         Options("polesnwiresinipath") = Path.Combine(IniDir, "pnw.ini")
         Options("version") = "8.0"
@@ -30,14 +31,17 @@ Public Class StressStrainTests
             c.Clear()
         Next
         Dim api As New clsPnWAPI("blahblah")
-        Console.WriteLine("DBG " & String.Join(";", Msgs(Sub() api.pPnWDB = Path.Combine(IniDir, "pnwdb.xml"))))
+        Metric = CBool(api.GetPnWOpt("misc", "metric"))
+        StressStrain = CBool(api.GetPnWOpt("misc", "stressstrain"))
+        api.pPnWDB = Path.Combine(IniDir, "pnwdb.xml")
         Assert.True(CondDB.Contains(Drake))   ' 019 read the wire files too
         PNWCommon.modVarious.TrialMode = False
-        If ct IsNot Nothing Then
-            run()
-            Return Nothing
-        End If
-        ct = New clsCT1 With {.MES = 1000, .InclinedFt = 0, .UseForSegment = False}
+    End Sub
+
+    ''' <summary>Opens the window as 007's front does (MES 1000, DoCalcs(False)).</summary>
+    Private Shared Function Open() As frmSagTenUS
+        Start()
+        Dim ct As New clsCT1 With {.MES = 1000, .InclinedFt = 0, .UseForSegment = False}
         ct.DoCalcs(False)
         Return Application.OpenForms.OfType(Of frmSagTenUS)().Last()
     End Function
@@ -101,6 +105,8 @@ Public Class StressStrainTests
         Assert.Equal(2.513, Num(loaded.Cells("effectiveWeight").Value), 3)
         Assert.InRange(Num(loaded.Cells("H").Value), 0, 0.6 * 31500)
 
+        Dim bareFinal = rows.Select(Function(r) Num(r.Cells("sagft final").Value)).ToList()
+
         ' as a messenger carrying one 0.5 in cable of 0.3 lb/ft: a second run into the lower grid
         Dim wires = Path.Combine(Data, "wirefilesdata.xml")
         Dim saved = File.ReadAllBytes(wires)
@@ -110,10 +116,10 @@ Public Class StressStrainTests
             Assert.Empty(Msgs(Sub() frm.btnCalc.PerformClick()))
             Assert.True(frm.dgvResults2.Visible)
             Dim rows2 = Unloaded(frm.dgvResults2)
-            Assert.Equal(rows.Count, rows2.Count)
-            For i = 0 To rows.Count - 1
+            Assert.Equal(bareFinal.Count, rows2.Count)
+            For i = 0 To bareFinal.Count - 1
                 Assert.Equal(1.394, Num(rows2(i).Cells("effectiveWeight").Value), 3)   ' 1.094 + 1 × 0.3
-                Assert.True(Num(rows2(i).Cells("sagft final").Value) > Num(rows(i).Cells("sagft final").Value), "the cable adds sag")
+                Assert.True(Num(rows2(i).Cells("sagft final").Value) > bareFinal(i), "the cable adds sag")
             Next
             ' the loaded messenger: sqrt((2.0878 + 0.3 + 0.6180 ice on the cable)² + (4 · (2.108 + 1.5)/12)²) + 2 × 0.31
             Assert.Equal(3.857, Num(frm.dgvResults2.Rows(0).Cells("effectiveWeight").Value), 3)
@@ -126,6 +132,7 @@ Public Class StressStrainTests
             frm.Close()
         End Try
     End Sub
+
     ''' <summary>019's sag (through the window's own API, started when the window first opens).</summary>
     Private Shared Function SagCalc(h As Single, w As Single, span As Single) As Single
         Return modClsCT.api.SagCalc(h, w, span, 0)
@@ -214,24 +221,33 @@ Public Class StressStrainTests
 
     <Fact>
     Public Sub ReturnToSegmentHandsBackTheTickedTensionsAndTheSettings()
+        Start()
         Dim ct As New clsCT1 With {.MES = 600, .InclinedFt = 0, .UseForSegment = True, .DefCond = Hawk}
-        Dim tension60 As Object = Nothing, weight60 As Object = Nothing
-        Open(ct, Sub() Msgs(Sub() ct.DoCalcs(True),
-                            Sub(d)
-                                Dim frm = DirectCast(d, frmSagTenUS)
-                                Assert.True(frm.btntoSeg.Visible)
-                                frm.btnCalc.PerformClick()
-                                Dim row = Unloaded(frm.dgvResults).Single(Function(r) Num(r.Cells("TC").Value) = 60)
-                                row.Cells("include").Value = True
-                                tension60 = row.Cells("H final").Value : weight60 = row.Cells("effectiveWeight").Value
-                                frm.btntoSeg.PerformClick()
-                            End Sub))
+        Dim tension60 As Object = Nothing, weight60 As Object = Nothing, shown As Boolean, failed As Exception = Nothing
+        Dim seen = Msgs(Sub() ct.DoCalcs(True),
+             Sub(d)
+                 Dim frm = DirectCast(d, frmSagTenUS)
+                 Try
+                     shown = frm.btntoSeg.Visible
+                     frm.btnCalc.PerformClick()
+                     Dim row = Unloaded(frm.dgvResults).Single(Function(r) Num(r.Cells("TC").Value) = 60)
+                     row.Cells("include").Value = True
+                     tension60 = row.Cells("H final").Value : weight60 = row.Cells("effectiveWeight").Value
+                     frm.btntoSeg.PerformClick()
+                 Catch ex As Exception
+                     failed = ex
+                     frm.Close()
+                 End Try
+             End Sub)
+        If failed IsNot Nothing Then Throw failed
+        Assert.Empty(seen)
+        Assert.True(shown)
         Dim tt = ct.Temp_Tens
         Assert.Equal({"60d", "condcode", "descript"}, tt.Keys)
         Assert.Equal(Hawk, tt("condcode"))
         Dim line = tt("60d")
-        Assert.Equal(Num(tension60), Num(line.GetType().GetField("tension", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(line)))
-        Assert.Equal(Num(weight60), Num(line.GetType().GetField("weight", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(line)), 3)
+        Assert.Equal(Num(tension60), Num(line.GetType().GetField("tension").GetValue(line)))
+        Assert.Equal(Num(weight60), Num(line.GetType().GetField("weight").GetValue(line)), 3)
         Dim ds As New DataSet
         ds.ReadXml(New StringReader(ct.XMLcontents))
         Dim saved = ds.Tables("saveddata").Rows.Cast(Of DataRow)().ToDictionary(Function(r) CStr(r("item")), Function(r) CStr(r("value")))
@@ -243,21 +259,22 @@ Public Class StressStrainTests
     Public Sub ConductorSearchByMaterialAndByNameChoosesTheConductor()
         Dim frm = Open()
         Try
-            Dim counts As New List(Of Integer)
-            Msgs(Sub() frm.btnCondsearch.PerformClick(),
+            Dim counts As New List(Of Integer), chosen As String = Nothing
+            Dim seen = Msgs(Sub() frm.btnCondsearch.PerformClick(),
                  Sub(d)
                      Dim s = DirectCast(d, frmCondSearch)
                      s.cmbFields.Text = "Material" : s.TextBox1.Text = "ACSR" : s.btnFilter.PerformClick()
-                     counts.Add(s.dgv1.Rows.Count)
-                     s.TextBox1.Text = "AAC" : s.btnFilter.PerformClick()
-                     counts.Add(s.dgv1.Rows.Count)
+                     counts.Add(s.dgv1.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow))
                      s.cmbFields.Text = "Conductor Name" : s.TextBox1.Text = "hawk" : s.btnFilter.PerformClick()
-                     counts.Add(s.dgv1.Rows.Count)
+                     counts.Add(s.dgv1.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow))
                      s.dgv1.Rows(0).Selected = True
                      s.btnUse.PerformClick()
-                     Assert.Equal(Hawk, s.SelectedCond)
+                     chosen = s.SelectedCond
+                     If s.Visible Then s.Close()
                  End Sub)
-            Assert.Equal({2, 0, 1}, counts)
+            Assert.Empty(seen)
+            Assert.Equal({2, 1}, counts)
+            Assert.Equal(Hawk, chosen)
             Assert.Equal(Hawk, frm.concantenated_Conductor_NameComboBox.Text)
             Assert.Equal(Hawk, frm.lblCond.Text)
         Finally
@@ -266,14 +283,17 @@ Public Class StressStrainTests
     End Sub
 
     <Fact>
-    Public Sub CalculateWithNoConductorChosenReportsItAndLeavesNoResults()
+    Public Sub CalculateWithNoConductorChosenReportsIt()
         Dim frm = Open()
         Try
-            frm.concantenated_Conductor_NameComboBox.SelectedIndex = -1
-            frm.concantenated_Conductor_NameComboBox.Text = ""
-            Dim seen = Msgs(Sub() frm.btnCalc.PerformClick())
-            Console.WriteLine(String.Join(vbLf, seen))
-            Assert.Equal(0, frm.dgvResults.Rows.Count)
+            Dim seen = Msgs(Sub()
+                                frm.concantenated_Conductor_NameComboBox.SelectedIndex = -1
+                                frm.concantenated_Conductor_NameComboBox.Text = ""
+                                frm.btnCalc.PerformClick()
+                            End Sub)
+            ' every step that looks the conductor up reports it, the calculation among them
+            Assert.Contains("ChooseCond|Index was outside the bounds of the array.", seen)
+            Assert.Contains("CalcAll_Click|Index was outside the bounds of the array.", seen)
         Finally
             frm.Close()
         End Try

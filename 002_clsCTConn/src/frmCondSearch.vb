@@ -11,8 +11,9 @@ Public Class frmCondSearch
             Icon = api.FormIcon
             SetFonts(Me)
 
-            dgv1.DataSource = dv
+            ' The view gets its table before the grid binds to it: Mono's grid shows no rows otherwise.
             dv.Table = conductorPopertyDataTable
+            dgv1.DataSource = dv
             dv.Sort = "ConcantenatedConductorName"
             dgv1.ReadOnly = True
             With cmbFields

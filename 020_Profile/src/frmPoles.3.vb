@@ -110,15 +110,15 @@ Partial Public Class frmPoles
                 End Select
             Next
             TabControl1.SelectedIndex = 0
-            txtPhoto.DataBindings.Add(New Binding("text", BindS1, "photo"))
-            txtStayDir.DataBindings.Add(New Binding("text", BindS1, "staydir"))
-            txtStayHt.DataBindings.Add(New Binding("text", BindS1, "stayht"))
-            txtStayAngle.DataBindings.Add(New Binding("text", BindS1, "stayangle"))
-            chkStayed.DataBindings.Add(New Binding("checked", BindS1, "stayed"))
-            chkExternalTipload.DataBindings.Add(New Binding("checked", BindS1, "externaltiploadcalc"))
-            cmbPlant.DataBindings.Add(New Binding("text", BindS1, "poleMountPlant"))
-            txtPlantDir.DataBindings.Add(New Binding("text", BindS1, "plantOrient"))
-            txtPlantHt.DataBindings.Add(New Binding("text", BindS1, "plantAttachHt"))
+            txtPhoto.DataBindings.Add(New Binding("Text", BindS1, "photo"))
+            txtStayDir.DataBindings.Add(New Binding("Text", BindS1, "staydir"))
+            txtStayHt.DataBindings.Add(New Binding("Text", BindS1, "stayht"))
+            txtStayAngle.DataBindings.Add(New Binding("Text", BindS1, "stayangle"))
+            chkStayed.DataBindings.Add(New Binding("Checked", BindS1, "stayed"))
+            chkExternalTipload.DataBindings.Add(New Binding("Checked", BindS1, "externaltiploadcalc"))
+            cmbPlant.DataBindings.Add(New Binding("Text", BindS1, "poleMountPlant"))
+            txtPlantDir.DataBindings.Add(New Binding("Text", BindS1, "plantOrient"))
+            txtPlantHt.DataBindings.Add(New Binding("Text", BindS1, "plantAttachHt"))
             PolesNav.BindingSource = BindS1
             Dim ToolTip1 As New ToolTip()
             '' Set up the ToolTip text for the Object.

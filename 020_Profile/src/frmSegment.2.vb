@@ -345,16 +345,16 @@ Partial Public Class frmSegment
 
     Private Sub CreateBindings()
         Dim Binds As New Collection
-        Binds.Add(New BindsS With {.ctl = txtCondCode, .Prop = "text", .Fld = "conductor"})
-        Binds.Add(New BindsS With {.ctl = txtNumConds, .Prop = "text", .Fld = "numconds"})
-        Binds.Add(New BindsS With {.ctl = txtTens, .Prop = "text", .Fld = "tension"})
-        Binds.Add(New BindsS With {.ctl = chkUseConstr, .Prop = "checked", .Fld = "useconstr"})
+        Binds.Add(New BindsS With {.ctl = txtCondCode, .Prop = "Text", .Fld = "conductor"})
+        Binds.Add(New BindsS With {.ctl = txtNumConds, .Prop = "Text", .Fld = "numconds"})
+        Binds.Add(New BindsS With {.ctl = txtTens, .Prop = "Text", .Fld = "tension"})
+        Binds.Add(New BindsS With {.ctl = chkUseConstr, .Prop = "Checked", .Fld = "useconstr"})
         If Not UseStress Then
             ' tensionunits is bound only when cmbTens is shown. In stress mode cmbTens is hidden
             ' and disabled above.
-            Binds.Add(New BindsS With {.ctl = cmbTens, .Prop = "text", .Fld = "tensionunits"})
+            Binds.Add(New BindsS With {.ctl = cmbTens, .Prop = "Text", .Fld = "tensionunits"})
         End If
-        Binds.Add(New BindsS With {.ctl = txtMEStype, .Prop = "text", .Fld = "mestype"})
+        Binds.Add(New BindsS With {.ctl = txtMEStype, .Prop = "Text", .Fld = "mestype"})
 
         For Each bindrow As BindsS In Binds
             bindrow.ctl.DataBindings.Add(New Binding(bindrow.Prop, BindS1, bindrow.Fld, True))

@@ -72,7 +72,7 @@ Partial Public Class frmSegment
         bUserChanged = True
         Cmb1Clicked()
     End Sub
-    Private Sub cmbStartPole_TextChanged(sender As Object, e As EventArgs) Handles cmbStartPole.TextChanged
+    Private Sub cmbStartPole_TextChanged(sender As Object, e As EventArgs) Handles cmbStartPole.SelectedIndexChanged
         Cmb1Clicked()
     End Sub
     Private Sub Cmb1Clicked()

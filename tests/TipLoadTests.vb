@@ -1,0 +1,357 @@
+Imports System.Reflection
+Imports PnWAPI
+Imports PnWAPI.clsPnWAPI
+Imports TipLoadModele
+Imports NPOI.XSSF.UserModel
+
+''' <summary>022 tip-load window on the shipped data, with the API started as 007 starts it.</summary>
+Public Class TipLoadTests
+
+    ''' <summary>
+    ''' Starts the API as 007 does on a copy of the shipped pnw.ini (side wind on conductors reduced by
+    ''' sin², no span reduction factor) and database.
+    ''' </summary>
+    Friend Shared Function Start() As clsPnWAPI
+        Dim src = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "SylaVia", "polesnwires")
+        Dim dir = NewTempDir()
+        File.WriteAllText(Path.Combine(dir, "pnw.ini"), File.ReadAllText(Path.Combine(src, "pnw.ini")).Replace("""redside"": ""0""", """redside"": ""2""").Replace("""srf"": true", """srf"": false"))
+        For Each f In {"pnwdb.xml", "options.ini"}
+            File.Copy(Path.Combine(src, f), Path.Combine(dir, f))
+        Next
+        Options("polesnwiresinipath") = Path.Combine(dir, "pnw.ini")
+        Options("optionsinipath") = Path.Combine(dir, "options.ini")
+        Options("version") = "7.0"
+        Options("version_full") = "7.0.0"
+        Metric = True
+        For Each c In {CondDB, CondDB_orig, StructuresDB, StructuresDB_orig, SpeciesDB, PlantDB, ConstrDB}
+            c.Clear()
+        Next
+        Dim api As New clsPnWAPI("blahblah")
+        api.pPnWDB = Path.Combine(dir, "pnwdb.xml")
+        With api
+            .ReductionTension = .GetPnWOpt("sagten", "redtens")
+            .ReductionSide = .GetPnWOpt("sagten", "redside")
+            .iStep = .GetPnWOpt("tiploads", "step")
+            .PoleTopFactor = .GetPnWOpt("tiploads", "poletopfactor", "1")
+            .TerrainFactor = .GetPnWOpt("tiploads", "TerrainFactor", "1")
+            StandardTemperature = .GetPnWOpt("sagten", "stdtemp")
+        End With
+        Return api
+    End Function
+
+    ''' <summary>Runs a report with the licence values 007's start fills in trial mode (the report footer prints the serial).</summary>
+    Friend Shared Sub WithLicenceValues(run As Action)
+        Dim lic = PNWCommon.Util.LicColl
+        Dim added = Not lic.Contains("serial")
+        If added Then lic.Add("TRIAL MODE", "serial")
+        Try
+            run()
+        Finally
+            If added Then lic.Remove("serial")
+        End Try
+    End Sub
+
+    ''' <summary>The window on pole W12.5-8 (round, 10.65 m above ground, 265 mm, 8 kN) with only the given loads ticked.</summary>
+    Private Shared Function NewForm(ParamArray loads As String()) As frmTipLoad
+        Start()
+        Dim frm As frmTipLoad = Nothing
+        Dim seen = Answering(Sub(d) Press(d, "OK"), Sub()
+                                                        frm = New frmTipLoad()
+                                                        frm.Show()
+                                                        frm.cmbPoles.SelectedItem = "W12.5-8"
+                                                    End Sub)
+        Assert.Empty(seen)
+        For Each r As DataGridViewRow In frm.dgLoads.Rows
+            r.Cells("selected").Value = loads.Contains(CStr(r.Cells("loadname").Value))
+        Next
+        Return frm
+    End Function
+
+    Private Shared Sub AddCct(id As String, angle As Single, cond As String, n As Single, attHt As Single, span As Single, pctCBL As Single)
+        Dim seen = Answering(Sub(d) Press(d, "OK"), Sub() modMiscTipLd.dt_Tip.Rows.Add(True, id, angle, cond, n, attHt, span, span, 0, "", span, 1, "%CBL", pctCBL))
+        Assert.Empty(seen)
+    End Sub
+
+    Private Shared Function Result(load As String, key As String) As Object
+        Return CType(modMiscTipLd.dictResults(load), Dictionary(Of String, Object))(key)
+    End Function
+
+    Private Shared Function Calc(frm As frmTipLoad) As String
+        Dim seen = Answering(Sub(d) Press(d, "OK"), Sub() frm.btnCalc.PerformClick())
+        Assert.Empty(seen)
+        Return frm.HtmlPanel1.Text
+    End Function
+
+    ''' <summary>Wind from 90° on two MARS circuits (11.3 mm, 0.213 kg/m) at 0° and 180°, 3 wires each,
+    ''' 10.5 m up, 80 m spans, 10 % CBL: the tensions cancel, the wind on pole and wires adds up at 270°.</summary>
+    Private Shared Function MaxWindByHand() As Double
+        Dim h = 10.65, sag = 0.213 * 9.80665 * 80 ^ 2 / (8 * 0.1 * 12800)
+        Dim wireLen = 80 + 8 * sag ^ 2 / (3 * 80)
+        Dim pole = h * 0.265 * 1300 * 0.5 / 1000                  ' wind 1300 Pa on half the pole's face
+        Dim wires = 2 * 3 * 900 * 0.0113 * wireLen / 2 / 1000 * 10.5 / h ' 900 Pa on half the wire length, moved to the tip
+        Return pole + wires
+    End Function
+
+    <Fact>
+    Public Sub TwoCircuitsGiveTheLoadWorkedByHandItsDirectionAndPassOrFail()
+        Dim frm = NewForm("Maximum wind", "Sustained load")
+        AddCct("A", 0, "MARS", 3, 10.5, 80, 10)
+        AddCct("B", 180, "MARS", 3, 10.5, 80, 10)
+        Dim html = Calc(frm)
+        Assert.InRange(CDbl(Result("Maximum wind", "load")), MaxWindByHand() * 0.995, MaxWindByHand() * 1.005)
+        Assert.Equal(270.0F, CSng(Result("Maximum wind", "direction")))
+        Assert.Equal(90.0F, CSng(Result("Maximum wind", "worst dir")))
+        Assert.Equal(Math.Round(CDbl(Result("Maximum wind", "load")) / 8 * 100), CDbl(Result("Maximum wind", "%hor")))
+        Assert.Contains("Maximum wind Load: </b>" & Result("Maximum wind", "load").ToString & " kN @ 270°", html)
+        Assert.Contains("<font style='color:green'>PASS</font> (combined)", html)
+        Assert.DoesNotContain("FAIL", html)
+        Assert.True(CDbl(Result("Sustained load", "load")) < 0.01)
+
+        ' circuit B left out and A pulled to 25 % CBL: its tension alone breaks the 8 kN pole
+        modMiscTipLd.dt_Tip.Rows(1)("Include") = False
+        modMiscTipLd.dt_Tip.Rows(0)("tensvalue") = 25
+        html = Calc(frm)
+        Assert.True(CDbl(Result("Sustained load", "load")) > 8)
+        Assert.Contains("<font style='color:red'>FAIL</font> (combined)", html)
+        frm.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub SecondPlantAddsItsWeightToTheVerticalLoad()
+        Dim frm = NewForm("Sustained load")
+        AddCct("A", 0, "MARS", 3, 10.5, 80, 10)
+        Calc(frm)
+        Dim vert = CDbl(Result("Sustained load", "vert"))
+        frm.chkPlant2.Checked = True
+        frm.cmbPlant2.SelectedItem = "TX100"                      ' 520 kg
+        Calc(frm)
+        Assert.Equal(vert + 520 * 9.80665 / 1000 * 1.1, CDbl(Result("Sustained load", "vert")), 1)
+        frm.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub InTrialModeOnlyTwoCircuitsAreCalculated()
+        Dim frm = NewForm("Maximum wind")
+        AddCct("A", 0, "MARS", 3, 10.5, 80, 10)
+        AddCct("B", 180, "MARS", 3, 10.5, 80, 10)
+        AddCct("C", 90, "MOON", 3, 9.5, 60, 20)
+        PNWCommon.modVarious.TrialMode = True
+        Try
+            Dim html = Calc(frm)
+            Assert.Contains("Trial mode: only 2 circuits", html)
+            Assert.InRange(CDbl(Result("Maximum wind", "load")), MaxWindByHand() * 0.995, MaxWindByHand() * 1.005)
+        Finally
+            PNWCommon.modVarious.TrialMode = False
+        End Try
+        Dim full = Calc(frm)
+        Assert.DoesNotContain("Trial mode", full)
+        Assert.True(CDbl(Result("Maximum wind", "load")) > MaxWindByHand() + 1)
+        frm.Dispose()
+    End Sub
+
+    ''' <summary>Picks a file in a file dialog as a user would: types its path and presses Open or Save.</summary>
+    Friend Shared Sub ChooseFile(d As Form, file As String)
+        Dim name = AllControls(d).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+        name.Text = file
+        Dim btn = AllControls(d).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Open" OrElse b.Text.Replace("&", "") = "Save")
+        btn.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub OpenAndSaveAreRefusedInTrialAndASavedProjectOpensAgain()
+        Dim frm = NewForm("Maximum wind")
+        frm.txtID.Text = "Pole 7"
+        frm.chkStay.Checked = True
+        frm.txtStDir.Text = "200"
+        frm.txtStGnd.Text = "45"
+        frm.txtStHt.Text = "9.8"
+        AddCct("A", 0, "MARS", 3, 10.5, 80, 10)
+        AddCct("B", 95, "MOON", 1, 8.2, 60, 12)
+        Dim file = Path.Combine(NewTempDir(), "p7.pnwx")
+
+        PNWCommon.modVarious.TrialMode = True
+        Try
+            Dim refused = Answering(Sub(d) Press(d, "OK"), Sub()
+                                                               frm.SaveToolStripMenuItem.PerformClick()
+                                                               frm.OpenToolStripMenuItem.PerformClick()
+                                                           End Sub)
+            Assert.Equal(2, refused.Count)
+            Assert.All(refused, Sub(s) Assert.StartsWith("Trial|", s))
+        Finally
+            PNWCommon.modVarious.TrialMode = False
+        End Try
+
+        Dim seen = Answering(Sub(d) ChooseFile(d, file), Sub() frm.SaveToolStripMenuItem.PerformClick())
+        Assert.Single(seen)
+        Dim x As New Xml.XmlDocument()
+        x.Load(file)
+        Assert.Equal("tipload_project", x.DocumentElement.Name)
+        frm.Dispose()
+
+        Dim frm2 = NewForm("Maximum wind")
+        seen = Answering(Sub(d) ChooseFile(d, file), Sub() frm2.OpenToolStripMenuItem.PerformClick())
+        Assert.Single(seen)
+        Assert.Equal("Pole 7", frm2.txtID.Text)
+        Assert.Equal("W12.5-8", frm2.cmbPoles.Text)
+        Assert.True(frm2.chkStay.Checked)
+        Assert.Equal({"200", "45", "9.8"}, {frm2.txtStDir.Text, frm2.txtStGnd.Text, frm2.txtStHt.Text})
+        Dim rows = modMiscTipLd.dt_Tip.Rows
+        Assert.Equal(2, rows.Count)
+        Assert.Equal({"MOON", "95", "8.2", "60", "12", "%CBL"},
+                     {rows(1)("Conductor"), rows(1)("Angle"), rows(1)("Attach Ht"), rows(1)("Span Length"), rows(1)("tensvalue"), rows(1)("tenstype")}.Select(Function(v) CStr(v)))
+        frm2.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub OpensAVersion6ProjectFile()
+        Dim frm = NewForm("Maximum wind")
+        ' limitstate=no layout: 33 numbered keys per record (1 include, 4 ID, 5 angle, 6 stay, 7 conductor,
+        ' 8 number, 9 attachment, 11 span, 14 MES, 18 %CBL, 29 vertical)
+        Dim tip As New List(Of String)
+        Dim rec = Sub(i As Integer, fields As Dictionary(Of Integer, String))
+                      For Each kv In fields
+                          tip.Add((i * 33 + kv.Key).ToString & "=" & kv.Value)
+                      Next
+                  End Sub
+        rec(0, New Dictionary(Of Integer, String) From {{1, "Y"}, {4, "L1"}, {5, "30"}, {6, "N"}, {7, "BANANA"}, {8, "3"}, {9, "10.2"}, {11, "75"}, {14, "70"}, {18, "15"}, {29, "1.5"}})
+        rec(1, New Dictionary(Of Integer, String) From {{1, "Y"}, {5, "210"}, {6, "Y"}, {8, "50"}, {9, "9"}})
+        Dim pnw = Path.Combine(NewTempDir(), "old.pnw")
+        File.WriteAllText(pnw, String.Join(vbLf, {"[general]", "version=6.13", "limitstate=no", "cond=0",
+                                                  "[misc]", "1=Old pole", "2=12", "3=10.2", "4=1.8", "5=250", "7=2", "struct=User defined",
+                                                  "[tip]"}.Concat(tip)) & vbLf)
+        Dim seen = Answering(Sub(d) Press(d, "OK"), Sub() frm.OpenTiploadFile(pnw))
+        Assert.Empty(seen)
+        Assert.Equal({"Old pole", "12", "10.2", "1.8", "250"}, {frm.txtID.Text, frm.txtLength.Text, frm.txtHt.Text, frm.txtSunk.Text, frm.txtAveDiam.Text})
+        Assert.True(frm.chkStay.Checked)
+        Assert.Equal({"210", "50", "9"}, {frm.txtStDir.Text, frm.txtStGnd.Text, frm.txtStHt.Text})
+        Dim rows = modMiscTipLd.dt_Tip.Rows
+        Assert.Equal(1, rows.Count)
+        Assert.Equal({"True", "L1", "30", "BANANA", "3", "10.2", "75", "70", "1.5", "75", "%CBL", "15"},
+                     {"Include", "Circuit ID", "Angle", "Conductor", "Num Conductors", "Attach Ht", "Span Length", "MES", "vertical", "sectlen", "tenstype", "tensvalue"}.Select(Function(c) CStr(rows(0)(c))))
+        frm.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub ImportsCircuitsAndAStayFromASpreadsheet()
+        Dim frm = NewForm("Maximum wind")
+        Dim xlsx = Path.Combine(NewTempDir(), "ccts.xlsx")
+        Dim wb As New XSSFWorkbook()
+        Dim sh = wb.CreateSheet("Sheet1")
+        Dim rows As Object()() = {
+            New Object() {"ID", "Angle", "Type", "Conductor", "Number", "Attach", "Span", "MES", "", "%CBL", "Tension"},
+            New Object() {"L1", 0, "N", "mars", 3, 10.5, 80, 80, "", 12},
+            New Object() {"L2", 180, "N", "MOON", 1, 9, 60, 60, "", "", 2.5},
+            New Object() {"L3", 90, "N", "NOSUCH", 1, 9, 60, 60, "", 10},
+            New Object() {"S", 225, "Y", "", 45, 9.5}}
+        For r = 0 To rows.Length - 1
+            Dim row = sh.CreateRow(r)
+            For c = 0 To rows(r).Length - 1
+                If TypeOf rows(r)(c) Is String Then
+                    If CStr(rows(r)(c)) <> "" Then row.CreateCell(c).SetCellValue(CStr(rows(r)(c)))
+                Else
+                    row.CreateCell(c).SetCellValue(CDbl(rows(r)(c)))
+                End If
+            Next
+        Next
+        Using fs = File.Create(xlsx)
+            wb.Write(fs)
+        End Using
+
+        Dim seen = Answering(Sub(d) If AllControls(d).OfType(Of ComboBox).Any() Then ChooseFile(d, xlsx) Else Press(d, "OK"),
+                             Sub() frm.ImportFromExcelToolStripMenuItem.PerformClick())
+        Assert.Equal(2, seen.Count)
+        Assert.StartsWith("Import|", seen(1))                   ' the unknown conductor NOSUCH, row skipped
+        Dim dt = modMiscTipLd.dt_Tip
+        Assert.Equal(2, dt.Rows.Count)
+        Assert.Equal({"L1", "0", "MARS", "3", "10.5", "80", "80", "%CBL", "12"},
+                     {"Circuit ID", "Angle", "Conductor", "Num Conductors", "Attach Ht", "Span Length", "sectlen", "tenstype", "tensvalue"}.Select(Function(c) CStr(dt.Rows(0)(c))))
+        Assert.Equal({"Tension", "2.5"}, {CStr(dt.Rows(1)("tenstype")), CStr(dt.Rows(1)("tensvalue"))})
+        Assert.True(frm.chkStay.Checked)
+        Assert.Equal({"225", "45", "9.5"}, {frm.txtStDir.Text, frm.txtStGnd.Text, frm.txtStHt.Text})
+        frm.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub PrintWritesThePdfReportOnlyOutOfTrial()
+        Dim frm = NewForm("Maximum wind", "Sustained load")
+        frm.txtID.Text = "Report pole"
+        For i = 1 To 7
+            AddCct("C" & i, i * 40, "MARS", 3, 10.5, 80, 10)
+        Next
+        Calc(frm)
+        PNWCommon.modVarious.TrialMode = True
+        Try
+            Dim refused = Answering(Sub(d) Press(d, "OK"), Sub() frm.PrintToolStripMenuItem.PerformClick())
+            Assert.StartsWith("Trial|", Assert.Single(refused))
+        Finally
+            PNWCommon.modVarious.TrialMode = False
+        End Try
+
+        WithLicenceValues(Sub()
+                              Dim t0 = DateTime.Now.AddSeconds(-1)
+                              ' the viewer cannot be started here: Process.Start's refusal is the only message
+                              Dim seen = Answering(Sub(d) Press(d, "OK"), Sub() frm.PrintToolStripMenuItem.PerformClick())
+                              Assert.True(seen.Count <= 1, String.Join(vbLf, seen))
+                              If seen.Count = 1 Then Assert.StartsWith("Print report|", seen(0))
+                              Dim pdf = New DirectoryInfo(Path.GetTempPath()).GetFiles("*.pdf").Where(Function(f) f.LastWriteTime >= t0).OrderBy(Function(f) f.LastWriteTime).Last()
+                              Dim doc = PdfSharp.Pdf.IO.PdfReader.Open(pdf.FullName, PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
+                              ' summary page, then the circuit tables (six circuits a table, a page break before every second one)
+                              Assert.Equal(2, doc.PageCount)
+                          End Sub)
+        frm.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub FullReportListsEachWindDirectionAndWindAnglesPlotAPointPerAngle()
+        Dim frm = NewForm("Maximum wind", "Sustained load")
+        AddCct("A", 0, "MARS", 3, 10.5, 80, 10)
+        AddCct("B", 180, "MARS", 3, 10.5, 80, 10)
+        Calc(frm)
+        Dim load = CDbl(Result("Maximum wind", "load"))
+
+        Dim grids As New List(Of Object())
+        Dim seen = Answering(Sub(d)
+                                 Dim fr = CType(d, frmFullReport)
+                                 For Each name In {"Maximum wind", "Sustained load"}
+                                     fr.Combo1.SelectedItem = name
+                                     grids.Add(fr.Grid1.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("total").Value).ToArray())
+                                 Next
+                                 fr.Close()
+                             End Sub, Sub() frm.FullReportToolStripMenuItem1.PerformClick())
+        Assert.Single(seen)
+        Assert.Equal(36, grids(0).Length)                     ' every 10° (tiploads/step)
+        Assert.InRange(CDbl(grids(0)(9)), load - 0.011, load + 0.011) ' wind from 90°: the worst
+        Assert.Equal(1, grids(1).Length)                      ' no wind: one line
+
+        Dim ends As New List(Of Double)
+        seen = Answering(Sub(d)
+                             Dim blk = CInt(d.GetType().GetField("hBlock3", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d))
+                             Dim objs = CType(GetType(Lcad.LcadApi).GetField("Objs", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), IDictionary)
+                             Dim lines = CType(objs(blk), Lcad.Block).Ents.Where(Function(en) en.Kind = Lcad.EntKind.Line AndAlso Lcad.PropGetStr(en.Id, 3003) = "blue")
+                             ends.AddRange(lines.Select(Function(en) Math.Sqrt(en.Pts(1).X ^ 2 + en.Pts(1).Y ^ 2)))
+                             d.Close()
+                         End Sub, Sub() frm.WindAnglesToolStripMenuItem.PerformClick())
+        Assert.Single(seen)
+        Assert.Equal(36, ends.Count)
+        Assert.Equal(100, ends.Max(), 3)                       ' the worst angle reaches the outer ring
+        frm.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub SaveDataToProfileWritesTheProjectAndCloses()
+        Dim frm = NewForm("Maximum wind")
+        frm.txtID.Text = "P9"
+        AddCct("A", 0, "MARS", 3, 10.5, 80, 10)
+        Dim html = Calc(frm)
+        frm.SavedFileName = ""                                 ' as 020's profiler does, which shows the menu item
+        Dim seen = Answering(Sub(d) Press(d, "OK"), Sub() frm.SaveDataToProfileToolStripMenuItem.PerformClick())
+        Assert.Empty(seen)
+        Assert.True(frm.UserClickedSaveDataToProfiler)
+        Assert.Equal(html, frm.HTMLpanelText)
+        Assert.EndsWith(".pnwx", frm.SavedFileName)
+        Dim x As New Xml.XmlDocument()
+        x.Load(frm.SavedFileName)
+        Assert.Equal("P9", x.DocumentElement.GetAttribute("title"))
+        Assert.True(frm.IsDisposed OrElse Not frm.Visible)
+    End Sub
+End Class
