@@ -62,8 +62,12 @@ Public Class BatchTipLoadTests
         Dim tip As frmTipLoad = Nothing
         seen = Answering(Sub(d) Press(d, "OK"), Sub()
                                                     tip = New frmTipLoad()
-                                                    tip.OpenTiploadFile(Path.Combine(dir, "projects", "P2_tipload.pnwx"))
+                                                    tip.OpenTiploadFile(Path.Combine(dir, "projects", "P1_tipload.pnwx"))
                                                 End Sub)
+        Assert.Empty(seen)
+        Assert.Equal("P1", tip.txtID.Text)
+        Assert.Equal(2, modMiscTipLd.dt_Tip.Rows.Count)
+        seen = Answering(Sub(d) Press(d, "OK"), Sub() tip.OpenTiploadFile(Path.Combine(dir, "projects", "P2_tipload.pnwx")))
         Assert.Empty(seen)
         Assert.Equal({"P2", "9.3", "11", "1.7", "245"}, {tip.txtID.Text, tip.txtHt.Text, tip.txtLength.Text, tip.txtSunk.Text, tip.txtAveDiam.Text})
         Dim cct = modMiscTipLd.dt_Tip.Rows.Cast(Of DataRow).Single()

@@ -116,6 +116,27 @@ Public Class PnWNETTests
     End Sub
 
     <Fact>
+    Public Sub AnActivationRequestThatCannotBeMailedIsShownToCopyByHand()
+        Program()
+        Dim frm As New activation
+        frm.Show()
+        frm.txtEmail.Text = "not an address"
+        Assert.Contains("Registration|Please enter a valid email address", Told(Sub() frm.OK_Button.PerformClick()))
+        ' no mail server is reachable here: the request text is shown to copy into a mail
+        frm.txtComp.Text = "Acme" : frm.txtID.Text = "PC1" : frm.txtEmail.Text = "me@acme.example"
+        Dim request As String = Nothing
+        Told(Sub() frm.OK_Button.PerformClick(), Sub(d)
+                                                     If TypeOf d Is frmText Then request = CType(d, frmText).TextBox1.Text
+                                                     d.Close()
+                                                 End Sub)
+        Assert.Contains("PnW 2013 rego", request)
+        Assert.Contains("Company=Acme", request)
+        Assert.Contains("ID=PC1", request)
+        Assert.Contains("Email=me@acme.example", request)
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub EachModuleButtonAndOtherModulesEntryOpensItsPartsForm()
         Program()
         Dim front As New frmFront
@@ -414,6 +435,38 @@ Public Class PnWNETTests
         Assert.Equal("80", Api.GetPnWOpt("sagten", "defspan"))
         Assert.Equal("0", Api.GetPnWOpt("misc", "licencetype"))
         front.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AProjectFileOpensInItsModuleAndAgainFromTheRecentList()
+        Program()
+        TrialMode = False   ' File ▸ Open is refused in trial mode
+        Try
+            Dim file = Path.Combine(NewTempDir(), "p9.pnwx")
+            Dim tip As TipLoadModele.frmTipLoad = Nothing
+            Told(Sub()
+                     tip = New TipLoadModele.frmTipLoad
+                     tip.Show()
+                     tip.cmbPoles.SelectedItem = "W12.5-8"
+                 End Sub)
+            tip.txtID.Text = "Pole 9"
+            Told(Sub() tip.SaveToolStripMenuItem.PerformClick(), FileThenOK(file))
+            tip.Close()
+
+            Dim front As New frmFront
+            front.Show()
+            Told(Sub() front.OpenToolStripMenuItem.PerformClick(), FileThenOK(file))
+            Dim opened = Application.OpenForms.OfType(Of TipLoadModele.frmTipLoad)().Last()
+            Assert.Equal("Pole 9", opened.txtID.Text)
+            opened.Close()
+            ' the file heads the recent list of the File menu; picking it there opens it again
+            Dim recent = front.FunctionToolStripMenuItem.DropDownItems.OfType(Of ToolStripMenuItem)().First(Function(m) CStr(m.Tag) = file)
+            Told(Sub() recent.PerformClick())
+            Assert.Equal("Pole 9", Application.OpenForms.OfType(Of TipLoadModele.frmTipLoad)().Last().txtID.Text)
+        Finally
+            TrialMode = True
+            CloseAll()
+        End Try
     End Sub
 
     <Fact>

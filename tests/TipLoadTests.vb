@@ -14,8 +14,7 @@ Public Class TipLoadTests
     Friend Shared Function Start() As clsPnWAPI
         Dim src = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "SylaVia", "polesnwires")
         Dim dir = NewTempDir()
-        File.WriteAllText(Path.Combine(dir, "pnw.ini"), File.ReadAllText(Path.Combine(src, "pnw.ini")).Replace("""redside"": ""0""", """redside"": ""2""").Replace("""srf"": true", """srf"": false"))
-        For Each f In {"pnwdb.xml", "options.ini"}
+        For Each f In {"pnw.ini", "pnwdb.xml", "options.ini"}
             File.Copy(Path.Combine(src, f), Path.Combine(dir, f))
         Next
         Options("polesnwiresinipath") = Path.Combine(dir, "pnw.ini")
@@ -28,6 +27,9 @@ Public Class TipLoadTests
         Next
         Dim api As New clsPnWAPI("blahblah")
         api.pPnWDB = Path.Combine(dir, "pnwdb.xml")
+        api.SetPnWOpt("sagten", "redside", "2")
+        api.SetPnWOpt("tiploads", "srf", False)
+        api.LoadOpts()
         With api
             .ReductionTension = .GetPnWOpt("sagten", "redtens")
             .ReductionSide = .GetPnWOpt("sagten", "redside")

@@ -279,7 +279,7 @@ Public Class frmBatchTip
 
     Private Sub frmBatchTip_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
-            CondsDB = TipLoadModele.modVarious.ExtractCondsInfoFromCollection
+            CondsDB = modVarious.ExtractCondsInfoFromCollection
             Dim c5 As New DataGridViewCheckBoxColumn
             c5.HeaderText = "Select"
             c5.Name = "selected"

@@ -47,7 +47,7 @@ Friend Module modCommonAPI
     Friend SheetName As String
     Public mNumstays As Short
     Friend mStay1_attht, mStay1_angle, mStay1_dir As Single
-    Friend mStayWire1, mStayWire2 As String
+    Friend mStayWire1 As String = "", mStayWire2 As String = ""
     Friend mStay2_attht, mStay2_angle, mStay2_dir As Single
     Public mTemp As Single
     Friend SelectedCond As String

@@ -401,13 +401,8 @@ Partial Public Class frmProfile
             Dim frmg As Graphics = Me.CreateGraphics()
             newImage = New Bitmap(ClientSize.Width, ClientSize.Height, frmg)
             G2 = Graphics.FromImage(newImage)
-            Dim dc1 As IntPtr = G2.GetHdc
-            Dim dc2 As IntPtr = frmg.GetHdc
-            BitBlt(dc1, 0, 0, ClientSize.Width, ClientSize.Height, dc2, 0, 0, SRCCOPY)
-            ' GetHdc locks each Graphics until ReleaseHdc, so both handles are released once
-            ' BitBlt has copied the client area.
-            frmg.ReleaseHdc(dc2)
-            G2.ReleaseHdc(dc1)
+            ' The client area as it shows on screen, child windows (the drawing) included.
+            G2.CopyFromScreen(PointToScreen(Point.Empty), Point.Empty, ClientSize)
             Return newImage
         Catch ex As Exception
             Return Nothing

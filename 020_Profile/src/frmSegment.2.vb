@@ -357,7 +357,8 @@ Partial Public Class frmSegment
         Binds.Add(New BindsS With {.ctl = txtMEStype, .Prop = "Text", .Fld = "mestype"})
 
         For Each bindrow As BindsS In Binds
-            bindrow.ctl.DataBindings.Add(New Binding(bindrow.Prop, BindS1, bindrow.Fld, True))
+            ' Values go to the row as they change: Mono's EndEdit does not pull them from the controls.
+            bindrow.ctl.DataBindings.Add(New Binding(bindrow.Prop, BindS1, bindrow.Fld, True, DataSourceUpdateMode.OnPropertyChanged))
         Next
 
     End Sub

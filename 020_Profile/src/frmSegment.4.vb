@@ -472,7 +472,7 @@ Partial Public Class frmSegment
             End With
             Dim res As DialogResult = frm0.ShowDialog
             If Not res = Windows.Forms.DialogResult.Cancel Then
-                Dim seg As String = frmGrid0Return
+                Dim seg As String = segs(frm0.ReturnedValue)
                 Dim xid As String
 
                 'If attpoles.strsection=seg (remove record) else set value to refer to

@@ -101,11 +101,11 @@ Partial Public Class frmSegment
             End With
 
             ' Any result other than Cancel is treated as a chosen pole, and the choice is read
-            ' from frmGrid0Return.
+            ' from the row the grid form returns (row 0 is the second pole).
             Select Case nForm.ShowDialog
                 Case DialogResult.Cancel
                 Case Else
-                    sNewSeg = frmGrid0Return  ' global populated by the grid0 form that is close by MDIPARENT
+                    sNewSeg = arStr(nForm.ReturnedValue + 1)
 
                     CopyCurrentSeg()
 

@@ -46,7 +46,7 @@ Public Module modProfile
     Public StructuresDB As Collection
 
     Public dt_profpoles As Data.DataTable
-    Public dt_segments As Data.DataTable
+    Public dt_segments As New Data.DataTable
     Public dt_seg_attpt As Data.DataTable
     Public dt_seg_temps As Data.DataTable
     Public dt_constr As Data.DataTable
@@ -1081,16 +1081,19 @@ ByVal DistfromXL As Single, ByVal MaxSag As Single) As Single
 
             PnWCommon2.modMisc.DefineStyles(doc)
 
-            doc.DefaultPageSetup.PageFormat = PageFormat.A4
+            Dim pageSetup As PageSetup = doc.DefaultPageSetup.Clone()
+            pageSetup.PageFormat = PageFormat.A4
 
-            doc.DefaultPageSetup.LeftMargin = Unit.FromCentimeter(2)
-            doc.DefaultPageSetup.RightMargin = "1cm"
+            pageSetup.LeftMargin = Unit.FromCentimeter(2)
+            pageSetup.RightMargin = "1cm"
 
             MainSection = doc.AddSection
+            MainSection.PageSetup = pageSetup.Clone()
             AddContent(MainSection)
 
             SegSection = doc.AddSection
             With SegSection
+                .PageSetup = pageSetup.Clone()
                 .PageSetup.Orientation = MigraDoc.DocumentObjectModel.Orientation.Landscape
             End With
             AddContent2(SegSection)
@@ -1099,7 +1102,7 @@ ByVal DistfromXL As Single, ByVal MaxSag As Single) As Single
             Const unicode As Boolean = True
 
             ' An instance of the PdfDocumentRenderer is used to render the document.
-            Dim renderer As New PdfDocumentRenderer(unicode)
+            Dim renderer As New PdfDocumentRenderer()
 
             renderer.Document = doc
 
