@@ -90,6 +90,21 @@ Public Class PnWNETTests
                End Sub
     End Function
 
+    ''' <summary>The one PDF report that run writes, opened (TrialMode off for this job only).</summary>
+    Private Shared Function Report(run As Action) As PdfSharp.Pdf.PdfDocument
+        Dim before As New HashSet(Of String)(Directory.GetFiles(Path.GetTempPath(), "*.pdf"))
+        Dim said As List(Of String)
+        TrialMode = False
+        Try
+            said = Told(run)
+        Finally
+            TrialMode = True
+        End Try
+        Dim pdfs = Directory.GetFiles(Path.GetTempPath(), "*.pdf").Where(Function(f) Not before.Contains(f)).ToList()
+        Assert.True(pdfs.Count = 1, String.Join("; ", said))
+        Return PdfSharp.Pdf.IO.PdfReader.Open(pdfs(0), PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
+    End Function
+
     Private Shared Function Rows(dgv As DataGridView) As Dictionary(Of String, String)
         Dim d As New Dictionary(Of String, String)
         For Each r As DataGridViewRow In dgv.Rows
@@ -231,6 +246,7 @@ Public Class PnWNETTests
 
         ' a conductor above the chord gives a negative sag: refused
         frm.TabControl1.SelectedIndex = 0
+        Assert.Equal(1, Report(Sub() frm.Button2.PerformClick()).PageCount)   ' the report with the screen grab
         frm.txtinSpan.Text = "11"
         Dim seen = Told(Sub() frm.Button1.PerformClick())
         Assert.Contains(seen, Function(s) s.Contains("negative value for the Sag"))
@@ -254,6 +270,7 @@ Public Class PnWNETTests
         frm.Button1.PerformClick()
         ' k·b·d³ / (12 (h + 0.75 d)) = 2000 × 0.3 × 4.096 / (12 × 9.6) = 21.33 kN, × 1.8 = 38.4 kN
         Assert.Equal("Capacity: 38.4 kN", frm.lblCap.Text)
+        Assert.Equal(1, Report(Sub() frm.btnPrint.PerformClick()).PageCount)
 
         ' an invalid box is flagged and nothing is calculated
         frm.txtDiam.Text = "x"
@@ -285,6 +302,7 @@ Public Class PnWNETTests
         ' XL = 2π·50·1.1455e-3 = 0.360 Ω/km; Z = √(L/C) = √(1.1455e-3 / 1.0289e-8) = 333.7 Ω
         Assert.Equal(0.36, Num(r("Inductive reactance (Ω/km)")))
         Assert.InRange(Num(r("Characteristic impedance (Ω)")), 333.4, 334)
+        Assert.Equal(1, Report(Sub() frm.PrintToolStripMenuItem.PerformClick()).PageCount)
 
         ' spacings that cannot form a triangle are refused
         frm.txtlen13.Text = "3"
@@ -318,6 +336,7 @@ Public Class PnWNETTests
         Dim net = Num(System.Text.RegularExpressions.Regex.Match(html, "conductor losses</td><td style='font-size:small'>([-0-9.]+)").Groups(1).Value)
         Assert.InRange(i * i * 0.000411 * (1 + 0.00403 * 55) / net, 0.995, 1.003)
         Assert.Contains("Conductor current rating</b></td><td><b>" & i & " A", html)
+        Assert.True(Report(Sub() frm.PrintToolStripMenuItem.PerformClick()).PageCount >= 1)
 
         ' the conductor temperature for that current is the design temperature
         frm.txtCurrent.Text = i.ToString

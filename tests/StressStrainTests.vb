@@ -8,12 +8,21 @@ Imports clsCTConn
 ''' (Drake: 1.094 lb/ft, 1.108 in, RBS 31 500 lb; Hawk) and load case "NESC heavy": 0 °F, 0.5 in ice,
 ''' 4 lb/ft², k 0.31 at 60 % RBS; 35 % initial and 25 % final at 60 °F; creep at 60 °F.</summary>
 Public Class StressStrainTests
+    Implements IDisposable
 
     Private Shared ReadOnly Data As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "SylaVia", "polesnwires")
     Private Const Drake As String = "Drake 795 kcmil 26/7"
     Private Const Hawk As String = "Hawk 477 kcmil 26/7"
     ''' <summary>The folder of pnw.ini (with its loadings\) of the last Open.</summary>
     Private Shared IniDir As String
+
+    ''' <summary>The API's shared units and wire files as they were before the test.</summary>
+    Private ReadOnly WasMetric As Boolean = Metric, WasWireFiles As DataTable = WireFiles
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Metric = WasMetric
+        WireFiles = WasWireFiles
+    End Sub
 
     ''' <summary>Starts the API as 007 does on a copy of the shipped data set up for US units with
     ''' stress-strain on (007 offers this window only then).</summary>
@@ -32,7 +41,6 @@ Public Class StressStrainTests
         Next
         Dim api As New clsPnWAPI("blahblah")
         Metric = CBool(api.GetPnWOpt("misc", "metric"))
-        StressStrain = CBool(api.GetPnWOpt("misc", "stressstrain"))
         api.pPnWDB = Path.Combine(IniDir, "pnwdb.xml")
         Assert.True(CondDB.Contains(Drake))   ' 019 read the wire files too
         PNWCommon.modVarious.TrialMode = False

@@ -528,10 +528,11 @@ Public Class frmCapacitance
             End With
 
             PnWCommon2.modMisc.DefineStyles(doc)
-            doc.DefaultPageSetup.PageFormat = PageFormat.A4
-            doc.DefaultPageSetup.LeftMargin = Unit.FromCentimeter(2)
-            doc.DefaultPageSetup.RightMargin = "1cm"
             fSec = doc.AddSection
+            fSec.PageSetup = doc.DefaultPageSetup.Clone() ' MigraDoc 6 keeps DefaultPageSetup unchanged
+            fSec.PageSetup.PageFormat = PageFormat.A4
+            fSec.PageSetup.LeftMargin = Unit.FromCentimeter(2)
+            fSec.PageSetup.RightMargin = "1cm"
             AddContent(fSec)
             Dim renderer As New PdfDocumentRenderer()
             renderer.Document = doc

@@ -153,10 +153,11 @@ Public Class frmPoleFoundations
                 .Title = "Pole foundations report"
             End With
             PnWCommon2.modMisc.DefineStyles(doc)
-            doc.DefaultPageSetup.PageFormat = PageFormat.A4
-            doc.DefaultPageSetup.LeftMargin = Unit.FromCentimeter(2)
-            doc.DefaultPageSetup.RightMargin = "1cm"
             sec = doc.AddSection()
+            sec.PageSetup = doc.DefaultPageSetup.Clone() ' MigraDoc 6 keeps DefaultPageSetup unchanged
+            sec.PageSetup.PageFormat = PageFormat.A4
+            sec.PageSetup.LeftMargin = Unit.FromCentimeter(2)
+            sec.PageSetup.RightMargin = "1cm"
             AddContent(sec)
             Dim renderer As New PdfDocumentRenderer()
             renderer.Document = doc

@@ -686,12 +686,13 @@ Public Class frmRatings
             PnWCommon2.modMisc.DefineStyles(mdoc)
 
 
-            mdoc.DefaultPageSetup.PageFormat = PageFormat.A4
-
-            mdoc.DefaultPageSetup.LeftMargin = Unit.FromCentimeter(2)
-            mdoc.DefaultPageSetup.RightMargin = "1cm"
-
             docSection = mdoc.AddSection
+            docSection.PageSetup = mdoc.DefaultPageSetup.Clone() ' MigraDoc 6 keeps DefaultPageSetup unchanged
+            docSection.PageSetup.PageFormat = PageFormat.A4
+
+            docSection.PageSetup.LeftMargin = Unit.FromCentimeter(2)
+            docSection.PageSetup.RightMargin = "1cm"
+
             AddContent(docSection)
 
             Dim renderer As New PdfDocumentRenderer()

@@ -141,13 +141,14 @@ Public Class frmSagCalc
 			End With
 
 			PnWCommon2.modMisc.DefineStyles(doc)
-			With doc.DefaultPageSetup
+			bvSec = doc.AddSection
+			bvSec.PageSetup = doc.DefaultPageSetup.Clone() ' MigraDoc 6 keeps DefaultPageSetup unchanged
+			With bvSec.PageSetup
 				.PageFormat = MigraDoc.DocumentObjectModel.PageFormat.A4
 				.LeftMargin = MigraDoc.DocumentObjectModel.Unit.FromCentimeter(2)
 				.RightMargin = "1cm"
 			End With
 
-			bvSec = doc.AddSection
 			AddContent(bvSec)
 
 			Dim renderer As New MigraDoc.Rendering.PdfDocumentRenderer() With {.Document = doc}

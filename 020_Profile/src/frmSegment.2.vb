@@ -357,10 +357,20 @@ Partial Public Class frmSegment
         Binds.Add(New BindsS With {.ctl = txtMEStype, .Prop = "Text", .Fld = "mestype"})
 
         For Each bindrow As BindsS In Binds
-            ' Values go to the row as they change: Mono's EndEdit does not pull them from the controls.
-            bindrow.ctl.DataBindings.Add(New Binding(bindrow.Prop, BindS1, bindrow.Fld, True, DataSourceUpdateMode.OnPropertyChanged))
+            bindrow.ctl.DataBindings.Add(New Binding(bindrow.Prop, BindS1, bindrow.Fld, True))
         Next
 
+    End Sub
+
+    ''' <summary>
+    ''' Writes the bound controls' values to the current row, as .NET's EndEdit does and Mono's does not.
+    ''' </summary>
+    Private Sub PullBindings()
+        For Each ctl As Control In Me.Controls
+            For Each b As Binding In ctl.DataBindings
+                b.WriteValue()
+            Next
+        Next
     End Sub
 
     Private Sub LockEverything()

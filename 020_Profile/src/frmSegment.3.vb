@@ -404,6 +404,7 @@ Partial Public Class frmSegment
             _optBelow_0.Checked = True
             BindS1.AddNew()
             NewSegment()
+            PullBindings()
             BindS1.EndEdit()
             SaveChangesA()
             bUserChanged = True

@@ -126,6 +126,7 @@ Partial Public Class frmSegment
             ErrorProvider1.Clear()
             ' Pending binding and grid edits are committed before validation so the saved values
             ' match what is shown.
+            PullBindings()
             BindS1.EndEdit()
             HasAnythingChanged()
             dgPoles.EndEdit()

@@ -1,0 +1,210 @@
+Imports System.Reflection
+Imports PnWAPI
+Imports PnWAPI.clsPnWAPI
+Imports Profile
+
+''' <summary>020 Profile: the profile window as 007 opens it, on a copy of the shipped data.</summary>
+Public Class ProfileTests
+    Implements IDisposable
+
+    Private frm As frmProfile
+    Private ReadOnly api As clsPnWAPI
+
+    ''' <summary>Starts the API as 007 does and opens the profile window as its Profile button does.</summary>
+    Public Sub New()
+        Dim src = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "SylaVia", "polesnwires")
+        Dim dir = NewTempDir()
+        For Each f In {"pnw.ini", "pnwdb.xml", "options.ini"}
+            File.Copy(Path.Combine(src, f), Path.Combine(dir, f))
+        Next
+        clsPnWAPI.Options("polesnwiresinipath") = Path.Combine(dir, "pnw.ini")
+        clsPnWAPI.Options("optionsinipath") = Path.Combine(dir, "options.ini")
+        clsPnWAPI.Options("version_full") = "7.test"
+        clsPnWAPI.Metric = True
+        For Each c In {CondDB, CondDB_orig, clsPnWAPI.StructuresDB, StructuresDB_orig, SpeciesDB, PlantDB, ConstrDB}
+            c.Clear()
+        Next
+        api = New clsPnWAPI("blahblah")
+        api.pPnWDB = Path.Combine(dir, "pnwdb.xml")
+        api.LoadOpts()
+        PNWCommon.TrialMode = True
+        PNWCommon.ProfOpen = True
+        frm = New frmProfile
+        frm.Show()
+        Application.DoEvents()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        PNWCommon.TrialMode = True
+        For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Assembly Is GetType(frmProfile).Assembly).ToList()
+            If f IsNot frm Then f.Close()
+        Next
+        modProfile.dt_gnd.Rows.Clear()
+        modProfile.dt_profpoles.Rows.Clear()
+        frm.Close()
+    End Sub
+
+    ''' <summary>Answers each dialog: fills the pole array, accepts the rest (Yes or OK).</summary>
+    Private Shared Sub Accept(d As Form)
+        If TypeOf d Is frmPoleArray Then
+            Dim pa = CType(d, frmPoleArray)
+            pa.radType.Checked = True
+            pa.cmbType.SelectedItem = "W12.5-8"
+            pa.txtNum.Text = "3" : pa.txtCh.Text = "50" : pa.txtSpac.Text = "100"
+            ' clicked after the timer tick returns, so the array's own message box is answered too
+            pa.BeginInvoke(Sub()
+                               pa.cmdGo.PerformClick()
+                               pa.Close()
+                           End Sub)
+        Else
+            Press(d, If(AllControls(d).Any(Function(c) c.Text = "Yes"), "Yes", "OK"))
+        End If
+    End Sub
+
+    Private Shared Function MsgText(d As Form) As String
+        Dim f = d.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Return d.Text & ": " & If(f Is Nothing, "", CStr(f.GetValue(d)))
+    End Function
+
+    ''' <summary>New profile, ground by manual entry, three poles by the pole array, one segment of BANANA.</summary>
+    Private Function Build() As frmSegment
+        Answering(AddressOf Accept, Sub() frm.NewToolStripMenuItem.PerformClick())
+        frm.ManualEntryToolStripMenuItem.PerformClick()
+        Dim g = Application.OpenForms.OfType(Of frmGround)().Single()
+        Dim gnd = CType(g.dg1.DataSource, DataView).Table
+        For Each pt In {(0, 10), (100, 12), (200, 8), (300, 9)}
+            ' chainage/level ground: easting along the chainage, as the grid's row check sets it
+            gnd.Rows.Add(Nothing, Nothing, pt.Item1, pt.Item2, 5.5, 7.5, pt.Item1, 0)
+        Next
+        g.Close()
+        Answering(AddressOf Accept, Sub() frm.InsertPoleArrayToolStripMenuItem.PerformClick())
+        Dim sg As frmSegment = Nothing
+        Answering(AddressOf Accept, Sub()
+                                        frm.DetailsToolStripMenuItem.PerformClick()
+                                        sg = Application.OpenForms.OfType(Of frmSegment)().Single()
+                                        sg.BindingNavigatorAddNewItem.PerformClick()
+                                        sg.cmbStartPole.SelectedIndex = 0
+                                        sg.cmbFinishPole.SelectedIndex = sg.cmbFinishPole.Items.Count - 1
+                                        sg.cmbFinishPole_DropDownClosed(Nothing, Nothing)
+                                        sg.txtCondCode.Text = "BANANA"
+                                        sg.txtTens.Text = "10"
+                                        sg.cmbTens.Text = "%CBL"
+                                        ' the grid's include box for the everyday temperature
+                                        modProfile.dt_seg_temps.Select("label='Everyday'")(0)("include") = True
+                                        sg.SaveToolStripButton.PerformClick()
+                                    End Sub)
+        Return sg
+    End Function
+
+    Private Shared Function PoleRows() As String()
+        Return modProfile.dt_profpoles.Rows.Cast(Of DataRow).Select(Function(r) $"{r("ID")}@{r("Distance")}:{r("HeightAG")}").ToArray()
+    End Function
+
+    <Fact>
+    Public Sub NewProfileWithGroundPolesAndSegmentDrawsCircuitSagsFromSagCalc()
+        Build()
+        Assert.Equal({"P1@50:10.65", "P2@150:10.65", "P3@250:10.65"}, PoleRows())
+        Dim seg = modProfile.dt_segments.Rows(0)
+        Assert.Equal({"SS1", "BANANA", "10", "%CBL"}, {seg("strainsect"), seg("conductor"), seg("tension").ToString, seg("tensionunits")})
+        Dim ccts = Common_Variables.CCTsegs.Cast(Of CCTDetails).ToList()
+        ' two spans at each included temperature (75 and 15 degrees)
+        Assert.Equal(4, ccts.Count)
+        Assert.Equal({15.0F, 75.0F}, ccts.Select(Function(c) c.Temp).Distinct().OrderBy(Function(t) t).ToArray())
+        Dim stdten = CType(CondDB("BANANA"), CondParameters).CBL * 0.1F
+        For Each c In ccts
+            Dim span = c.Rch - c.Lch
+            Assert.Equal(100.0F, span)
+            Dim act = api.ActTensCalc(stdten, 100, c.Temp, "BANANA", 0, span, 0)
+            Assert.Equal(act, c.ActTens, 3)
+            Dim vd = Math.Abs(c.Ratt - c.Latt)
+            Assert.Contains(c.Sag, {Math.Round(api.SagCalc(act, api.CondLoad("BANANA", 0, span, 0), span, vd), 2),
+                                    Math.Round(api.SagCalc(act, api.CondLoad("BANANA", 0, span, 0), span, -vd), 2)})
+        Next
+        ' hotter wire sags more
+        Assert.True(ccts.First(Function(c) c.Temp = 75).Sag > ccts.First(Function(c) c.Temp = 15).Sag)
+    End Sub
+
+    <Fact>
+    Public Sub SavedProjectOpensBackAndOpenAndSaveAreRefusedInTrial()
+        Build()
+        Dim file = Path.Combine(NewTempDir(), "line.pnwx")
+        Dim seen = Answering(Sub(d) Press(d, "OK"), Sub()
+                                                        frm.OpenToolStripMenuItem.PerformClick()
+                                                        frm.SaveToolStripMenuItem.PerformClick()
+                                                    End Sub)
+        Assert.Equal(2, seen.Count)
+        Assert.All(seen, Sub(s) Assert.StartsWith("Trial|", s))
+
+        PNWCommon.TrialMode = False
+        frm.SaveFile(file)
+        Dim xml = XDocument.Load(file).Root
+        Assert.Equal("profile_project", xml.Name.LocalName)
+        Assert.Equal("1", xml.@ground_type)
+        Dim poles = PoleRows()
+        frm.ClearTheLot()
+        Assert.Empty(PoleRows())
+        frm.OpenFile(file)
+        Assert.Equal(poles, PoleRows())
+        Assert.Equal(4, modProfile.dt_gnd.Rows.Count)
+        Assert.Equal("BANANA", modProfile.dt_segments.Rows(0)("conductor"))
+        Assert.Equal(4, Common_Variables.CCTsegs.Count)
+    End Sub
+
+    <Fact>
+    Public Sub OpensAVersion6ProfileFile()
+        Dim file = Path.Combine(NewTempDir(), "old.pnw")
+        Dim pole = Function(id As String, dist As Integer) Enumerable.Range(0, 22).Select(
+            Function(k) $"{k}={Choose(Math.Min(k, 7) + 1, id, dist, "9", "11", "1.7", "0", "0", "")}").ToArray()
+        Dim lines As New List(Of String) From {"[general]", "type=profile", "ground=2", "proftype=2", "poles=2", "ccts=0", "ss=0", "cond=0",
+                                               "[ground]", "1=0,0,0,20,5.5,7.5,0,0,start", "2=0,0,120,24,5.5,7.5,120,0,end", "[poles]"}
+        For Each p In {("A", 10), ("B", 110)}
+            Dim base = If(p.Item1 = "A", 1, 23)
+            lines.AddRange(pole(p.Item1, p.Item2).Select(Function(kv, k) $"{base + k}={kv.Split("="c)(1)}"))
+            lines.Add($"{base + 13}=0")
+        Next
+        IO.File.WriteAllLines(file, lines)
+        frm.OpenFile(file)
+        Assert.Equal({"A@10:9", "B@110:9"}, PoleRows())
+        Assert.Equal({"0:20", "120:24"}, modProfile.dt_gnd.Rows.Cast(Of DataRow).Select(Function(r) $"{r("chainage")}:{r("level")}").ToArray())
+        Assert.Equal("Profile module :: old", frm.Text)
+    End Sub
+
+    <Fact>
+    Public Sub ClickAndDropAddsAPoleWhereTheCanvasIsClicked()
+        Build()
+        Common_Variables.DropPole = True
+        Dim canvas = frm.Controls.Cast(Of Control)().First(Function(c) c.GetType().Name = "CadWindow")
+        Dim chain As String = Nothing
+        Answering(Sub(d)
+                      Dim dp = CType(d, frmDropPole)
+                      chain = dp.txtChain.Text
+                      dp.txtID.Text = "D1"
+                      dp.BeginInvoke(Sub() dp.btnOK.PerformClick())
+                  End Sub,
+                  Sub() canvas.GetType().GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(
+                      canvas, {New MouseEventArgs(MouseButtons.Left, 1, canvas.Width * 2 \ 3, 5, 0)}))
+        Assert.NotNull(chain)
+        Dim row = modProfile.dt_profpoles.Select("ID='D1'").Single()
+        Assert.Equal(CSng(chain), CSng(row("Distance")))
+        Assert.Equal(10.65F, CSng(row("HeightAG")))
+        Assert.False(Common_Variables.DropPole)
+    End Sub
+
+    <Fact>
+    Public Sub UndoRestoresThePoleTableBeforeTheLastChange()
+        Build()
+        Dim before = PoleRows()
+        modProfile.dt_profpoles.Rows(1)("HeightAG") = 14
+        frm.RefreshProfile()
+        Assert.Contains("P2@150:14", PoleRows())
+        frm.UndoToolStripMenuItem.PerformClick()
+        Assert.Equal(before, PoleRows())
+    End Sub
+
+    <Fact>
+    Public Sub ConductorsNeedPolesFirst()
+        Dim seen = Answering(Sub(d) Press(d, "OK"), Sub() frm.DetailsToolStripMenuItem.PerformClick())
+        Assert.Equal({"Profile|OK"}, seen)
+        Assert.Empty(Application.OpenForms.OfType(Of frmSegment)())
+    End Sub
+End Class
