@@ -4,12 +4,12 @@ Imports System.Text.RegularExpressions
 Namespace ElectricalHelps
 
     ''' <summary>Strand make-up of a steel-reinforced aluminium conductor: outer (aluminium) and core (steel) layers.</summary>
-    Public Class ACSRCond
+    Public Structure ACSRCond
         Public Property CoreStrands As Integer
         Public Property CoreDiam As Single
         Public Property OuterStrands As Integer
         Public Property OuterDiam As Single
-    End Class
+    End Structure
 
     Public Module modElectricalHelps
 

@@ -534,7 +534,7 @@ Public Class frmRatings
     End Function
 
     Dim denom As Single
-    Dim ACSR0 As New ElectricalHelps.ACSRCond
+    Dim ACSR0 As ElectricalHelps.ACSRCond
     Private Sub DCACConversion()
         ' Linear resistance correction from 20 °C. With R = 0.1, alpha = 0.004 and Tc = 75, this
         ' gives 0.1 × 1.22 = 0.122.
