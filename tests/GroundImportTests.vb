@@ -22,8 +22,7 @@ Public Class GroundImportTests
                           Press(d, "Open")
                           Return
                       End If
-                      Dim msg = d.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                      If msg IsNot Nothing Then seen.Add(d.Text & "|" & CStr(msg.GetValue(d)))
+                      If MessageText(d) IsNot Nothing Then seen.Add(d.Text & "|" & MessageText(d))
                       For Each c In AllControls(d).Where(Function(x) fields IsNot Nothing AndAlso fields.ContainsKey(x.Name))
                           If TypeOf c Is RadioButton Then CType(c, RadioButton).Checked = True Else c.Text = fields(c.Name)
                       Next

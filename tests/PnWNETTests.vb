@@ -64,8 +64,7 @@ Public Class PnWNETTests
     Private Shared Function Told(act As Action, Optional answer As Action(Of Form) = Nothing) As List(Of String)
         Dim said As New List(Of String)
         Answering(Sub(d)
-                      Dim f = d.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                      said.Add(d.Text & "|" & If(f Is Nothing, "", CStr(f.GetValue(d))))
+                      said.Add(d.Text & "|" & If(MessageText(d), ""))
                       If answer Is Nothing Then Press(d, "OK") Else answer(d)
                   End Sub, act)
         Return said

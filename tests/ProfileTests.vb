@@ -92,6 +92,7 @@ Public Class ProfileTests
                                         ' the grid's include box for the everyday temperature
                                         modProfile.dt_seg_temps.Select("label='Everyday'")(0)("include") = True
                                         sg.SaveToolStripButton.PerformClick()
+                                        sg.Close()
                                     End Sub)
         Return sg
     End Function
@@ -117,8 +118,8 @@ Public Class ProfileTests
             Dim act = api.ActTensCalc(stdten, 100, c.Temp, "BANANA", 0, span, 0)
             Assert.Equal(act, c.ActTens, 3)
             Dim vd = Math.Abs(c.Ratt - c.Latt)
-            Assert.Contains(c.Sag, {Math.Round(api.SagCalc(act, api.CondLoad("BANANA", 0, span, 0), span, vd), 2),
-                                    Math.Round(api.SagCalc(act, api.CondLoad("BANANA", 0, span, 0), span, -vd), 2)})
+            Assert.Contains(c.Sag, {CSng(Math.Round(api.SagCalc(act, api.CondLoad("BANANA", 0, span, 0), span, vd), 2)),
+                                    CSng(Math.Round(api.SagCalc(act, api.CondLoad("BANANA", 0, span, 0), span, -vd), 2))})
         Next
         ' hotter wire sags more
         Assert.True(ccts.First(Function(c) c.Temp = 75).Sag > ccts.First(Function(c) c.Temp = 15).Sag)
@@ -179,6 +180,7 @@ Public Class ProfileTests
                       Dim dp = CType(d, frmDropPole)
                       chain = dp.txtChain.Text
                       dp.txtID.Text = "D1"
+                      dp.cmbType.SelectedItem = "W12.5-8"
                       dp.BeginInvoke(Sub() dp.btnOK.PerformClick())
                   End Sub,
                   Sub() canvas.GetType().GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(

@@ -34,7 +34,7 @@ Public Class StaysTests
     Friend Shared Function Said(run As Action) As List(Of String)
         Dim texts As New List(Of String)
         Answering(Sub(d)
-                      texts.Add(CStr(d.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)?.GetValue(d)))
+                      texts.Add(MessageText(d))
                       Press(d, "OK")
                   End Sub, run)
         Return texts

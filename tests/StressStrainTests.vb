@@ -59,9 +59,8 @@ Public Class StressStrainTests
     Private Shared Function Msgs(run As Action, Optional other As Action(Of Form) = Nothing) As List(Of String)
         Dim seen As New List(Of String)
         Answering(Sub(d)
-                      Dim f = d.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                      If f IsNot Nothing OrElse other Is Nothing Then
-                          If f IsNot Nothing Then seen.Add(d.Text & "|" & CStr(f.GetValue(d)))
+                      If MessageText(d) IsNot Nothing OrElse other Is Nothing Then
+                          If MessageText(d) IsNot Nothing Then seen.Add(d.Text & "|" & MessageText(d))
                           Press(d, "OK")
                       Else
                           other(d)

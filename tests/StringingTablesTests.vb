@@ -31,8 +31,7 @@ Public Class StringingTablesTests
         Try
             PNWCommon.modVarious.TrialMode = trial
             Answering(Sub(d)
-                          ' Mono's message box draws its text: read it from the box's field
-                          shown.Add(d.Text & "|" & CStr(d.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)?.GetValue(d)))
+                          shown.Add(d.Text & "|" & MessageText(d))
                           Press(d, "OK")
                       End Sub, Sub() btn.PerformClick())
             Return shown

@@ -27,6 +27,11 @@ Public Module Ui
         Return seen
     End Function
 
+    ''' <summary>The text of a message box: Mono's box draws it and keeps it in a private field.</summary>
+    Public Function MessageText(dlg As Form) As String
+        Return CStr(dlg.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(dlg))
+    End Function
+
     ''' <summary>Closes a dialog by pressing the button whose text is given (OK, Yes, No, Cancel, ...).</summary>
     Public Sub Press(dlg As Form, buttonText As String)
         Dim btn = AllControls(dlg).OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = buttonText)
