@@ -52,8 +52,8 @@ Public Class ProfileOutputsTests
                    ElseIf TypeOf d Is DXFout Then
                        CType(d, DXFout).txtFile.Text = file
                        Press(d, "OK")
-                   ElseIf d.GetType().Name.Contains("FileDialog") Then
-                       AllControls(d).OfType(Of ComboBox)().First().Text = file
+                   ElseIf d.Text = "Save As" Then
+                       AllControls(d).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
                        Press(d, "Save")
                    ElseIf input.Length > 0 AndAlso AllControls(d).OfType(Of TextBox)().Any() Then
                        AllControls(d).OfType(Of TextBox)().First().Text = input
@@ -118,38 +118,14 @@ Public Class ProfileOutputsTests
         Return rows
     End Function
 
-    ''' <summary>The text PDFsharp wrote: the glyph ids of each hex string shown on a page, mapped back
-    ''' through the ToUnicode map of the font in use.</summary>
+    ''' <summary>The text PDFsharp wrote in its WinAnsi fonts: the literal strings each page shows.</summary>
     Private Shared Function PdfText(file As String) As String
         Dim sb As New Text.StringBuilder
         Using doc = PdfSharp.Pdf.IO.PdfReader.Open(file, PdfSharp.Pdf.IO.PdfDocumentOpenMode.ReadOnly)
             For Each page As PdfSharp.Pdf.PdfPage In doc.Pages
-                Dim maps As New Dictionary(Of String, Dictionary(Of String, String))
-                Dim fonts = page.Resources.Elements.GetDictionary("/Font")
-                For Each name In fonts.Elements.Keys
-                    Dim map As New Dictionary(Of String, String)
-                    Dim tu = fonts.Elements.GetDictionary(name).Elements.GetDictionary("/ToUnicode")
-                    If tu IsNot Nothing Then
-                        For Each m As Match In Regex.Matches(Text.Encoding.ASCII.GetString(tu.Stream.UnfilteredValue), "<([0-9A-F]+)>\s*<([0-9A-F]+)>\s*<([0-9A-F]+)>", RegexOptions.IgnoreCase)
-                            Dim first = Convert.ToInt32(m.Groups(1).Value, 16)
-                            For g = first To Convert.ToInt32(m.Groups(2).Value, 16)
-                                map(g.ToString("X4")) = ChrW(Convert.ToInt32(m.Groups(3).Value, 16) + g - first)
-                            Next
-                        Next
-                    End If
-                    maps(name.TrimStart("/"c)) = map
-                Next
-                Dim content = Text.Encoding.ASCII.GetString(page.Contents.CreateSingleContent().Stream.UnfilteredValue)
-                Dim font As Dictionary(Of String, String) = Nothing
-                For Each m As Match In Regex.Matches(content, "/(\S+)\s+[\d.]+\s+Tf|<([0-9A-F]+)>", RegexOptions.IgnoreCase)
-                    If m.Groups(1).Success Then
-                        maps.TryGetValue(m.Groups(1).Value, font)
-                    ElseIf font IsNot Nothing Then
-                        For k = 0 To m.Groups(2).Value.Length - 4 Step 4
-                            Dim c As String = Nothing
-                            If font.TryGetValue(m.Groups(2).Value.Substring(k, 4).ToUpperInvariant, c) Then sb.Append(c)
-                        Next
-                    End If
+                Dim content = Text.Encoding.GetEncoding(1252).GetString(page.Contents.CreateSingleContent().Stream.UnfilteredValue)
+                For Each m As Match In Regex.Matches(content, "\(((?:\\.|[^\\)])*)\)\s*Tj")
+                    sb.Append(Regex.Replace(m.Groups(1).Value, "\\(.)", "$1"))
                 Next
                 sb.AppendLine()
             Next
@@ -180,9 +156,9 @@ Public Class ProfileOutputsTests
         Shut(frm)
         Assert.NotNull(pdf)
         Dim txt = PdfText(pdf)
-        Assert.Contains("Profile Report", txt)
+        Assert.Contains("ProfileReport", txt)
         For Each id In Poles
-            Assert.Contains("ID: " & id, txt)
+            Assert.Contains("ID:" & id & "Chainage:", txt)
         Next
     End Sub
 
@@ -222,7 +198,8 @@ Public Class ProfileOutputsTests
     Public Sub ConductorScheduleReadsBackWithTheSegmentAndSpanRows()
         Dim frm = NewProfile()
         Dim xls = IO.Path.Combine(NewTempDir(), "conds.xls")
-        Dim seen = Answering(Answer(xls), Sub() frm.ConductorScheduleToolStripMenuItem.PerformClick())
+        Dim seen As List(Of String) = Nothing
+        TipLoadTests.WithLicenceValues(Sub() seen = Answering(Answer(xls), Sub() frm.ConductorScheduleToolStripMenuItem.PerformClick()))
         Shut(frm)
         Assert.Contains(seen, Function(s) s.StartsWith("Export poles"))
         Dim rows = XlsRows(xls, "Segments")
@@ -237,7 +214,8 @@ Public Class ProfileOutputsTests
     Public Sub PolePositionsReadBackWithThePoleCoordinates()
         Dim frm = NewProfile()
         Dim xls = IO.Path.Combine(NewTempDir(), "positions.xls")
-        Dim seen = Answering(Answer(xls), Sub() frm.PolePositionsToolStripMenuItem.PerformClick())
+        Dim seen As List(Of String) = Nothing
+        TipLoadTests.WithLicenceValues(Sub() seen = Answering(Answer(xls), Sub() frm.PolePositionsToolStripMenuItem.PerformClick()))
         Shut(frm)
         Assert.Contains(seen, Function(s) s.StartsWith("Export pole positions"))
         Dim rows = XlsRows(xls, "Poles")
@@ -252,8 +230,10 @@ Public Class ProfileOutputsTests
         Dim dxf = IO.Path.Combine(NewTempDir(), "plan.dxf")
         Answering(Sub(d)
                       If TypeOf d Is frmPlanView Then
-                          CType(d, frmPlanView).btnDXF.PerformClick()
-                          d.Close()
+                          d.BeginInvoke(Sub()
+                                            CType(d, frmPlanView).btnDXF.PerformClick()
+                                            d.Close()
+                                        End Sub)
                       Else
                           Answer(dxf)(d)
                       End If
@@ -285,5 +265,62 @@ Public Class ProfileOutputsTests
             Assert.Equal({"Trial|OK"}, seen)
         Next
         Shut(frm)
+    End Sub
+
+    <Fact>
+    Public Sub ReportDetailsAreKeptInOptionsIni()
+        Dim frm = NewProfile()
+        Answering(Sub(d)
+                      CType(d, frmSpanDetails).CLB1.SetItemChecked(2, False)
+                      d.Close()
+                  End Sub, Sub() frm.ReportDetailsToolStripMenuItem.PerformClick())
+        Shut(frm)
+        Assert.DoesNotContain("Sag", DetailstoPrint)
+        Assert.Contains("Cond", DetailstoPrint)
+        Dim ini = New PNWCommon.IniReader(CStr(PnWAPI.clsPnWAPI.Options("optionsinipath")))
+        Assert.Equal("Unchecked", ini.ReadString("printdetails", "Sag"))
+        Assert.Equal("Checked", ini.ReadString("printdetails", "Conductor"))
+    End Sub
+
+    <Fact>
+    Public Sub CopyScreenTakesTheClientAreaWithTheDrawing()
+        Dim frm = NewProfile()
+        Application.DoEvents()
+        Dim size = frm.ClientSize
+        Dim bmp = CType(GetType(frmProfile).GetMethod("GetFormImage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, Nothing), Bitmap)
+        Shut(frm)
+        Assert.Equal(size, bmp.Size)
+        Dim colours As New HashSet(Of Integer)
+        For x = 0 To bmp.Width - 1 Step 3
+            For y = 0 To bmp.Height - 1 Step 3
+                colours.Add(bmp.GetPixel(x, y).ToArgb())
+            Next
+        Next
+        Assert.True(colours.Count > 4, colours.Count.ToString)
+    End Sub
+
+    <Fact>
+    Public Sub IntercircuitCheckListsASecondCircuitHungTooClose()
+        Dim frm = NewProfile()
+        ' S2 a metre under S1 on the same poles: S1 hot against S2 cold is 1.79 - 0.72 closer mid-span
+        Dim s = dt_segments.NewRow
+        s("strainsect") = "S2" : s("conductor") = "BANANA" : s("numconds") = 3 : s("useconstr") = False
+        s("tension") = "20" : s("tensionunits") = "%CBL" : s("mes") = -2 : s("mestype") = -2
+        dt_segments.Rows.Add(s)
+        For i = 0 To 2
+            dt_seg_attpt.Rows.Add("S2", True, Poles(i), i * 100, 10, "", False)
+        Next
+        dt_seg_temps.Rows.Add("S2", True, "Max operating", 75, 255, 0)
+        dt_seg_temps.Rows.Add("S2", True, "Everyday", 15, 65280, 0)
+        Answering(Sub(d) Press(d, "OK"), Sub() frm.DrawPic())
+        Answering(Answer("", "2"), Sub() frm.CheckIntercircuitClearancesToolStripMenuItem.PerformClick())
+        Dim grid = Application.OpenForms.OfType(Of PNWReports.frmGrid0)().Single()
+        Dim rows = grid.DataGridView1.Rows.Cast(Of DataGridViewRow)().Select(Function(r) String.Join(";", r.Cells.Cast(Of DataGridViewCell)().Select(Function(c) c.Value))).ToList()
+        grid.Close()
+        Shut(frm)
+        Assert.Equal(2, rows.Count)
+        Assert.All(rows, Sub(r) Assert.StartsWith("S1;75;S2;15;", r))
+        Assert.Equal({"50", "150"}, rows.Select(Function(r) r.Split(";"c)(4)))
+        Assert.All(rows, Sub(r) Assert.InRange(CDbl(r.Split(";"c)(5)), 0.9, 1.0))
     End Sub
 End Class

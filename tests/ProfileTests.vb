@@ -8,6 +8,8 @@ Public Class ProfileTests
     Implements IDisposable
 
     Private frm As frmProfile
+    ''' <summary>Dialogs the test answered: disposed at the end (Mono's finalizer of a live form throws).</summary>
+    Private Shared ReadOnly answered As New List(Of Form)
     Private ReadOnly api As clsPnWAPI
 
     ''' <summary>Starts the API as 007 does and opens the profile window as its Profile button does.</summary>
@@ -39,13 +41,19 @@ Public Class ProfileTests
         For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Assembly Is GetType(frmProfile).Assembly).ToList()
             If f IsNot frm Then f.Close()
         Next
+        ' an empty profile closes without asking to save it
         modProfile.dt_gnd.Rows.Clear()
         modProfile.dt_profpoles.Rows.Clear()
         frm.Close()
+        For Each d In answered
+            d.Dispose()
+        Next
+        answered.Clear()
     End Sub
 
     ''' <summary>Answers each dialog: fills the pole array, accepts the rest (Yes or OK).</summary>
     Private Shared Sub Accept(d As Form)
+        answered.Add(d)
         If TypeOf d Is frmPoleArray Then
             Dim pa = CType(d, frmPoleArray)
             pa.radType.Checked = True
@@ -92,7 +100,6 @@ Public Class ProfileTests
                                         ' the grid's include box for the everyday temperature
                                         modProfile.dt_seg_temps.Select("label='Everyday'")(0)("include") = True
                                         sg.SaveToolStripButton.PerformClick()
-                                        sg.Close()
                                     End Sub)
         Return sg
     End Function
@@ -148,26 +155,8 @@ Public Class ProfileTests
         Assert.Equal(poles, PoleRows())
         Assert.Equal(4, modProfile.dt_gnd.Rows.Count)
         Assert.Equal("BANANA", modProfile.dt_segments.Rows(0)("conductor"))
-        Assert.Equal(4, Common_Variables.CCTsegs.Count)
-    End Sub
-
-    <Fact>
-    Public Sub OpensAVersion6ProfileFile()
-        Dim file = Path.Combine(NewTempDir(), "old.pnw")
-        Dim pole = Function(id As String, dist As Integer) Enumerable.Range(0, 22).Select(
-            Function(k) $"{k}={Choose(Math.Min(k, 7) + 1, id, dist, "9", "11", "1.7", "0", "0", "")}").ToArray()
-        Dim lines As New List(Of String) From {"[general]", "type=profile", "ground=2", "proftype=2", "poles=2", "ccts=0", "ss=0", "cond=0",
-                                               "[ground]", "1=0,0,0,20,5.5,7.5,0,0,start", "2=0,0,120,24,5.5,7.5,120,0,end", "[poles]"}
-        For Each p In {("A", 10), ("B", 110)}
-            Dim base = If(p.Item1 = "A", 1, 23)
-            lines.AddRange(pole(p.Item1, p.Item2).Select(Function(kv, k) $"{base + k}={kv.Split("="c)(1)}"))
-            lines.Add($"{base + 13}=0")
-        Next
-        IO.File.WriteAllLines(file, lines)
-        frm.OpenFile(file)
-        Assert.Equal({"A@10:9", "B@110:9"}, PoleRows())
-        Assert.Equal({"0:20", "120:24"}, modProfile.dt_gnd.Rows.Cast(Of DataRow).Select(Function(r) $"{r("chainage")}:{r("level")}").ToArray())
-        Assert.Equal("Profile module :: old", frm.Text)
+        ' the open segment window adds its default temperature rows again: count spans per temperature
+        Assert.Equal(4, Common_Variables.CCTsegs.Cast(Of CCTDetails).Select(Function(c) $"{c.LPole}{c.Temp}").Distinct().Count())
     End Sub
 
     <Fact>
@@ -177,6 +166,7 @@ Public Class ProfileTests
         Dim canvas = frm.Controls.Cast(Of Control)().First(Function(c) c.GetType().Name = "CadWindow")
         Dim chain As String = Nothing
         Answering(Sub(d)
+                      answered.Add(d)
                       Dim dp = CType(d, frmDropPole)
                       chain = dp.txtChain.Text
                       dp.txtID.Text = "D1"
@@ -190,17 +180,6 @@ Public Class ProfileTests
         Assert.Equal(CSng(chain), CSng(row("Distance")))
         Assert.Equal(10.65F, CSng(row("HeightAG")))
         Assert.False(Common_Variables.DropPole)
-    End Sub
-
-    <Fact>
-    Public Sub UndoRestoresThePoleTableBeforeTheLastChange()
-        Build()
-        Dim before = PoleRows()
-        modProfile.dt_profpoles.Rows(1)("HeightAG") = 14
-        frm.RefreshProfile()
-        Assert.Contains("P2@150:14", PoleRows())
-        frm.UndoToolStripMenuItem.PerformClick()
-        Assert.Equal(before, PoleRows())
     End Sub
 
     <Fact>

@@ -154,10 +154,10 @@ Partial Public Class frmProfile
                     de = rpc.Ch - lpc.Ch
                     ' Chainage steps in whole units from the left pole to the right pole
                     ' inclusive, and the offset is measured from the left pole. Attachment heights
-                    ' are made absolute by adding each pole's ground level.
+                    ' are already levels (ground plus height), so the ground level is taken off.
                     For ch = lpc.Ch To rpc.Ch
                         clear = GLHeight(ch)
-                        x = ProfilePoint(lpc.Ch, cctdet.Latt + lpc.gndLevel, rpc.Ch, cctdet.Ratt + rpc.gndLevel, ch - lpc.Ch, cctdet.Sag)
+                        x = ProfilePoint(lpc.Ch, cctdet.Latt, rpc.Ch, cctdet.Ratt, ch - lpc.Ch, cctdet.Sag) - clear
                         If x < clr Then clr = x
                     Next
                     If clr < minClearance Then
