@@ -302,13 +302,13 @@ Public Class ProfileOutputsTests
     <Fact>
     Public Sub IntercircuitCheckListsASecondCircuitHungTooClose()
         Dim frm = NewProfile()
-        ' S2 a metre under S1 on the same poles: S1 hot against S2 cold is 1.79 - 0.72 closer mid-span
+        ' S2 1.5 m under S1 on the same poles: S1 hot (sag 1.79) over S2 cold (0.72) leaves 0.43 m mid-span
         Dim s = dt_segments.NewRow
         s("strainsect") = "S2" : s("conductor") = "BANANA" : s("numconds") = 3 : s("useconstr") = False
         s("tension") = "20" : s("tensionunits") = "%CBL" : s("mes") = -2 : s("mestype") = -2
         dt_segments.Rows.Add(s)
         For i = 0 To 2
-            dt_seg_attpt.Rows.Add("S2", True, Poles(i), i * 100, 10, "", False)
+            dt_seg_attpt.Rows.Add("S2", True, Poles(i), i * 100, 9.5, "", False)
         Next
         dt_seg_temps.Rows.Add("S2", True, "Max operating", 75, 255, 0)
         dt_seg_temps.Rows.Add("S2", True, "Everyday", 15, 65280, 0)
@@ -321,6 +321,6 @@ Public Class ProfileOutputsTests
         Assert.Equal(2, rows.Count)
         Assert.All(rows, Sub(r) Assert.StartsWith("S1;75;S2;15;", r))
         Assert.Equal({"50", "150"}, rows.Select(Function(r) r.Split(";"c)(4)))
-        Assert.All(rows, Sub(r) Assert.InRange(CDbl(r.Split(";"c)(5)), 0.9, 1.0))
+        Assert.All(rows, Sub(r) Assert.InRange(CDbl(r.Split(";"c)(5)), 0.4, 0.46))
     End Sub
 End Class

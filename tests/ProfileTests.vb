@@ -104,6 +104,24 @@ Public Class ProfileTests
         Return sg
     End Function
 
+    ''' <summary>Pumps messages until the drawing's background workers have posted their results
+    ''' (xunit waits for them after the test; with no dialog shown nothing else pumps).</summary>
+    Private Shared Sub Settle()
+        For i = 1 To 30
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        Next
+    End Sub
+
+    ''' <summary>Records a pick as a canvas click does (frmProfile.SaveSel).</summary>
+    Private Sub Pick(type As String, x As Single, Optional cct As CCTDetails = Nothing)
+        GetType(frmProfile).GetMethod("SaveSel", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, {type, x, cct})
+    End Sub
+
+    Private Shared Function Span15() As CCTDetails
+        Return Common_Variables.CCTsegs.Cast(Of CCTDetails).First(Function(c) c.Temp = 15 AndAlso c.Lch = 50)
+    End Function
+
     Private Shared Function PoleRows() As String()
         Return modProfile.dt_profpoles.Rows.Cast(Of DataRow).Select(Function(r) $"{r("ID")}@{r("Distance")}:{r("HeightAG")}").ToArray()
     End Function
@@ -187,5 +205,112 @@ Public Class ProfileTests
         Dim seen = Answering(Sub(d) Press(d, "OK"), Sub() frm.DetailsToolStripMenuItem.PerformClick())
         Assert.Equal({"Profile|OK"}, seen)
         Assert.Empty(Application.OpenForms.OfType(Of frmSegment)())
+    End Sub
+    <Fact>
+    Public Sub UndoRestoresThePoleTableBeforeTheLastChange()
+        modProfile.UndoCollection.Clear()
+        Build()
+        Dim before = PoleRows()
+        modProfile.dt_profpoles.Rows(1)("HeightAG") = 14
+        frm.RefreshProfile()
+        Assert.Contains("P2@150:14", PoleRows())
+        frm.UndoToolStripMenuItem.PerformClick()
+        Assert.Equal(before, PoleRows())
+    End Sub
+
+
+    <Fact>
+    Public Sub OpensAVersion6ProfileFile()
+        Dim file = Path.Combine(NewTempDir(), "old.pnw")
+        Dim lines As New List(Of String) From {"[general]", "type=profile", "ground=2", "proftype=2", "poles=2", "ccts=0", "ss=0", "cond=0",
+                                               "[ground]", "1=0,0,0,20,5.5,7.5,0,0,start", "2=0,0,120,24,5.5,7.5,120,0,end", "[poles]"}
+        ' 22 keys a pole: id, distance, height, length, sunk, easting, northing, ..., 13 constructions
+        For Each p In {(1, "A", 10), (23, "B", 110)}
+            Dim vals = {p.Item2, CStr(p.Item3), "9", "11", "1.7", CStr(p.Item3), "0", "", "", "", "", "", "", "0"}
+            lines.AddRange(vals.Select(Function(v, k) $"{p.Item1 + k}={v}"))
+        Next
+        IO.File.WriteAllLines(file, lines)
+        Dim seen = Answering(Sub(d)
+                                 Press(d, "OK")
+                             End Sub, Sub() frm.OpenFile(file))
+        Settle()
+        Assert.Empty(seen)
+        Assert.Equal({"A@10:9", "B@110:9"}, PoleRows())
+        Assert.Equal({"0:20", "120:24"}, modProfile.dt_gnd.Rows.Cast(Of DataRow).Select(Function(r) $"{r("chainage")}:{r("level")}").ToArray())
+        Assert.Equal("Profile module :: old", frm.Text)
+    End Sub
+
+
+    <Fact>
+    Public Sub GroundIsImportedThroughTheChosenPlugIn()
+        Dim file = Path.Combine(NewTempDir(), "points.txt")
+        IO.File.WriteAllText(file, String.Join(vbCrLf, "X" & vbTab & "Y" & vbTab & "Z" & vbTab & "ID" & vbTab & "Ht" & vbTab & "Len",
+                                               "0" & vbTab & "0" & vbTab & "10" & vbTab & "P1" & vbTab & "9" & vbTab & "11",
+                                               "30" & vbTab & "40" & vbTab & "12" & vbTab & "P2" & vbTab & "10" & vbTab & "",
+                                               "30" & vbTab & "100" & vbTab & "11") & vbCrLf)
+        Dim plugins As String() = Nothing
+        Answering(Sub(d)
+                      answered.Add(d)
+                      Dim name = AllControls(d).OfType(Of ComboBox)().FirstOrDefault(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
+                      If TypeOf d Is frmGndList Then
+                          Dim gl = CType(d, frmGndList)
+                          plugins = gl.ListBox1.Items.Cast(Of String).ToArray()
+                          gl.ListBox1.SelectedItem = plugins.First(Function(x) x.Contains("easting/northing"))
+                          gl.btnOK.PerformClick()
+                      ElseIf name IsNot Nothing AndAlso AllControls(d).Any(Function(c) c.Text.Replace("&", "") = "Open") Then
+                          answered.Remove(d)
+                          name.Text = file
+                          Press(d, "Open")
+                      Else
+                          Press(d, If(AllControls(d).Any(Function(c) c.Text = "Yes"), "Yes", "OK"))
+                      End If
+                  End Sub, Sub() frm.ImportGndDataMenuItem.PerformClick())
+        Settle()
+        ' one entry per import_*.dll beside the program
+        Assert.Equal(4, plugins.Length)
+        Assert.Equal({"0:10", "50:12", "110:11"}, modProfile.dt_gnd.Rows.Cast(Of DataRow).Select(Function(r) $"{r("chainage")}:{r("level")}").ToArray())
+        Assert.Equal({"P1@0:9", "P2@50:10"}, PoleRows())
+    End Sub
+
+    <Fact>
+    Public Sub RetensionSpanSetsTheTensionThatGivesTheTargetClearance()
+        Build()
+        Settle()
+        Dim cct = Span15()
+        Dim clear = Function(c As CCTDetails) modProfile.ProfilePoint(c.Lch, c.Latt, c.Rch, c.Ratt, 100 - c.Lch, c.Sag) - modProfile.GLHeight(100)
+        Dim target = CSng(Math.Round(clear(cct) + 1, 2))
+        Pick("cct", 100, cct)
+        Dim seen = Answering(Sub(d)
+                                 answered.Add(d)
+                                 If TypeOf d Is frmRetension Then
+                                     Dim r = CType(d, frmRetension)
+                                     r.txtNew.Text = CStr(target)
+                                     r.Button1.PerformClick()
+                                 Else
+                                     Press(d, "OK")
+                                 End If
+                             End Sub, Sub() frm.RetensionSpanToolStripMenuItem.PerformClick())
+        Settle()
+        Assert.Equal(2, seen.Count)
+        Assert.StartsWith("Retension|", seen(1))
+        ' less sag for more clearance: a higher tension
+        Assert.True(CSng(modProfile.dt_segments.Rows(0)("tension")) > 10)
+        Assert.Equal(target, clear(Span15()), 1)
+    End Sub
+
+    <Fact>
+    Public Sub MeasureGivesTheClearanceBetweenAGroundPickAndACircuitPick()
+        Build()
+        Settle()
+        Dim cct = Span15()
+        Pick("ground", 100)
+        Pick("cct", 100, cct)
+        frm.MeasureToolStripMenuItem.PerformClick()
+        Dim sagH = modProfile.ProfilePoint(cct.Lch, cct.Latt, cct.Rch, cct.Ratt, 100 - cct.Lch, cct.Sag)
+        Assert.StartsWith($"Vertical spacing of {Math.Round(Math.Abs(sagH - modProfile.GLHeight(100)), 2)} @ chainage 100", frm.lblInfo2.Text)
+        ' two circuits that do not overlap
+        Pick("cct", 200, Common_Variables.CCTsegs.Cast(Of CCTDetails).First(Function(c) c.Lch = 150))
+        Dim seen = Answering(Sub(d) Press(d, "OK"), Sub() frm.MeasureToolStripMenuItem.PerformClick())
+        Assert.Equal({"Measure|OK"}, seen)
     End Sub
 End Class
