@@ -37,14 +37,21 @@ Public Class ProfileTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        Settle()
         PNWCommon.TrialMode = True
-        For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Assembly Is GetType(frmProfile).Assembly).ToList()
-            If f IsNot frm Then f.Close()
-        Next
-        ' an empty profile closes without asking to save it
-        modProfile.dt_gnd.Rows.Clear()
-        modProfile.dt_profpoles.Rows.Clear()
-        frm.Close()
+        ' the windows close without saving what the test changed
+        Answering(Sub(d)
+                      answered.Add(d)
+                      Press(d, "No")
+                  End Sub, Sub()
+                               For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Assembly Is GetType(frmProfile).Assembly).ToList()
+                                   If f IsNot frm Then f.Close()
+                               Next
+                               ' an empty profile closes without asking to save it
+                               modProfile.dt_gnd.Rows.Clear()
+                               modProfile.dt_profpoles.Rows.Clear()
+                               frm.Close()
+                           End Sub)
         For Each d In answered
             d.Dispose()
         Next
@@ -101,6 +108,7 @@ Public Class ProfileTests
                                         modProfile.dt_seg_temps.Select("label='Everyday'")(0)("include") = True
                                         sg.SaveToolStripButton.PerformClick()
                                     End Sub)
+        Settle()
         Return sg
     End Function
 
@@ -214,7 +222,9 @@ Public Class ProfileTests
         modProfile.dt_profpoles.Rows(1)("HeightAG") = 14
         frm.RefreshProfile()
         Assert.Contains("P2@150:14", PoleRows())
+        Settle()
         frm.UndoToolStripMenuItem.PerformClick()
+        Settle()
         Assert.Equal(before, PoleRows())
     End Sub
 
@@ -255,7 +265,7 @@ Public Class ProfileTests
                       If TypeOf d Is frmGndList Then
                           Dim gl = CType(d, frmGndList)
                           plugins = gl.ListBox1.Items.Cast(Of String).ToArray()
-                          gl.ListBox1.SelectedItem = plugins.First(Function(x) x.Contains("easting/northing"))
+                          gl.ListBox1.SelectedItem = plugins.First(Function(x) x.EndsWith("pole/segments data"))
                           gl.btnOK.PerformClick()
                       ElseIf name IsNot Nothing AndAlso AllControls(d).Any(Function(c) c.Text.Replace("&", "") = "Open") Then
                           answered.Remove(d)
