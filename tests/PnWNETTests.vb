@@ -493,7 +493,7 @@ Public Class PnWNETTests
         Dim front As New frmFront
         front.Show()
         Dim seen = Told(Sub() front.AboutToolStripMenuItem.PerformClick())
-        Assert.Contains(seen, Function(s) s.StartsWith("Poles 'n' Wires|Poles 'n' Wires 7") AndAlso s.Contains("Version 7.0.0.0"))
+        Assert.Contains(seen, Function(s) s.StartsWith("Poles 'n' Wires|Poles 'n' Wires 7") AndAlso s.Contains("Version " & Reflection.Assembly.GetEntryAssembly().GetName().Version.ToString()))  ' the running program's version
 
         ' Email Support: a zip of pnw.ini, the database and the version log goes to the mail stand-in
         Dim before = Directory.GetFiles(Path.GetTempPath(), "mail_*.eml").ToList()
