@@ -488,6 +488,29 @@ Public Class PnWNETTests
     End Sub
 
     <Fact>
+    Public Sub AProjectNamedOnTheCommandLineByItsAbsolutePathOpens()
+        Program()
+        TrialMode = False   ' saving a tip-load project is refused in trial mode
+        Try
+            Dim file = Path.Combine(NewTempDir(), "job.pnwx")
+            Dim tip As TipLoadModele.frmTipLoad = Nothing
+            Told(Sub()
+                     tip = New TipLoadModele.frmTipLoad
+                     tip.Show()
+                 End Sub)
+            tip.txtID.Text = "Pole 7"
+            Told(Sub() tip.SaveToolStripMenuItem.PerformClick(), FileThenOK(file))
+            tip.Close()
+            Dim front As New frmFront With {.aFiletoOpen = file}   ' as Start sets it from the command line
+            Told(Sub() front.Show())
+            Assert.Equal("Pole 7", Application.OpenForms.OfType(Of TipLoadModele.frmTipLoad)().Last().txtID.Text)
+        Finally
+            TrialMode = True
+            CloseAll()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AboutEmailSupportAndOpenFromTheHelpAndFileMenus()
         Program()
         Dim front As New frmFront

@@ -55,10 +55,10 @@ Public Class frmFront
         Dim ModTipTestingEXE As Boolean = False 'used to make the "batchtipload" menu item invisible for tipload when running from VS. Tipload only was released May 2019
         If LicColl.Contains("batchtipload") Or ModTipTestingEXE Then BatchTiploadToolStripMenuItem.Visible = True
         If aFiletoOpen.Length > 0 Then
-            ' A batch argument starts with "/" and holds fields separated by "$$". Field 1 is the
-            ' Excel file and field 2 is the database file, so "/x$$a.xlsx$$b.mdb" gives a.xlsx and
-            ' b.mdb. Field 0 is ignored, and fewer than three fields throws.
-            If aFiletoOpen.StartsWith("/") Then 'from batch run
+            ' A batch argument, as Start builds it from /ps, starts with "/ps$$" and holds fields
+            ' separated by "$$". Field 1 is the Excel file and field 2 is the database file, so
+            ' "/ps$$a.xlsx$$b.mdb" gives a.xlsx and b.mdb. Any other name is a file to open.
+            If aFiletoOpen.StartsWith("/ps$$") Then 'from batch run
                 Dim sSplit = Split(aFiletoOpen, "$$")
                 ' The form is shown and then hidden so that its Load runs before the batch
                 ' properties are set. DoEvents lets the pending window messages finish first.
