@@ -511,6 +511,21 @@ Public Class PnWNETTests
     End Sub
 
     <Fact>
+    Public Sub FileExitWithAProfileOpenAsksOnceAndCancelKeepsTheProgramOpen()
+        Program()
+        Dim front As New frmFront
+        front.Show()
+        front.btnProfile.PerformClick()
+        Dim seen = Told(Sub() front.CloseToolStripMenuItem.PerformClick(), Sub(d) Press(d, "Cancel"))
+        Assert.Equal({"Profile|Do you want to save the profile?"}, seen)
+        Assert.True(front.Visible)
+        seen = Told(Sub() front.CloseToolStripMenuItem.PerformClick(), Sub(d) Press(d, "No"))
+        Assert.Equal({"Profile|Do you want to save the profile?"}, seen)
+        Assert.True(front.IsDisposed)
+        CloseAll()
+    End Sub
+
+    <Fact>
     Public Sub AboutEmailSupportAndOpenFromTheHelpAndFileMenus()
         Program()
         Dim front As New frmFront

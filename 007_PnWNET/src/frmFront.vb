@@ -16,8 +16,9 @@ Public Class frmFront
     ''' </summary>
     Friend aFiletoOpen As String = ""
     Private Sub frmFront_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' Cancel on any open profile form keeps the whole application open.
-        For Each f In Application.OpenForms
+        ' Cancel on any open profile form keeps the whole application open. The loop runs over a
+        ' copy, as a message box joins Application.OpenForms under Mono.
+        For Each f In New ArrayList(Application.OpenForms)
             If f.name = "frmprofile" Then
                 Select Case MsgBox("Do you want to save the profile?", MsgBoxStyle.YesNoCancel, "Profile")
                     Case MsgBoxResult.Yes
@@ -265,7 +266,7 @@ Public Class frmFront
             frm.Show()
             If sFile.Length > 0 Then frm.OpenFile(sFile)
         Else
-            For Each f In Application.OpenForms
+            For Each f In New ArrayList(Application.OpenForms)
                 If f.Name = "frmprofile" Then
                     ' Setting TopMost true and then false raises the form above others without
                     ' keeping it pinned there.
