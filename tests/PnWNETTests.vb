@@ -396,7 +396,7 @@ Public Class PnWNETTests
         Dim xls = Path.Combine(dir, "survey.xls"), dxf = Path.Combine(dir, "survey.dxf")
         Dim wb As New NPOI.HSSF.UserModel.HSSFWorkbook
         Dim sh = wb.CreateSheet("Sheet1")
-        Dim cells = {New Object() {"x", "y", "z", "station"}, New Object() {"m", "m", "m", ""}, New Object() {100.0, 200.0, 5.0, "S1"}, New Object() {110.0, 205.0, 6.5, "S2"}}
+        Dim cells = {New Object() {"x", "y", "z", "station"}, New Object() {100.0, 200.0, 5.0, "S1"}, New Object() {110.0, 205.0, 6.5, "S2"}, New Object() {120.0, 210.0, 7.0, "S3"}}
         For i = 0 To cells.Length - 1
             Dim row = sh.CreateRow(i)
             For j = 0 To 3
@@ -415,9 +415,10 @@ Public Class PnWNETTests
                         End Sub)
         Assert.Contains(seen, Function(s) s.StartsWith("Survey to DXF|Finished"))
         Dim drawing = File.ReadAllText(dxf)
-        Assert.Equal(2, System.Text.RegularExpressions.Regex.Matches(drawing, "\bPOINT\b").Count)
-        Assert.Contains("S1", drawing)
-        Assert.Contains("S2", drawing)
+        Assert.Equal(3, System.Text.RegularExpressions.Regex.Matches(drawing, "\bPOINT\b").Count)
+        For Each station In {"S1", "S2", "S3"}
+            Assert.Contains(station, drawing)
+        Next
         Assert.Contains("110.5", drawing)   ' the label of S2 stands 0.5 along x from its point
         front.Close()
     End Sub

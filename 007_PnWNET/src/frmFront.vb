@@ -569,7 +569,7 @@ Public Class frmFront
             dxf.Create(fileout)
 
             'for each station
-            For irow As Int16 = 1 To dt.Rows.Count - 1
+            For irow As Int16 = 0 To dt.Rows.Count - 1
                 ' Columns are taken by position: the first three are x, y and z, and the fourth is
                 ' the station label. Header names are not checked.
                 Dim xval = CDbl(dt.Rows(irow)(0))
