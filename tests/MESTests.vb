@@ -20,4 +20,25 @@ Public Class MESTests
         Assert.Equal(244.949F, frm.MES)
         frm.Close()
     End Sub
+
+    <Fact>
+    Public Sub ASpanThatIsNotANumberIsReportedAndTheFormGoesOn()
+        Dim frm As New frmMESfromSag
+        frm.Show()
+        Dim dgv = frm.DataGridView1
+        Dim said As New List(Of String)
+        Answering(Sub(d)
+                      said.Add(d.Text & "|" & MessageText(d))
+                      Press(d, "OK")
+                  End Sub, Sub()
+                               dgv.CurrentCell = dgv.Rows(dgv.NewRowIndex).Cells(0)
+                               dgv.BeginEdit(True)
+                               dgv.EditingControl.Text = "abc"
+                               dgv.NotifyCurrentCellDirty(True)
+                               dgv.EndEdit()
+                               dgv.CurrentCell = dgv.Rows(dgv.NewRowIndex).Cells(0)   ' on to the next row, as Enter does
+                           End Sub)
+        Assert.Equal({"MES|There is an invalid value in the span lengths table"}, said)
+        frm.Close()
+    End Sub
 End Class
