@@ -5,7 +5,7 @@ Public Class OleDbThroughCsv2XlsTests
     Public Sub ConvertWritesTheCsvRowsToSheet1OfAnXls()
         Dim dir = NewTempDir()
         Dim csv = Path.Combine(dir, "table.csv"), xls = Path.Combine(dir, "table.xls")
-        ' without a header row the first line is not taken; the widest line sets the columns
+        ' without a header row every line is taken; the widest line sets the columns
         File.WriteAllText(csv, "Stringing table" & vbCrLf & "span,50,12.5" & vbCrLf & "60,13")
         Dim ok As Boolean
         Dim shown = Answering(Sub(dlg) Press(dlg, "OK"), Sub() ok = New PnWCommon2.clsCSV2XLS(False, False).Convert(csv, xls))
@@ -20,8 +20,9 @@ Public Class OleDbThroughCsv2XlsTests
             End While
         End Using
         Assert.Equal(New Object() {"Column1", "Column2", "Column3"}, rows(0))
-        Assert.Equal(New Object() {"span", "50", "12.5"}, rows(1))
-        Assert.Equal(New Object() {"60", "13", Nothing}, rows(2))
-        Assert.Equal(3, rows.Count)
+        Assert.Equal(New Object() {"Stringing table", Nothing, Nothing}, rows(1))
+        Assert.Equal(New Object() {"span", "50", "12.5"}, rows(2))
+        Assert.Equal(New Object() {"60", "13", Nothing}, rows(3))
+        Assert.Equal(4, rows.Count)
     End Sub
 End Class

@@ -264,7 +264,7 @@ namespace PnWCommon2
                     iTop = iCols - 1;
                     for (icnt = 0; icnt <= iTop; icnt++)
                         dtable.Columns.Add("Column" + (icnt + 1), typeof(string));
-                    BottomCntr = 1;
+                    BottomCntr = 0;
                 }
 
                 srclecture.Close();
