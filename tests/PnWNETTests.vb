@@ -226,6 +226,21 @@ Public Class PnWNETTests
     End Sub
 
     <Fact>
+    Public Sub TheStringingTensionFromASagIsForTheBareConductorAfterALoadedCalculate()
+        Program()
+        Dim frm As New frmSagTen
+        frm.Show()
+        frm.txtSag.Text = "1.2"
+        frm.btnCalcStr.PerformClick()
+        Dim bare = Rows(frm.dgv1)("Stringing Tension")
+        frm.ComboW2.SelectedItem = "Heavy ice"
+        Told(Sub() frm.btnCalc1.PerformClick())   ' its warning: a loading above 0 °C
+        frm.btnCalcStr.PerformClick()
+        Assert.Equal(bare, Rows(frm.dgv1)("Stringing Tension"))
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub SagCalculationFromHeightsAndFromReturnWaves()
         Program()
         Dim frm As New frmSagCalc

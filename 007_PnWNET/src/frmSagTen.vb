@@ -357,7 +357,8 @@ Public Class frmSagTen
         Dim res As Single
         Try
             ' The sag is taken as the unloaded sag at the No Wind temperature, as the label in the
-            ' sag group states.
+            ' sag group states, whatever loading the last Calculate left.
+            Api.Loading = ""
             res = Api.StrTensfromSag(CSng(txtSag.Text), CSng(txtActTemp.Text), CSng(txtSpan.Text), txtCode.Text, CSng(txtMES.Text), CSng(txtVert.Text))
             If Metric = False Then sForce = " lbs" Else sForce = " kN"
             With dgv1
