@@ -48,9 +48,9 @@ Public Class PoleStrengthTests
     End Sub
 
     ''' <summary>The PDFs a job left in the temporary folder (its own dialogs answered OK).</summary>
-    Private Shared Function NewPdfs(run As Action) As List(Of String)
+    Private Shared Function NewPdfs(run As Action, Optional ByRef seen As List(Of String) = Nothing) As List(Of String)
         Dim before As New HashSet(Of String)(Directory.GetFiles(Path.GetTempPath(), "*.pdf"))
-        Answering(Sub(d) Press(d, "OK"), run)
+        seen = Answering(Sub(d) Press(d, "OK"), run)
         Return Directory.GetFiles(Path.GetTempPath(), "*.pdf").Where(Function(f) Not before.Contains(f)).ToList()
     End Function
 
@@ -163,13 +163,14 @@ Public Class PoleStrengthTests
         Dim frm As New frmMain With {.BatchExcelFile = sheet, .v6DBfile = mdb, .SaveToColl = True}
         frm.Show()
         Application.DoEvents()
-        Dim pdfs As List(Of String)
+        Dim pdfs As List(Of String), seen As List(Of String) = Nothing
         Try
-            PNWCommon.modVarious.bRunSilent = True
-            pdfs = NewPdfs(Sub() frm.BatchRun())
+            PNWCommon.modVarious.bRunSilent = True   ' as the command line /ps runs it: no one to answer a box
+            pdfs = NewPdfs(Sub() frm.BatchRun(), seen)
         Finally
             PNWCommon.modVarious.bRunSilent = False
         End Try
+        Assert.Empty(seen)
         Assert.True(frm.BatchFinished)
 
         Dim back As New DataSet

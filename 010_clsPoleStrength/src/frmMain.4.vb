@@ -296,7 +296,7 @@ Partial Public Class frmMain
             Cursor = Cursors.Default
 
         Catch ex As Exception
-            MsgBox(ex.Message, vbInformation, System.Reflection.MethodBase.GetCurrentMethod().Name)
+            If bRunSilent = False Then MsgBox(ex.Message, vbInformation, System.Reflection.MethodBase.GetCurrentMethod().Name)
             Cursor = Cursors.Default
         End Try
 
