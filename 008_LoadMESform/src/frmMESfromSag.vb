@@ -57,7 +57,10 @@ Public Class frmMESfromSag
         For Each row In DataGridView1.Rows
             If IsDBNull(row.Cells(0).Value) = False Then
                 ' Mono's grid keeps a non-number in the Single column and raises no DataError.
-                If row.Cells(0).Value IsNot Nothing AndAlso Not IsNumeric(row.Cells(0).Value) Then DataGridView1_DataError(sender, Nothing) : Return
+                If row.Cells(0).Value IsNot Nothing AndAlso Not IsNumeric(row.Cells(0).Value) Then
+                    DataGridView1_DataError(sender, Nothing)
+                    Return
+                End If
                 Sumlen += row.Cells(0).Value
                 Sum3len += (row.Cells(0).Value ^ 3)
             End If
