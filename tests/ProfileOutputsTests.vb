@@ -20,11 +20,14 @@ Public Class ProfileOutputsTests
                                                          frm = New frmProfile()
                                                          frm.Show()
                                                      End Sub))
-        For Each g In {({0, 100.0}), ({100, 100.0}), ({150, 106.0}), ({200, 100.0})}
-            Dim r = dt_gnd.NewRow
-            r("chainage") = g(0) : r("level") = g(1) : r("easting") = 1000 + g(0) : r("northing") = 5000
-            dt_gnd.Rows.Add(r)
-        Next
+        Assert.Empty(Answering(Sub(d) Press(d, "OK"), Sub()
+                                                         frm.ManualEntryToolStripMenuItem.PerformClick()
+                                                         Dim gnd = Application.OpenForms.OfType(Of frmGround)().Single()
+                                                         For Each g In {"0:100", "100:100", "150:106", "200:100"}
+                                                             TypeRow(gnd.dg1, "chainage", g.Split(":"c)(0), "level", g.Split(":"c)(1))
+                                                         Next
+                                                         gnd.Close()
+                                                     End Sub))
         For i = 0 To 2
             Dim r = dt_profpoles.NewRow
             r("id") = Poles(i) : r("distance") = i * 100 : r("heightag") = 12 : r("length") = 14 : r("sunk") = 2

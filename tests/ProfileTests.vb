@@ -86,11 +86,14 @@ Public Class ProfileTests
         Answering(AddressOf Accept, Sub() frm.NewToolStripMenuItem.PerformClick())
         frm.ManualEntryToolStripMenuItem.PerformClick()
         Dim g = Application.OpenForms.OfType(Of frmGround)().Single()
-        Dim gnd = CType(g.dg1.DataSource, DataView).Table
-        For Each pt In {(0, 10), (100, 12), (200, 8), (300, 9)}
-            ' chainage/level ground: easting along the chainage, as the grid's row check sets it
-            gnd.Rows.Add(Nothing, Nothing, pt.Item1, pt.Item2, 5.5, 7.5, pt.Item1, 0)
-        Next
+        ' chainage/level typed in; the grid's row check puts easting along the chainage and the clearances
+        Assert.Empty(Answering(AddressOf Accept, Sub()
+                                                     For Each pt In {"0:10", "100:12", "200:8", "300:9"}
+                                                         TypeRow(g.dg1, "chainage", pt.Split(":"c)(0), "level", pt.Split(":"c)(1))
+                                                     Next
+                                                 End Sub))
+        Assert.Equal({"0:10:0:5.5:7.5", "100:12:100:5.5:7.5", "200:8:200:5.5:7.5", "300:9:300:5.5:7.5"},
+                     modProfile.dt_gnd.Rows.Cast(Of DataRow).Select(Function(r) $"{r("chainage")}:{r("level")}:{r("easting")}:{r("clearance1")}:{r("clearance2")}"))
         g.Close()
         Answering(AddressOf Accept, Sub() frm.InsertPoleArrayToolStripMenuItem.PerformClick())
         Dim sg As frmSegment = Nothing
@@ -206,6 +209,19 @@ Public Class ProfileTests
         Assert.Equal(CSng(chain), CSng(row("Distance")))
         Assert.Equal(10.65F, CSng(row("HeightAG")))
         Assert.False(Common_Variables.DropPole)
+    End Sub
+
+    <Fact>
+    Public Sub OtherObjectsTypedInTheGridAreDrawn()
+        Dim seen = Answering(AddressOf Accept, Sub()
+                                                   frm.OtherObjectToolStripMenuItem.PerformClick()
+                                                   Dim o = Application.OpenForms.OfType(Of frmObject)().Single()
+                                                   TypeRow(o.DataGridView1, "ID", "O1", "Distance", "50", "HeightAG", "5")
+                                                   TypeRow(o.DataGridView1, "ID", "O2", "Distance", "250", "HeightAG", "7")
+                                                   o.btnClose.PerformClick()
+                                               End Sub)
+        Assert.Empty(seen)
+        Assert.Equal({"O1@50:5", "O2@250:7"}, modProfile.collEnt.Values.Where(Function(v) v.StartsWith("Object: ")).Select(Function(v) v.Replace("Object: ", "").Replace(vbCrLf & "Chainage: ", "@").Replace(vbCrLf & "Height: ", ":")))
     End Sub
 
     <Fact>

@@ -38,6 +38,21 @@ Public Module Ui
         If btn IsNot Nothing Then btn.PerformClick() Else dlg.Close()
     End Sub
 
+    ''' <summary>Types a row into a grid's new row as a user does: each named cell made current, edited,
+    ''' given its text and ended; then on to the next new row, as Tab or Enter does.</summary>
+    Public Sub TypeRow(grid As DataGridView, ParamArray cellsAndTexts As String())
+        grid.CurrentCell = grid.Rows(grid.NewRowIndex).Cells(cellsAndTexts(0))
+        Dim row = grid.CurrentCell.RowIndex
+        For i = 0 To cellsAndTexts.Length - 1 Step 2
+            grid.CurrentCell = grid.Rows(row).Cells(cellsAndTexts(i))
+            grid.BeginEdit(True)
+            grid.EditingControl.Text = cellsAndTexts(i + 1)
+            grid.NotifyCurrentCellDirty(True)
+            grid.EndEdit()
+        Next
+        grid.CurrentCell = grid.Rows(grid.NewRowIndex).Cells(cellsAndTexts(0))
+    End Sub
+
     Public Function AllControls(c As Control) As IEnumerable(Of Control)
         Dim list As New List(Of Control)
         For Each child As Control In c.Controls
