@@ -151,6 +151,54 @@ Public Class TipLoadTests
         frm.Dispose()
     End Sub
 
+    <Fact>
+    Public Sub ACircuitTypedIntoTheNewRowLandsAsOneRow()
+        Dim frm = NewForm("Maximum wind")
+        Assert.Empty(Answering(Sub(d) Press(d, "OK"),
+                               Sub() TypeRow(frm.dgCcts, "Circuit ID", "C1", "Angle", "30", "Conductor", "MOON", "Num Conductors", "3",
+                                             "Attach Ht", "10.5", "Span Length", "80", "vertical", "0", "tensvalue", "10")))
+        Assert.Equal({"C1:30:MOON:3:10.5:80:80:80:10"}, modMiscTipLd.dt_Tip.Rows.Cast(Of DataRow).Select(
+                     Function(r) String.Join(":", {"Circuit ID", "Angle", "Conductor", "Num Conductors", "Attach Ht", "Span Length", "MES", "sectlen", "tensvalue"}.Select(Function(c) CStr(r(c))))))
+        frm.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub AConductorChosenFromTheCircuitCellStays()
+        Dim frm = NewForm("Maximum wind")
+        AddCct("A", 0, "BANANA", 3, 10.5, 80, 10)
+        Dim g = frm.dgCcts
+        ' the double click leaves the cell in edit mode; MOON is picked and Use pressed
+        g.CurrentCell = g.Rows(0).Cells("Conductor")
+        g.BeginEdit(True)
+        Answering(Sub(d)
+                      Dim list = AllControls(d).OfType(Of DataGridView)().First()
+                      list.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("code").Value) = "MOON").Selected = True
+                      Press(d, "Use")
+                  End Sub,
+                  Sub() GetType(DataGridView).GetMethod("OnCellDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New DataGridViewCellEventArgs(g.CurrentCell.ColumnIndex, 0)}))
+        g.CurrentCell = g.Rows(0).Cells("Angle")              ' one click elsewhere
+        Assert.Equal("MOON", modMiscTipLd.dt_Tip.Rows(0)("Conductor"))
+        frm.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub MirrorRowOpensFromARightClickOnTheRowHeader()
+        Dim frm = NewForm("Maximum wind")
+        AddCct("A", 30, "MARS", 3, 10.5, 80, 10)
+        Dim g = frm.dgCcts
+        ' the menu is chosen from once it is up, then closed (its loop runs only posted calls)
+        AddHandler g.ContextMenuChanged, Sub() AddHandler g.ContextMenu.Popup, Sub(m, e) g.BeginInvoke(
+            Sub()
+                CType(m, ContextMenu).MenuItems(1).PerformClick()
+                GetType(ContextMenu).GetMethod("Hide", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(m, Nothing)
+            End Sub)
+        ' Mono reports a right click on a row header as a MouseClick on the grid only
+        Dim header = g.GetCellDisplayRectangle(-1, 0, False)
+        GetType(Control).GetMethod("OnMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New MouseEventArgs(MouseButtons.Right, 1, header.X + 5, header.Y + 5, 0)})
+        Assert.Equal({"30", "210"}, modMiscTipLd.dt_Tip.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Angle"))))
+        frm.Dispose()
+    End Sub
+
     ''' <summary>Picks a file in a file dialog as a user would: types its path and presses Open or Save.</summary>
     Friend Shared Sub ChooseFile(d As Form, file As String)
         Dim name = AllControls(d).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
@@ -199,6 +247,8 @@ Public Class TipLoadTests
         Assert.Equal({"200", "45", "9.8"}, {frm2.txtStDir.Text, frm2.txtStGnd.Text, frm2.txtStHt.Text})
         Dim rows = modMiscTipLd.dt_Tip.Rows
         Assert.Equal(2, rows.Count)
+        ' the grid shows both circuits, neither taken for its new row
+        Assert.Equal({"A", "B"}, frm2.dgCcts.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells("Circuit ID").Value)))
         Assert.Equal({"MOON", "95", "8.2", "60", "12", "%CBL"},
                      {rows(1)("Conductor"), rows(1)("Angle"), rows(1)("Attach Ht"), rows(1)("Span Length"), rows(1)("tensvalue"), rows(1)("tenstype")}.Select(Function(v) CStr(v)))
         frm2.Dispose()

@@ -10,7 +10,8 @@ Imports System.Reflection
 ''' shown twice; and RowValidating and RowValidated are never raised. Under Mono this grid gives the new
 ''' row one data row, keeps it while it is typed in, commits it when the row or the grid is left (with
 ''' RowValidating and RowValidated, as .NET's grid does), and drops it when nothing was typed in it.
-''' Under .NET it is the plain grid.
+''' Mono raises no RowHeaderMouseClick either: here a click on a row header raises it. Under .NET it
+''' is the plain grid.
 ''' </summary>
 Public Class TableGrid
     Inherits DataGridView
@@ -100,6 +101,14 @@ Public Class TableGrid
         End If
         Return MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick)
     End Function
+
+    Protected Overrides Sub OnMouseClick(e As MouseEventArgs)
+        MyBase.OnMouseClick(e)
+        Dim hit = HitTest(e.X, e.Y)
+        If NewRowEditing IsNot Nothing AndAlso hit.Type = DataGridViewHitTestType.RowHeader Then
+            OnRowHeaderMouseClick(New DataGridViewCellMouseEventArgs(-1, hit.RowIndex, e.X, e.Y, e))
+        End If
+    End Sub
 
     Protected Overrides Sub OnLeave(e As EventArgs)
         Dim item = If(CurrentRow Is Nothing, Nothing, TryCast(CurrentRow.DataBoundItem, DataRowView))

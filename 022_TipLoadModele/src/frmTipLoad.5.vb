@@ -87,6 +87,9 @@ Partial Public Class frmTipLoad
         '
         Try
             str = dgCcts.Columns(e.ColumnIndex).Name
+            ' The double click leaves the cell in edit mode; ended first, its editor cannot write
+            ' the old text back over the value chosen below.
+            dgCcts.EndEdit()
             Select Case str 'this is tne col header title, which must match TlTbView data column
                 Case "conductor"
                     ' The new row has no data yet, so an ID or direction is needed before a
