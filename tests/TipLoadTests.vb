@@ -157,8 +157,8 @@ Public Class TipLoadTests
         Assert.Empty(Answering(Sub(d) Press(d, "OK"),
                                Sub() TypeRow(frm.dgCcts, "Circuit ID", "C1", "Angle", "30", "Conductor", "MOON", "Num Conductors", "3",
                                              "Attach Ht", "10.5", "Span Length", "80", "vertical", "0", "tensvalue", "10")))
-        Assert.Equal({"C1:30:MOON:3:10.5:80:80:80:10"}, modMiscTipLd.dt_Tip.Rows.Cast(Of DataRow).Select(
-                     Function(r) String.Join(":", {"Circuit ID", "Angle", "Conductor", "Num Conductors", "Attach Ht", "Span Length", "MES", "sectlen", "tensvalue"}.Select(Function(c) CStr(r(c))))))
+        Assert.Equal({"C1:30:MOON:3:10.5:80:80:80:%CBL:10"}, modMiscTipLd.dt_Tip.Rows.Cast(Of DataRow).Select(
+                     Function(r) String.Join(":", {"Circuit ID", "Angle", "Conductor", "Num Conductors", "Attach Ht", "Span Length", "MES", "sectlen", "tenstype", "tensvalue"}.Select(Function(c) CStr(r(c))))))
         frm.Dispose()
     End Sub
 

@@ -20,6 +20,8 @@ Public Class TableGrid
     Private Shared ReadOnly NewRowEditing As FieldInfo = GetType(DataGridView).GetField("new_row_editing", BindingFlags.NonPublic Or BindingFlags.Instance)
     ''' <summary>Set when a cell of the new row ends its edit, after which Mono moves into a fresh new row.</summary>
     Private skipMove As Boolean
+    ''' <summary>Set when a cell of the new row ends its edit: a value the code set there is not typing.</summary>
+    Private typedInNewRow As Boolean
 
     Private ReadOnly Property Manager As CurrencyManager
         Get
@@ -39,7 +41,7 @@ Public Class TableGrid
     Private Function LeaveRow() As Boolean
         Dim item = TryCast(CurrentRow.DataBoundItem, DataRowView)
         Dim added = item IsNot Nothing AndAlso item.IsNew
-        If added AndAlso item.Row.ItemArray.All(Function(v) IsDBNull(v)) Then
+        If added AndAlso Not typedInNewRow Then
             Manager.CancelCurrentEdit()
         Else
             Dim e As New DataGridViewCellCancelEventArgs(CurrentCell.ColumnIndex, CurrentCell.RowIndex)
@@ -48,6 +50,7 @@ Public Class TableGrid
             Manager.EndCurrentEdit()
         End If
         If added Then
+            typedInNewRow = False
             ' A new row goes back below the rows.
             AllowUserToAddRows = False
             AllowUserToAddRows = True
@@ -80,6 +83,7 @@ Public Class TableGrid
 
     Protected Overrides Sub OnCellEndEdit(e As DataGridViewCellEventArgs)
         skipMove = NewRowEditing IsNot Nothing AndAlso e.RowIndex = NewRowIndex
+        typedInNewRow = typedInNewRow OrElse skipMove
         MyBase.OnCellEndEdit(e)
     End Sub
 

@@ -402,9 +402,10 @@ Partial Public Class frmTipLoad
     Private Sub dgCcts_RowEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgCcts.RowEnter
         Try
             ' The grid's new-row placeholder gets the saved tension type setting before the user
-            ' fills it in. Mono raises RowEnter for the new row while a bound row is being added,
-            ' before the new row has its cells.
-            If dgCcts.Rows(e.RowIndex).IsNewRow AndAlso TensionTypecol < dgCcts.Rows(e.RowIndex).Cells.Count Then
+            ' fills it in. Mono raises RowEnter for the new row before it holds its data row (and
+            ' again once it does), and rebuilds the bound columns behind the added one.
+            TensionTypecol = dgCcts.Columns.Item("tension spec").Index
+            If dgCcts.Rows(e.RowIndex).IsNewRow AndAlso dgCcts.Rows(e.RowIndex).DataBoundItem IsNot Nothing Then
                 Dim TT As String = api.GetPnWOpt("sagten", "tensiontype", "%CBL")
                 dgCcts.Item(TensionTypecol, e.RowIndex).Value = TT
             End If
