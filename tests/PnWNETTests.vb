@@ -518,8 +518,15 @@ Public Class PnWNETTests
             Told(Sub() tip.SaveToolStripMenuItem.PerformClick(), FileThenOK(file))
             tip.Close()
             Dim front As New frmFront With {.aFiletoOpen = file}   ' as Start sets it from the command line
-            Told(Sub() front.Show())
-            Assert.Equal("Pole 7", Application.OpenForms.OfType(Of TipLoadModele.frmTipLoad)().Last().txtID.Text)
+            Dim opened As TipLoadModele.frmTipLoad = Nothing, takesInput As Boolean
+            ' shown modally, as Start shows it: Mono disables the forms open when that loop starts
+            Told(Sub() front.ShowDialog(), Sub(d)
+                                                 opened = Application.OpenForms.OfType(Of TipLoadModele.frmTipLoad)().Last()
+                                                 takesInput = CBool(GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUI").GetMethod("IsEnabled", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, {opened.Handle}))
+                                                 d.Close()
+                                             End Sub)
+            Assert.Equal("Pole 7", opened.txtID.Text)
+            Assert.True(takesInput)
         Finally
             TrialMode = True
             CloseAll()

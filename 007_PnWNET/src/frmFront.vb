@@ -73,7 +73,9 @@ Public Class frmFront
                 ff2.BatchRun()
                 Me.Close()
             Else
-                OpenFile(aFiletoOpen)
+                ' Opened once the front's modal loop runs: Mono disables the forms already open
+                ' when that loop starts.
+                BeginInvoke(New Action(Of String)(AddressOf OpenFile), aFiletoOpen)
             End If
         End If
     End Sub
