@@ -26,29 +26,33 @@ Namespace PNWCommon
 
         ' The file is read again only when it changed on disk since the last read or write.
         Private Sub Load()
-            Dim fi As New FileInfo(mPath)
-            If Not fi.Exists Then
-                mLines = New List(Of String)
-                mStamp = DateTime.MinValue
-                mLength = -1
-                Return
-            End If
-            If fi.LastWriteTimeUtc = mStamp AndAlso fi.Length = mLength Then Return
-            mLines = New List(Of String)(File.ReadAllLines(mPath, Encoding.Default))
-            mStamp = fi.LastWriteTimeUtc
-            mLength = fi.Length
+            Try
+                Dim fi As New FileInfo(mPath)
+                If Not fi.Exists Then
+                    mLines = New List(Of String)
+                    mStamp = DateTime.MinValue
+                    mLength = -1
+                    Return
+                End If
+                If fi.LastWriteTimeUtc = mStamp AndAlso fi.Length = mLength Then Return
+                mLines = New List(Of String)(File.ReadAllLines(mPath, Encoding.Default))
+                mStamp = fi.LastWriteTimeUtc
+                mLength = fi.Length
+            Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Information, System.Reflection.MethodBase.GetCurrentMethod().Name)
+            End Try
         End Sub
 
         Private Shared Function SectionName(ByVal line As String) As String
-            Dim t = line.Trim()
+            Dim t As String = line.Trim()
             If t.StartsWith("[") AndAlso t.EndsWith("]") Then Return t.Substring(1, t.Length - 2).Trim()
             Return Nothing
         End Function
 
         ' Index of the section header line, or -1.
         Private Function FindSection(ByVal section As String) As Integer
-            For i = 0 To mLines.Count - 1
-                Dim s = SectionName(mLines(i))
+            For i As Integer = 0 To mLines.Count - 1
+                Dim s As String = SectionName(mLines(i))
                 If s IsNot Nothing AndAlso String.Equals(s, section, StringComparison.OrdinalIgnoreCase) Then Return i
             Next
             Return -1
@@ -58,14 +62,14 @@ Namespace PNWCommon
         ' last non-blank line of the section.
         Private Function FindKey(ByVal header As Integer, ByVal key As String, ByRef lastLine As Integer) As Integer
             lastLine = header
-            For i = header + 1 To mLines.Count - 1
-                Dim l = mLines(i)
+            For i As Integer = header + 1 To mLines.Count - 1
+                Dim l As String = mLines(i)
                 If SectionName(l) IsNot Nothing Then Exit For
-                Dim t = l.Trim()
+                Dim t As String = l.Trim()
                 If t.Length = 0 Then Continue For
                 lastLine = i
                 If t.StartsWith(";") Then Continue For
-                Dim eq = t.IndexOf("="c)
+                Dim eq As Integer = t.IndexOf("="c)
                 If eq > 0 AndAlso String.Equals(t.Substring(0, eq).Trim(), key, StringComparison.OrdinalIgnoreCase) Then Return i
             Next
             Return -1
@@ -74,27 +78,22 @@ Namespace PNWCommon
         ''' <summary>The value of key in section, or defaultValue when there is none.</summary>
         Public Function ReadString(ByVal section As String, ByVal key As String, Optional ByVal defaultValue As String = "") As String
             Load()
-            Dim h = FindSection(section)
+            Dim h As Integer = FindSection(section)
             If h < 0 Then Return defaultValue
             Dim last As Integer
-            Dim k = FindKey(h, key, last)
+            Dim k As Integer = FindKey(h, key, last)
             If k < 0 Then Return defaultValue
-            Dim t = mLines(k).Trim()
-            Dim v = t.Substring(t.IndexOf("="c) + 1).Trim()
+            Dim t As String = mLines(k).Trim()
+            Dim v As String = t.Substring(t.IndexOf("="c) + 1).Trim()
             If v.Length >= 2 AndAlso v.StartsWith("""") AndAlso v.EndsWith("""") Then v = v.Substring(1, v.Length - 2)
             Return v
         End Function
 
-        ''' <summary>Same as ReadString (the name 004 uses).</summary>
-        Public Function GetString(ByVal section As String, ByVal key As String, Optional ByVal defaultValue As String = "") As String
-            Return ReadString(section, key, defaultValue)
-        End Function
-
         ''' <summary>The leading integer of the value, or defaultValue when there is none.</summary>
         Public Function ReadInteger(ByVal section As String, ByVal key As String, Optional ByVal defaultValue As Integer = 0) As Integer
-            Dim v = ReadString(section, key, Nothing)
+            Dim v As String = ReadString(section, key, Nothing)
             If v Is Nothing Then Return defaultValue
-            Dim n = 0
+            Dim n As Integer = 0
             If v.StartsWith("-") OrElse v.StartsWith("+") Then n = 1
             Do While n < v.Length AndAlso Char.IsDigit(v(n))
                 n += 1
@@ -106,35 +105,45 @@ Namespace PNWCommon
 
         ''' <summary>True/False (also 1/0, yes/no) from the value, or defaultValue.</summary>
         Public Function ReadBoolean(ByVal section As String, ByVal key As String, Optional ByVal defaultValue As Boolean = False) As Boolean
-            Dim v = ReadString(section, key, "").ToLowerInvariant()
+            Dim v As String = ReadString(section, key, "").ToLowerInvariant()
             Select Case v
-                Case "true", "1", "yes", "on" : Return True
-                Case "false", "0", "no", "off" : Return False
+                Case "true", "1", "yes", "on"
+                    Return True
+                Case "false", "0", "no", "off"
+                    Return False
             End Select
             Return defaultValue
         End Function
 
         ''' <summary>Sets key in section to value, adding the section or key when missing.</summary>
         Public Sub Write(ByVal section As String, ByVal key As String, ByVal value As Object)
-            Load()
-            Dim v = If(value Is Nothing, "", value.ToString())
-            Dim line = key & "=" & v
-            Dim h = FindSection(section)
-            If h < 0 Then
-                If mLines.Count > 0 AndAlso mLines(mLines.Count - 1).Trim().Length > 0 Then mLines.Add("")
-                mLines.Add("[" & section & "]")
-                mLines.Add(line)
-            Else
-                Dim last As Integer
-                Dim k = FindKey(h, key, last)
-                If k >= 0 Then mLines(k) = line Else mLines.Insert(last + 1, line)
-            End If
-            Dim dir = Path.GetDirectoryName(mPath)
-            If dir <> "" AndAlso Not Directory.Exists(dir) Then Directory.CreateDirectory(dir)
-            File.WriteAllLines(mPath, mLines, Encoding.Default)
-            Dim fi As New FileInfo(mPath)
-            mStamp = fi.LastWriteTimeUtc
-            mLength = fi.Length
+            Try
+                Load()
+                Dim v As String = If(value Is Nothing, "", value.ToString())
+                Dim line As String = key & "=" & v
+                Dim h As Integer = FindSection(section)
+                If h < 0 Then
+                    If mLines.Count > 0 AndAlso mLines(mLines.Count - 1).Trim().Length > 0 Then mLines.Add("")
+                    mLines.Add("[" & section & "]")
+                    mLines.Add(line)
+                Else
+                    Dim last As Integer
+                    Dim k As Integer = FindKey(h, key, last)
+                    If k >= 0 Then
+                        mLines(k) = line
+                    Else
+                        mLines.Insert(last + 1, line)
+                    End If
+                End If
+                Dim dir As String = Path.GetDirectoryName(mPath)
+                If dir <> "" AndAlso Not Directory.Exists(dir) Then Directory.CreateDirectory(dir)
+                File.WriteAllLines(mPath, mLines, Encoding.Default)
+                Dim fi As New FileInfo(mPath)
+                mStamp = fi.LastWriteTimeUtc
+                mLength = fi.Length
+            Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Information, System.Reflection.MethodBase.GetCurrentMethod().Name)
+            End Try
         End Sub
     End Class
 

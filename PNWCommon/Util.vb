@@ -50,30 +50,38 @@ Namespace PNWCommon
         ''' elsewhere the UUID of the file system mounted there ("" when the system names none).
         ''' </summary>
         Public Function GetVolNumber(ByVal path As String) As String
-            If path = "" Then path = IO.Path.DirectorySeparatorChar
-            Dim full = IO.Path.GetFullPath(path)
-            If Environment.OSVersion.Platform = PlatformID.Win32NT Then
-                Dim serial, maxLen, flags As UInteger
-                GetVolumeInformation(IO.Path.GetPathRoot(full), Nothing, 0, serial, maxLen, flags, Nothing, 0)
-                Return serial.ToString("X8")
-            End If
-            ' The device of the longest mount point that holds the path, then its UUID link.
-            Dim device As String = "", mountLen = -1
-            For Each l In File.ReadAllLines("/proc/mounts")
-                Dim f = l.Split(" "c)
-                If f.Length < 2 Then Continue For
-                Dim mnt = f(1).Replace("\040", " ")
-                If (full = mnt OrElse full.StartsWith(mnt.TrimEnd("/"c) & "/")) AndAlso mnt.Length > mountLen Then
-                    device = f(0) : mountLen = mnt.Length
+            Try
+                If path = "" Then path = IO.Path.DirectorySeparatorChar
+                Dim full As String = IO.Path.GetFullPath(path)
+                If Environment.OSVersion.Platform = PlatformID.Win32NT Then
+                    Dim serial As UInteger
+                    Dim maxLen As UInteger
+                    Dim flags As UInteger
+                    GetVolumeInformation(IO.Path.GetPathRoot(full), Nothing, 0, serial, maxLen, flags, Nothing, 0)
+                    Return serial.ToString("X8")
                 End If
-            Next
-            Const byUuid As String = "/dev/disk/by-uuid"
-            If device.StartsWith("/dev/") AndAlso Directory.Exists(byUuid) Then
-                Dim target = New FileInfo(device).FullName
-                For Each lnk In Directory.GetFiles(byUuid)
-                    If ReadLink(lnk) = target Then Return IO.Path.GetFileName(lnk).ToUpper
+                ' The device of the longest mount point that holds the path, then its UUID link.
+                Dim device As String = ""
+                Dim mountLen As Integer = -1
+                For Each l As String In File.ReadAllLines("/proc/mounts")
+                    Dim f() As String = l.Split(" "c)
+                    If f.Length < 2 Then Continue For
+                    Dim mnt As String = f(1).Replace("\040", " ")
+                    If (full = mnt OrElse full.StartsWith(mnt.TrimEnd("/"c) & "/")) AndAlso mnt.Length > mountLen Then
+                        device = f(0)
+                        mountLen = mnt.Length
+                    End If
                 Next
-            End If
+                Const byUuid As String = "/dev/disk/by-uuid"
+                If device.StartsWith("/dev/") AndAlso Directory.Exists(byUuid) Then
+                    Dim target As String = New FileInfo(device).FullName
+                    For Each lnk As String In Directory.GetFiles(byUuid)
+                        If ReadLink(lnk) = target Then Return IO.Path.GetFileName(lnk).ToUpper
+                    Next
+                End If
+            Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Information, System.Reflection.MethodBase.GetCurrentMethod().Name)
+            End Try
             Return ""
         End Function
 
@@ -83,9 +91,9 @@ Namespace PNWCommon
 
         Private Function ReadLink(ByVal lnk As String) As String
             Dim buf(1023) As Byte
-            Dim n = readlink_(lnk, buf, New IntPtr(buf.Length)).ToInt32
+            Dim n As Integer = readlink_(lnk, buf, New IntPtr(buf.Length)).ToInt32
             If n <= 0 Then Return ""
-            Dim t = Text.Encoding.UTF8.GetString(buf, 0, n)
+            Dim t As String = Text.Encoding.UTF8.GetString(buf, 0, n)
             Return IO.Path.GetFullPath(IO.Path.Combine(IO.Path.GetDirectoryName(lnk), t))
         End Function
 
@@ -103,7 +111,7 @@ Namespace PNWCommon
         ''' easting/northing. For example (0,0) to (1,0) gives 90.
         ''' </summary>
         Public Function GetAngleEN(ByVal e1 As Single, ByVal n1 As Single, ByVal e2 As Single, ByVal n2 As Single) As Single
-            Dim a = Math.Atan2(e2 - e1, n2 - n1) * 180 / Math.PI
+            Dim a As Double = Math.Atan2(e2 - e1, n2 - n1) * 180 / Math.PI
             If a < 0 Then a += 360
             Return CSng(a)
         End Function

@@ -13,9 +13,6 @@ Namespace Global.SendFileTo
         Private ReadOnly mTo As New List(Of String)
         Private ReadOnly mAttachments As New List(Of String)
 
-        ''' <summary>The mail file the last SendMailPopup wrote.</summary>
-        Public Property LastMailFile As String
-
         Public Function AddRecipientTo(email As String) As Boolean
             mTo.Add(email)
             Return True
@@ -47,8 +44,8 @@ Namespace Global.SendFileTo
                 sb.Append(Convert.ToBase64String(File.ReadAllBytes(f), Base64FormattingOptions.InsertLineBreaks) & vbCrLf)
             Next
             sb.Append("--" & boundary & "--" & vbCrLf)
-            LastMailFile = Path.Combine(Path.GetTempPath, "mail_" & DateTime.Now.ToString("yyyyMMdd_HHmmss_fff") & ".eml")
-            File.WriteAllText(LastMailFile, sb.ToString, New UTF8Encoding(False))
+            Dim mailFile As String = Path.Combine(Path.GetTempPath, "mail_" & DateTime.Now.ToString("yyyyMMdd_HHmmss_fff") & ".eml")
+            File.WriteAllText(mailFile, sb.ToString, New UTF8Encoding(False))
             Return 0
         End Function
     End Class

@@ -16,9 +16,8 @@ namespace System.Data.SqlServerCe
 
     public class SqlCeParameter
     {
-        public SqlCeParameter(string parameterName, SqlDbType dbType) { ParameterName = parameterName; SqlDbType = dbType; }
+        public SqlCeParameter(string parameterName) { ParameterName = parameterName; }
         public string ParameterName { get; set; }
-        public SqlDbType SqlDbType { get; set; }
         public object Value { get; set; }
     }
 
@@ -27,7 +26,7 @@ namespace System.Data.SqlServerCe
         private readonly List<SqlCeParameter> items = new List<SqlCeParameter>();
         public SqlCeParameter Add(string parameterName, SqlDbType type)
         {
-            SqlCeParameter p = new SqlCeParameter(parameterName, type);
+            SqlCeParameter p = new SqlCeParameter(parameterName);
             items.Add(p);
             return p;
         }
@@ -41,11 +40,9 @@ namespace System.Data.SqlServerCe
     {
         public SqlCeCommand(string commandText, SqlCeConnection connection)
         {
-            CommandText = commandText;
             Connection = connection;
             Parameters = new SqlCeParameterCollection();
         }
-        public string CommandText { get; set; }
         public SqlCeConnection Connection { get; set; }
         public SqlCeParameterCollection Parameters { get; private set; }
     }
@@ -62,7 +59,6 @@ namespace System.Data.SqlServerCe
 
     public class SqlCeCommandBuilder
     {
-        public SqlCeCommandBuilder(SqlCeDataAdapter adapter) { DataAdapter = adapter; }
-        public SqlCeDataAdapter DataAdapter { get; set; }
+        public SqlCeCommandBuilder(SqlCeDataAdapter adapter) { }
     }
 }

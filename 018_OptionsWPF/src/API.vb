@@ -80,7 +80,7 @@ Public Module API
 
             Select Case key
                 Case "srftype"
-                    Dim srflist As Array = aPNWAPI.GetSRF_list
+                    Dim srflist As Array = New SRF.clsSRF().GetSRFlist
                     ' Starts at 1, so element 0 of the list is never offered. The index is the
                     ' stored value.
                     For index = 1 To srflist.Length - 1

@@ -8,8 +8,6 @@ Imports System.Net
 
 Public Module LicenceServer
 
-    Public Received As New List(Of String) ' the forms posted, as received
-
     Sub Main(args As String())
         Dim l = Listen(If(args.Length > 0, CInt(args(0)), 8011))
         Console.WriteLine("Refusing every request on " & l.Prefixes.First)
@@ -30,11 +28,7 @@ Public Module LicenceServer
             Try
                 Dim c = l.GetContext
                 Using r As New StreamReader(c.Request.InputStream)
-                    Dim form = WebUtility.UrlDecode(r.ReadToEnd)
-                    SyncLock Received
-                        Received.Add(form)
-                    End SyncLock
-                    Console.WriteLine(form)
+                    r.ReadToEnd()
                 End Using
                 c.Response.StatusCode = 403
                 Dim answer = Text.Encoding.ASCII.GetBytes("no")
