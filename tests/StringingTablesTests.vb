@@ -75,6 +75,7 @@ Public Class StringingTablesTests
         seen = Generate(frm.btnCalc1, False)
         Assert.Equal({"Stringing tables|File saved"}, seen)
         Dim rows = ReadXls(xls)
+        Assert.StartsWith("Stringing table for BANANA", rows(1)(0))   ' the title line, below the sheet's header row
         Assert.Equal({"SPANS", "0", "25", "50"}, rows.First(Function(r) r(0) = "SPANS").Take(4))
         For Each span In {50, 100}
             Dim r = rows.First(Function(x) x(0) = span.ToString)
