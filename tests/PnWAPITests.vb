@@ -4,21 +4,8 @@ Imports PnWAPI.clsPnWAPI
 ''' <summary>019 PnWAPI with the shipped data and its plug-ins (tensiontable.dll, ice.dll, srf.dll).</summary>
 Public Class PnWAPITests
 
-    ''' <summary>Starts the API as 007 does, on a copy of the shipped pnw.ini and database.</summary>
     Private Shared Function Start() As clsPnWAPI
-        Dim src = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "SylaVia", "polesnwires")
-        Dim dir = NewTempDir()
-        For Each f In {"pnw.ini", "pnwdb.xml"}
-            File.Copy(Path.Combine(src, f), Path.Combine(dir, f))
-        Next
-        clsPnWAPI.Options("polesnwiresinipath") = Path.Combine(dir, "pnw.ini")
-        clsPnWAPI.Metric = True
-        For Each c In {CondDB, CondDB_orig, StructuresDB, StructuresDB_orig, SpeciesDB, PlantDB, ConstrDB}
-            c.Clear()
-        Next
-        Dim api As New clsPnWAPI("blahblah")
-        api.pPnWDB = Path.Combine(dir, "pnwdb.xml")
-        Return api
+        Return StartApi()
     End Function
 
     <Fact>

@@ -7,24 +7,13 @@ Imports clsPoleStrength
 ''' fc 60 MPa, MSF 0.25 / 0.5, density 1150, mid taper 8 mm/m, rhoc 0.86.</summary>
 Public Class PoleStrengthTests
 
-    Private Shared ReadOnly Data As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "SylaVia", "polesnwires")
     Private Const G As Double = 9.80665
 
     ''' <summary>Starts the API as 007 does on a copy of the shipped data (trial licence values) and
     ''' opens the window on an 11 m pole sunk 1.8 m (9.2 m above ground), solid round 300 mm, SPG.</summary>
     Private Shared Function Open(ByRef api As clsPnWAPI) As frmMain
-        Dim dir = NewTempDir()
-        For Each f In {"pnw.ini", "pnwdb.xml"}
-            File.Copy(Path.Combine(Data, f), Path.Combine(dir, f))
-        Next
-        clsPnWAPI.Options("polesnwiresinipath") = Path.Combine(dir, "pnw.ini")
         clsPnWAPI.Options("version") = "8.0"
-        clsPnWAPI.Metric = True
-        For Each c In {CondDB, CondDB_orig, StructuresDB, StructuresDB_orig, SpeciesDB, PlantDB, ConstrDB}
-            c.Clear()
-        Next
-        api = New clsPnWAPI("blahblah")
-        api.pPnWDB = Path.Combine(dir, "pnwdb.xml")
+        api = StartApi()
         ' as 007 fills it when it runs in trial mode
         If Not PNWCommon.Util.LicColl.Contains("serial") Then PNWCommon.Util.LicColl.Add("TRIAL MODE", "serial")
         Dim frm As New frmMain()
@@ -48,12 +37,6 @@ Public Class PoleStrengthTests
     End Sub
 
     ''' <summary>The PDFs a job left in the temporary folder (its own dialogs answered OK).</summary>
-    Private Shared Function NewPdfs(run As Action, Optional ByRef seen As List(Of String) = Nothing) As List(Of String)
-        Dim before As New HashSet(Of String)(Directory.GetFiles(Path.GetTempPath(), "*.pdf"))
-        seen = Answering(Sub(d) Press(d, "OK"), run)
-        Return Directory.GetFiles(Path.GetTempPath(), "*.pdf").Where(Function(f) Not before.Contains(f)).ToList()
-    End Function
-
     <Fact>
     Public Sub WorkingStressAndLimitStateOnASolidRoundPole()
         Dim api As clsPnWAPI = Nothing

@@ -8,18 +8,8 @@ Public Class StaysTests
 
     ''' <summary>Starts the API as 007 does on a copy of the shipped data and opens the stays window.</summary>
     Private Shared Function Open() As cls2Stays.Form1
-        Dim dir = NewTempDir()
-        For Each f In {"pnw.ini", "pnwdb.xml"}
-            File.Copy(Path.Combine(Data, f), Path.Combine(dir, f))
-        Next
-        clsPnWAPI.Options("polesnwiresinipath") = Path.Combine(dir, "pnw.ini")
+        StartApi()
         clsPnWAPI.Options("constini") = Path.Combine(Data, "constants.ini")
-        clsPnWAPI.Metric = True
-        For Each c In {CondDB, CondDB_orig, StructuresDB, StructuresDB_orig, SpeciesDB, PlantDB, ConstrDB}
-            c.Clear()
-        Next
-        Dim api As New clsPnWAPI("blahblah")
-        api.pPnWDB = Path.Combine(dir, "pnwdb.xml")
         Dim frm As cls2Stays.Form1 = Nothing
         Dim seen = Answering(Sub(d) Press(d, "OK"), Sub()
                                                          frm = New cls2Stays.Form1()
@@ -38,13 +28,6 @@ Public Class StaysTests
                       Press(d, "OK")
                   End Sub, run)
         Return texts
-    End Function
-
-    ''' <summary>Runs a report and returns the PDF files it left in the temporary folder.</summary>
-    Private Shared Function NewPdfs(run As Action) As List(Of String)
-        Dim before As New HashSet(Of String)(Directory.GetFiles(Path.GetTempPath(), "*.pdf"))
-        Answering(Sub(d) Press(d, "OK"), run)
-        Return Directory.GetFiles(Path.GetTempPath(), "*.pdf").Where(Function(f) Not before.Contains(f)).ToList()
     End Function
 
     <Fact>

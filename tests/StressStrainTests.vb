@@ -27,21 +27,15 @@ Public Class StressStrainTests
     ''' <summary>Starts the API as 007 does on a copy of the shipped data set up for US units with
     ''' stress-strain on (007 offers this window only then).</summary>
     Private Shared Sub Start()
-        IniDir = NewTempDir()
-        For Each f In {"pnw.ini", "pnwdb.xml", "wirefilesdata.xml"}
-            File.Copy(Path.Combine(Data, f), Path.Combine(IniDir, f))
-        Next
-        Dim ini = Text.RegularExpressions.Regex.Replace(File.ReadAllText(Path.Combine(IniDir, "pnw.ini")), """stressstrain"":\s*\w+", """stressstrain"": true")
-        File.WriteAllText(Path.Combine(IniDir, "pnw.ini"), Text.RegularExpressions.Regex.Replace(ini, """metric"":\s*\w+", """metric"": false"))
-        Directory.CreateDirectory(Path.Combine(IniDir, "loadings"))
-        Options("polesnwiresinipath") = Path.Combine(IniDir, "pnw.ini")
         Options("version") = "8.0"
-        For Each c In {CondDB, CondDB_orig, StructuresDB, StructuresDB_orig, SpeciesDB, PlantDB, ConstrDB}
-            c.Clear()
-        Next
-        Dim api As New clsPnWAPI("blahblah")
+        Dim api = StartApi(Sub(dir)
+                               IniDir = dir
+                               File.Copy(Path.Combine(Data, "wirefilesdata.xml"), Path.Combine(dir, "wirefilesdata.xml"))
+                               Dim ini = Text.RegularExpressions.Regex.Replace(File.ReadAllText(Path.Combine(dir, "pnw.ini")), """stressstrain"":\s*\w+", """stressstrain"": true")
+                               File.WriteAllText(Path.Combine(dir, "pnw.ini"), Text.RegularExpressions.Regex.Replace(ini, """metric"":\s*\w+", """metric"": false"))
+                               Directory.CreateDirectory(Path.Combine(dir, "loadings"))
+                           End Sub)
         Metric = CBool(api.GetPnWOpt("misc", "metric"))
-        api.pPnWDB = Path.Combine(IniDir, "pnwdb.xml")
         Assert.True(CondDB.Contains(Drake))   ' 019 read the wire files too
         PNWCommon.modVarious.TrialMode = False
     End Sub

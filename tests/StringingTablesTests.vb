@@ -6,18 +6,7 @@ Imports stringing_tables
 Public Class StringingTablesTests
     ''' <summary>Starts the API as 007 does (metric, shipped pnw.ini and database) and opens the form.</summary>
     Private Shared Function Open() As frmStrTables
-        Dim src = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "SylaVia", "polesnwires")
-        Dim dir = NewTempDir()
-        For Each f In {"pnw.ini", "pnwdb.xml"}
-            File.Copy(Path.Combine(src, f), Path.Combine(dir, f))
-        Next
-        Options("polesnwiresinipath") = Path.Combine(dir, "pnw.ini")
-        Metric = True
-        For Each c In {CondDB, CondDB_orig, StructuresDB, StructuresDB_orig, SpeciesDB, PlantDB, ConstrDB}
-            c.Clear()
-        Next
-        Dim api As New clsPnWAPI("blahblah")
-        api.pPnWDB = Path.Combine(dir, "pnwdb.xml")
+        Dim api = StartApi()
         StandardTemperature = api.GetPnWOpt("sagten", "stdtemp")
         Dim frm As New frmStrTables
         frm.Show()

@@ -67,6 +67,36 @@ Public Module Ui
         anyType.Assembly.GetType(moduleName).GetField(field, BindingFlags.Static Or BindingFlags.NonPublic Or BindingFlags.Public).SetValue(Nothing, value)
     End Sub
 
+    ''' <summary>Starts the API as 007 does, on copies of the shipped pnw.ini, pnwdb.xml and options.ini in
+    ''' a folder of the test's own (handed to prepare first): option paths on the copies, units metric,
+    ''' the database collections emptied.</summary>
+    Public Function StartApi(Optional prepare As Action(Of String) = Nothing) As PnWAPI.clsPnWAPI
+        Dim src = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "SylaVia", "polesnwires")
+        Dim dir = NewTempDir()
+        For Each f In {"pnw.ini", "pnwdb.xml", "options.ini"}
+            File.Copy(Path.Combine(src, f), Path.Combine(dir, f))
+        Next
+        prepare?.Invoke(dir)
+        PnWAPI.clsPnWAPI.Options("polesnwiresinipath") = Path.Combine(dir, "pnw.ini")
+        PnWAPI.clsPnWAPI.Options("optionsinipath") = Path.Combine(dir, "options.ini")
+        PnWAPI.clsPnWAPI.Metric = True
+        For Each c In {PnWAPI.clsPnWAPI.CondDB, PnWAPI.clsPnWAPI.CondDB_orig, PnWAPI.clsPnWAPI.StructuresDB, PnWAPI.clsPnWAPI.StructuresDB_orig,
+                       PnWAPI.clsPnWAPI.SpeciesDB, PnWAPI.clsPnWAPI.PlantDB, PnWAPI.clsPnWAPI.ConstrDB}
+            c.Clear()
+        Next
+        Dim api As New PnWAPI.clsPnWAPI("blahblah")
+        api.pPnWDB = Path.Combine(dir, "pnwdb.xml")
+        Return api
+    End Function
+
+    ''' <summary>Runs a job, answering its boxes OK, and returns the PDF files it left in the temporary
+    ''' folder; seen gets the boxes.</summary>
+    Public Function NewPdfs(run As Action, Optional ByRef seen As List(Of String) = Nothing) As List(Of String)
+        Dim before As New HashSet(Of String)(Directory.GetFiles(Path.GetTempPath(), "*.pdf"))
+        seen = Answering(Sub(d) Press(d, "OK"), run)
+        Return Directory.GetFiles(Path.GetTempPath(), "*.pdf").Where(Function(f) Not before.Contains(f)).ToList()
+    End Function
+
     Public Function NewTempDir() As String
         Dim d = Path.Combine(Path.GetTempPath(), "pnwtest_" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(d)

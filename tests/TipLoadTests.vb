@@ -12,21 +12,9 @@ Public Class TipLoadTests
     ''' sin², no span reduction factor) and database.
     ''' </summary>
     Friend Shared Function Start() As clsPnWAPI
-        Dim src = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "SylaVia", "polesnwires")
-        Dim dir = NewTempDir()
-        For Each f In {"pnw.ini", "pnwdb.xml", "options.ini"}
-            File.Copy(Path.Combine(src, f), Path.Combine(dir, f))
-        Next
-        Options("polesnwiresinipath") = Path.Combine(dir, "pnw.ini")
-        Options("optionsinipath") = Path.Combine(dir, "options.ini")
         Options("version") = "7.0"
         Options("version_full") = "7.0.0"
-        Metric = True
-        For Each c In {CondDB, CondDB_orig, StructuresDB, StructuresDB_orig, SpeciesDB, PlantDB, ConstrDB}
-            c.Clear()
-        Next
-        Dim api As New clsPnWAPI("blahblah")
-        api.pPnWDB = Path.Combine(dir, "pnwdb.xml")
+        Dim api = StartApi()
         api.SetPnWOpt("sagten", "redside", "2")
         api.SetPnWOpt("tiploads", "srf", False)
         api.LoadOpts()
