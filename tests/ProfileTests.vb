@@ -29,6 +29,8 @@ Public Class ProfileTests
         api = New clsPnWAPI("blahblah")
         api.pPnWDB = Path.Combine(dir, "pnwdb.xml")
         api.LoadOpts()
+        ' the wind directions a tip load steps through, as 007's start sets them
+        api.iStep = api.GetPnWOpt("tiploads", "step")
         PNWCommon.TrialMode = True
         PNWCommon.ProfOpen = True
         frm = New frmProfile
@@ -225,6 +227,27 @@ Public Class ProfileTests
     End Sub
 
     <Fact>
+    Public Sub PoleTableOpensAndAHeightTypedInItsGridSetsTheSunkDepth()
+        ImportPoints()
+        Dim seen = Answering(Sub(d)
+                                 answered.Add(d)
+                                 Press(d, "OK")
+                             End Sub, Sub()
+                                          frm.PoleSummaryToolStripMenuItem.PerformClick()
+                                          Dim dg = Application.OpenForms.OfType(Of frmPoles)().Single().dgPoles
+                                          ' the height cell of P1, typed as a user does: enter, edit, leave
+                                          dg.CurrentCell = dg.Rows(0).Cells(dg.Columns.Cast(Of DataGridViewColumn).First(Function(c) c.DataPropertyName = "HeightAG").Index)
+                                          dg.BeginEdit(True)
+                                          dg.EditingControl.Text = "9.5"
+                                          dg.CurrentCell = dg.Rows(1).Cells(dg.CurrentCell.ColumnIndex)
+                                      End Sub)
+        Assert.Empty(seen)
+        ' the pole keeps its length; the depth sunk follows the height
+        Assert.Equal({"P1@0:9.5", "P2@50:10"}, PoleRows())
+        Assert.Equal({11.0F, 1.5F}, {CSng(modProfile.dt_profpoles.Rows(0)("Length")), CSng(modProfile.dt_profpoles.Rows(0)("Sunk"))})
+    End Sub
+
+    <Fact>
     Public Sub ConductorsNeedPolesFirst()
         Dim seen = Answering(Sub(d) Press(d, "OK"), Sub() frm.DetailsToolStripMenuItem.PerformClick())
         Assert.Equal({"Profile|OK"}, seen)
@@ -267,13 +290,9 @@ Public Class ProfileTests
     End Sub
 
 
-    <Fact>
-    Public Sub GroundIsImportedThroughTheChosenPlugIn()
-        Dim file = Path.Combine(NewTempDir(), "points.txt")
-        IO.File.WriteAllText(file, String.Join(vbCrLf, "X" & vbTab & "Y" & vbTab & "Z" & vbTab & "ID" & vbTab & "Ht" & vbTab & "Len",
-                                               "0" & vbTab & "0" & vbTab & "10" & vbTab & "P1" & vbTab & "9" & vbTab & "11",
-                                               "30" & vbTab & "40" & vbTab & "12" & vbTab & "P2" & vbTab & "10" & vbTab & "",
-                                               "30" & vbTab & "100" & vbTab & "11") & vbCrLf)
+    ''' <summary>Entities ▸ Groundline ▸ Import ground data file: picks the plug-in whose description ends
+    ''' with <paramref name="desc"/> and gives its file dialog <paramref name="file"/>; returns the plug-ins listed.</summary>
+    Private Function ImportThrough(desc As String, file As String) As String()
         Dim plugins As String() = Nothing
         Answering(Sub(d)
                       answered.Add(d)
@@ -281,7 +300,7 @@ Public Class ProfileTests
                       If TypeOf d Is frmGndList Then
                           Dim gl = CType(d, frmGndList)
                           plugins = gl.ListBox1.Items.Cast(Of String).ToArray()
-                          gl.ListBox1.SelectedItem = plugins.First(Function(x) x.EndsWith("pole/segments data"))
+                          gl.ListBox1.SelectedItem = plugins.First(Function(x) x.EndsWith(desc))
                           gl.btnOK.PerformClick()
                       ElseIf name IsNot Nothing AndAlso AllControls(d).Any(Function(c) c.Text.Replace("&", "") = "Open") Then
                           answered.Remove(d)
@@ -292,6 +311,22 @@ Public Class ProfileTests
                       End If
                   End Sub, Sub() frm.ImportGndDataMenuItem.PerformClick())
         Settle()
+        Return plugins
+    End Function
+
+    ''' <summary>Ground and poles P1 (9 m of 11) and P2 (10 m, not sunk) from a tab-separated file through 016.</summary>
+    Private Function ImportPoints() As String()
+        Dim file = Path.Combine(NewTempDir(), "points.txt")
+        IO.File.WriteAllText(file, String.Join(vbCrLf, "X" & vbTab & "Y" & vbTab & "Z" & vbTab & "ID" & vbTab & "Ht" & vbTab & "Len",
+                                               "0" & vbTab & "0" & vbTab & "10" & vbTab & "P1" & vbTab & "9" & vbTab & "11",
+                                               "30" & vbTab & "40" & vbTab & "12" & vbTab & "P2" & vbTab & "10" & vbTab & "",
+                                               "30" & vbTab & "100" & vbTab & "11") & vbCrLf)
+        Return ImportThrough("pole/segments data", file)
+    End Function
+
+    <Fact>
+    Public Sub GroundIsImportedThroughTheChosenPlugIn()
+        Dim plugins = ImportPoints()
         ' one entry per import_*.dll beside the program
         Assert.Equal(4, plugins.Length)
         Assert.Equal({"0:10", "50:12", "110:11"}, modProfile.dt_gnd.Rows.Cast(Of DataRow).Select(Function(r) $"{r("chainage")}:{r("level")}").ToArray())

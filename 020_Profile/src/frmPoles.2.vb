@@ -121,6 +121,11 @@ Partial Public Class frmPoles
         End Try
     End Sub
 
+    Private Sub dgPoles_ColumnAdded(sender As Object, e As DataGridViewColumnEventArgs) Handles dgPoles.ColumnAdded, dgvConstr.ColumnAdded
+        ' The code names the columns in lower case; Mono finds grid columns by exact name.
+        e.Column.Name = e.Column.Name.ToLower
+    End Sub
+
     Private Sub dgpoles_CellEnter(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgPoles.CellEnter
         Try
             CurrCol = e.ColumnIndex
