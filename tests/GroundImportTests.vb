@@ -37,7 +37,7 @@ Public Class GroundImportTests
     End Function
 
     ''' <summary>Writes an .xlsx: sheet name, then its rows as "a|b|c" (numbers as numbers, empty cells left out).</summary>
-    Private Shared Function Workbook(file As String, ParamArray sheets() As Object) As String
+    Friend Shared Function Workbook(file As String, ParamArray sheets() As Object) As String
         Dim wb As New XSSFWorkbook()
         For s = 0 To sheets.Length - 1 Step 2
             Dim sh = wb.CreateSheet(CStr(sheets(s)))

@@ -334,6 +334,30 @@ Public Class ProfileTests
     End Sub
 
     <Fact>
+    Public Sub ASegmentIsAddedBesideOneImportedWithConstructions()
+        Dim f = GroundImportTests.Workbook(Path.Combine(NewTempDir(), "route.xlsx"),
+            "groundline", {"E|N|Z|ID|Struct|Rem|Ht|Sunk|Constr|AttHt", "0|0|50|P1|W12.5-8||||11-INT|10.5", "0|100|51|P2|W12.5-8||||11-INT|10.5",
+                           "0|200|52|P3|W12.5-8||||11-INT|10.5", "0|300|50|P4|W12.5-8||||11-INT|10.5"},
+            "segments", {"Cond|N|CBL|kN|Table|Temps|Pole|Constr|AttHt", "BANANA|3|20|||15,75|P1|11-INT|10.5", "||||||P2|11-INT|10.5", "||||||P3|11-INT|10.5"})
+        ImportThrough("poles with constructions", f)
+        Dim seen = Answering(Sub(d)
+                                 answered.Add(d)
+                                 Press(d, "OK")
+                             End Sub, Sub()
+                                          frm.DetailsToolStripMenuItem.PerformClick()
+                                          Dim sg = Application.OpenForms.OfType(Of frmSegment)().Single()
+                                          sg.BindingNavigatorAddNewItem.PerformClick()
+                                          sg.cmbStartPole.SelectedIndex = 2
+                                          sg.txtCondCode.Text = "CHERRY"
+                                          sg.SaveToolStripButton.PerformClick()
+                                      End Sub)
+        Settle()
+        Assert.Empty(seen)
+        Assert.Equal({"SS1:BANANA", "SS2:CHERRY"}, modProfile.dt_segments.Rows.Cast(Of DataRow).Select(Function(r) $"{r("strainsect")}:{r("conductor")}"))
+        Assert.Equal({"SS1:P1-P2", "SS1:P2-P3", "SS2:P3-P4"}, Common_Variables.CCTsegs.Cast(Of CCTDetails).Select(Function(c) $"{c.Segment}:{c.LPole}-{c.rPole}").Distinct().OrderBy(Function(x) x))
+    End Sub
+
+    <Fact>
     Public Sub RetensionSpanSetsTheTensionThatGivesTheTargetClearance()
         Build()
         Settle()

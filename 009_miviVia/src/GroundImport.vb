@@ -384,6 +384,8 @@ NextSd:
             drowSEGS("tension") = Tens
             drowSEGS("tensionunits") = TensStr
             drowSEGS("mestype") = -2
+            ' the attachment rows below use their constructions; the segment window's box shows it
+            drowSEGS("useconstr") = True
             Dim edist As Single
             Dim Pdist As Single
             Dim newSep As Single

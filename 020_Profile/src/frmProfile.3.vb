@@ -382,7 +382,7 @@ Partial Public Class frmProfile
                     New DataColumn("SagType", GetType(System.Single)),
                     New DataColumn("SagValue", GetType(System.Single)),
                     New DataColumn("numconds", GetType(System.Single)),
-                    New DataColumn("useConstr", GetType(Boolean)),
+                    New DataColumn("useConstr", GetType(Boolean)) With {.DefaultValue = False},
                     New DataColumn("condMappings", GetType(System.String)),
                     New DataColumn("Wind3", GetType(System.Single)),
                     New DataColumn("atthts", GetType(System.String)),

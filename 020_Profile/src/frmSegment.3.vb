@@ -403,6 +403,8 @@ Partial Public Class frmSegment
             ' New segments derive heights from pole height, so fresh attachment rows get values.
             _optBelow_0.Checked = True
             BindS1.AddNew()
+            ' .NET moves to the added record; Mono's AddNew leaves the position where it was.
+            BindS1.MoveLast()
             NewSegment()
             PullBindings()
             BindS1.EndEdit()
@@ -418,7 +420,8 @@ Partial Public Class frmSegment
 
         Dim oneRow As DataRow
         Try
-            If IsNothing(BindS1.Current) = False Then
+            ' Mono raises this while the position is still -1, where Current throws rather than giving Nothing.
+            If BindS1.Position >= 0 Then
                 ' Set for the whole reload so LoadInterm does not delete or add attachment rows
                 ' just because the record changed.
                 Binds1justmoving = True
