@@ -135,8 +135,8 @@ Public Class GroundImportTests
         Assert.Equal("0,10|50,12|110,11", Rows(c(1), "Chainage", "Level"))
         Assert.Equal("P1,0,9,11,2|P2,50,10,10,0", Rows(c(2), "ID", "Distance", "HeightAG", "Length", "Sunk"))
 
-        ' a 3-D polyline on layer pnwground (any case): plan chainage, level from z
-        f = Dxf(Path.Combine(dir, "gnd.dxf"), "AC1009", "POLYLINE|PNWGROUND|66|1|70|8",
+        ' an R12 3-D polyline on layer pnwground (any case): its vertices only (its own point is 0,0,0), plan chainage, level from z
+        f = Dxf(Path.Combine(dir, "gnd.dxf"), "AC1009", "POLYLINE|PNWGROUND|66|1|10|0.0|20|0.0|30|0.0|70|8",
                 "VERTEX|PNWGROUND|10|500.0|20|300.0|30|20.0", "VERTEX|PNWGROUND|10|506.0|20|308.0|30|21.5",
                 "VERTEX|PNWGROUND|10|506.0|20|320.0|30|19.0", "VERTEX|other|10|0|20|0|30|0", "SEQEND|PNWGROUND")
         c = Import("import_ENE_excel.dll", f, seen)
@@ -152,14 +152,15 @@ Public Class GroundImportTests
         Dim f = Dxf(Path.Combine(dir, "profile.dxf"), "AC1018",
                     "LWPOLYLINE|Ground|90|3|70|0|10|1000.0|20|100.0|10|1200.0|20|110.0|10|1500.0|20|104.0",
                     "LWPOLYLINE|Ground|90|2|70|0|10|1500.0|20|104.0|10|1800.0|20|96.0",
+                    "POLYLINE|Ground|66|1|10|0.0|20|0.0|30|0.0", "VERTEX|Ground|10|2000.0|20|100.0|30|0.0", "SEQEND|Ground",
                     "TEXT|Poles|10|1000.0|20|130.0|40|2.5|1|P1", "TEXT|Poles|10|1500.0|20|130.0|40|2.5|1|P2",
                     "LINE|Poles|10|1000.0|20|100.0|11|1000.0|21|124.0", "LINE|Poles|10|1500.0|20|104.0|11|1500.0|21|126.0",
                     "LINE|Poles|10|1800.0|20|96.0|11|1800.0|21|116.0", "LINE|Poles|10|1100.0|20|100.0|11|1200.0|21|120.0")
         Dim settings As New Dictionary(Of String, String) From {{"txtFile", f}, {"txtGndLayer", "ground"}, {"txtPoleLayer", "poles"}, {"txtRelX", "10"}, {"txtRelY", "2"}}
         Dim c = Import("import_gndDXF.dll", Nothing, seen, settings)
         Assert.Equal(3, c.Count)
-        ' relative to the first ground point, x / 10 and y / 2; the second polyline repeats the joint
-        Assert.Equal("0,0|20,5|50,2|50,2|80,-2", Rows(c(1), "Chainage", "Level"))
+        ' relative to the first ground point, x / 10 and y / 2; the second polyline repeats the joint; an R12 polyline gives its vertices
+        Assert.Equal("0,0|20,5|50,2|50,2|80,-2|100,0", Rows(c(1), "Chainage", "Level"))
         ' vertical lines only; a pole takes the label at its x, else Auto + its number
         Assert.Equal("P1,0,12|P2,50,11|Auto3,80,10", Rows(c(2), "ID", "Distance", "HeightAG"))
 

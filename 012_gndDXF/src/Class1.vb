@@ -168,7 +168,7 @@ Public Class GroundImport : Implements PnWAPI.Interfaces.GroundImport
                                 Lev -= northS
                             End If
                             Call PutIn(Chain, Lev, Chain, No)
-                        Case "LWPOLYLINE", "POLYLINE"
+                        Case "LWPOLYLINE"
                             For ffrr = 1 To iCnt
                                 Select Case csng2(sEnt(1, ffrr))
                                     Case 10

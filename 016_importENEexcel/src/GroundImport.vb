@@ -414,7 +414,7 @@ nextseg:
                                         lastX_coord = xPos
                                         lastY_coord = yPos
                                     End If
-                                Case "LWPOLYLINE", "POLYLINE"
+                                Case "LWPOLYLINE"
                                     Dim keyCode As Double
 
                                     For i = 1 To iCnt
