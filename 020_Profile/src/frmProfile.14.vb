@@ -386,13 +386,17 @@ Partial Public Class frmProfile
     End Sub
 
     Private Sub CopyScreenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CopyScreenToolStripMenuItem.Click
-        Dim bit As Bitmap
-        bit = GetFormImage()
-        ' GetTempFileName creates an empty .tmp file. The image is written to that name with .png
-        ' appended and opened with the default PNG viewer.
-        Dim tikp As String = IO.Path.GetTempFileName + ".png"
-        bit.Save(tikp, System.Drawing.Imaging.ImageFormat.Png)
-        Process.Start(tikp)
+        Try
+            Dim bit As Bitmap
+            bit = GetFormImage()
+            ' GetTempFileName creates an empty .tmp file. The image is written to that name with .png
+            ' appended and opened with the default PNG viewer.
+            Dim tikp As String = IO.Path.GetTempFileName + ".png"
+            bit.Save(tikp, System.Drawing.Imaging.ImageFormat.Png)
+            Process.Start(tikp)
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Information, "Copy screen")
+        End Try
     End Sub
     Private Function GetFormImage() As Bitmap
         Dim newImage As Bitmap = Nothing
