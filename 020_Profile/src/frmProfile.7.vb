@@ -34,7 +34,7 @@ Partial Public Class frmProfile
             Next
             ' A positive Line3rd turns on the extra cable line, drawn at that height above ground.
             If Line3rd > 0 Then AntiClockSwitch = True
-            Lcad.PropPutHandle(hLcDrw, Lcad.PROP.PROP_BgColour, lgnd)
+            Lcad.PropPutHandle(hLcDrw, 511, lgnd)
 
             If dt_gnd.Rows.Count > 0 Then
 DrawRows:
