@@ -1,5 +1,5 @@
 Public Class frmText1
-    Public theText As String
+    Public theText As String = ""
 
     ''' <summary>
     ''' theText changes only on edits, so an untouched box leaves it as it was.
