@@ -384,6 +384,26 @@ Public Class ProfileTests
     End Sub
 
     <Fact>
+    Public Sub MoveProfileRightShiftsPolesAndGroundAndRedraws()
+        Build()
+        Dim seen = Answering(Sub(d)
+                                 answered.Add(d)
+                                 For Each t In AllControls(d).OfType(Of TextBox)()
+                                     t.Text = "20"
+                                 Next
+                                 Press(d, "OK")
+                             End Sub, Sub() frm.MoveProfileRightToolStripMenuItem.PerformClick())
+        Settle()
+        Assert.Single(seen)
+        Assert.Equal({"P1@70:10.65", "P2@170:10.65", "P3@270:10.65"}, PoleRows())
+        ' a flat start at the first point's level and clearances
+        Assert.Equal({"0:10:5.5:7.5", "20:10:5.5:7.5", "120:12:5.5:7.5", "220:8:5.5:7.5", "320:9:5.5:7.5"},
+                     modProfile.dt_gnd.Select(Nothing, "chainage").Select(Function(r) $"{r("chainage")}:{r("level")}:{r("clearance1")}:{r("clearance2")}"))
+        ' the circuits are drawn again between the moved poles
+        Assert.Equal({70.0F, 170.0F}, Common_Variables.CCTsegs.Cast(Of CCTDetails).Select(Function(c) c.Lch).Distinct().OrderBy(Function(x) x))
+    End Sub
+
+    <Fact>
     Public Sub MeasureGivesTheClearanceBetweenAGroundPickAndACircuitPick()
         Build()
         Settle()

@@ -26,6 +26,8 @@ Partial Public Class frmProfile
                     dr("easting") = Math.Round(en.X, 2)
                     dr("northing") = Math.Round(en.Y, 2)
                     dr.EndEdit()
+                    ' the circuits' attachment points move with their pole, as MoveaPole does
+                    UpdateSegmentPoleChainage(dr("id"), dr("distance"))
                 Next
                 'move gndlev values
                 Select Case gndType
@@ -37,12 +39,14 @@ Partial Public Class frmProfile
                             dr.EndEdit()
                         Next
                         Dim dRow As DataRow
-                        ' The ground gains a point at chainage 0 with the level of the first row,
-                        ' so it is flat from 0 to the old first point. For example, a shift of 20
-                        ' with the first point at level 105 gives points at 0 and 20, both at 105.
+                        ' The ground gains a point at chainage 0 with the level and clearances of
+                        ' the first row, so it is flat from 0 to the old first point. For example, a
+                        ' shift of 20 with the first point at level 105 gives points at 0 and 20, both at 105.
                         dRow = dt_gnd.NewRow
                         dRow("chainage") = 0
                         dRow("level") = dt_gnd.Rows(0)("level")
+                        dRow("clearance1") = dt_gnd.Rows(0)("clearance1")
+                        dRow("clearance2") = dt_gnd.Rows(0)("clearance2")
                         dRow("easting") = 0
                         dRow("northing") = 0
                         dt_gnd.Rows.Add(dRow)
@@ -71,6 +75,7 @@ Partial Public Class frmProfile
                             .EndEdit()
                         End With
                 End Select
+                DrawPic(Nothing, "")
 
             ElseIf distance = 0 Then
                 'do nothing
