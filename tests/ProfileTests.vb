@@ -227,27 +227,6 @@ Public Class ProfileTests
     End Sub
 
     <Fact>
-    Public Sub PoleTableOpensAndAHeightTypedInItsGridSetsTheSunkDepth()
-        ImportPoints()
-        Dim seen = Answering(Sub(d)
-                                 answered.Add(d)
-                                 Press(d, "OK")
-                             End Sub, Sub()
-                                          frm.PoleSummaryToolStripMenuItem.PerformClick()
-                                          Dim dg = Application.OpenForms.OfType(Of frmPoles)().Single().dgPoles
-                                          ' the height cell of P1, typed as a user does: enter, edit, leave
-                                          dg.CurrentCell = dg.Rows(0).Cells(dg.Columns.Cast(Of DataGridViewColumn).First(Function(c) c.DataPropertyName = "HeightAG").Index)
-                                          dg.BeginEdit(True)
-                                          dg.EditingControl.Text = "9.5"
-                                          dg.CurrentCell = dg.Rows(1).Cells(dg.CurrentCell.ColumnIndex)
-                                      End Sub)
-        Assert.Empty(seen)
-        ' the pole keeps its length; the depth sunk follows the height
-        Assert.Equal({"P1@0:9.5", "P2@50:10"}, PoleRows())
-        Assert.Equal({11.0F, 1.5F}, {CSng(modProfile.dt_profpoles.Rows(0)("Length")), CSng(modProfile.dt_profpoles.Rows(0)("Sunk"))})
-    End Sub
-
-    <Fact>
     Public Sub ConductorsNeedPolesFirst()
         Dim seen = Answering(Sub(d) Press(d, "OK"), Sub() frm.DetailsToolStripMenuItem.PerformClick())
         Assert.Equal({"Profile|OK"}, seen)
@@ -331,6 +310,27 @@ Public Class ProfileTests
         Assert.Equal(4, plugins.Length)
         Assert.Equal({"0:10", "50:12", "110:11"}, modProfile.dt_gnd.Rows.Cast(Of DataRow).Select(Function(r) $"{r("chainage")}:{r("level")}").ToArray())
         Assert.Equal({"P1@0:9", "P2@50:10"}, PoleRows())
+    End Sub
+
+    <Fact>
+    Public Sub PoleTableOpensAndAHeightTypedInItsGridSetsTheSunkDepth()
+        ImportPoints()
+        Dim seen = Answering(Sub(d)
+                                 answered.Add(d)
+                                 Press(d, "OK")
+                             End Sub, Sub()
+                                          frm.PoleSummaryToolStripMenuItem.PerformClick()
+                                          Dim dg = Application.OpenForms.OfType(Of frmPoles)().Single().dgPoles
+                                          ' the height cell of P1, typed as a user does: enter, edit, leave
+                                          dg.CurrentCell = dg.Rows(0).Cells(dg.Columns.Cast(Of DataGridViewColumn).First(Function(c) c.DataPropertyName = "HeightAG").Index)
+                                          dg.BeginEdit(True)
+                                          dg.EditingControl.Text = "9.5"
+                                          dg.CurrentCell = dg.Rows(1).Cells(dg.CurrentCell.ColumnIndex)
+                                      End Sub)
+        Assert.Empty(seen)
+        ' the pole keeps its length; the depth sunk follows the height
+        Assert.Equal({"P1@0:9.5", "P2@50:10"}, PoleRows())
+        Assert.Equal({11.0F, 1.5F}, {CSng(modProfile.dt_profpoles.Rows(0)("Length")), CSng(modProfile.dt_profpoles.Rows(0)("Sunk"))})
     End Sub
 
     <Fact>
