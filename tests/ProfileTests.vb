@@ -313,6 +313,19 @@ Public Class ProfileTests
     End Sub
 
     <Fact>
+    Public Sub PolesTypedIntoThePoleTableLandOneRowEachAsUserDefined()
+        Answering(AddressOf Accept, Sub() frm.NewToolStripMenuItem.PerformClick())
+        Dim seen = Answering(AddressOf Accept, Sub()
+                                                   frm.PoleSummaryToolStripMenuItem.PerformClick()
+                                                   Dim dg = Application.OpenForms.OfType(Of frmPoles)().Single().dgPoles
+                                                   TypeRow(dg, "id", "P1", "distance", "50", "heightag", "9")
+                                                   TypeRow(dg, "id", "P2", "distance", "150", "heightag", "10")
+                                               End Sub)
+        Assert.Empty(seen)
+        Assert.Equal({"P1@50:9:User Defined", "P2@150:10:User Defined"}, modProfile.dt_profpoles.Rows.Cast(Of DataRow).Select(Function(r) $"{r("ID")}@{r("Distance")}:{r("HeightAG")}:{r("structure")}"))
+    End Sub
+
+    <Fact>
     Public Sub PoleTableOpensAndAHeightTypedInItsGridSetsTheSunkDepth()
         ImportPoints()
         Dim seen = Answering(Sub(d)

@@ -250,8 +250,9 @@ Partial Public Class frmPoles
         Try
             If dgPoles.Rows(e.RowIndex).IsNewRow Then
                 ' New rows start as User Defined so their height, length and diameter columns are
-                ' not locked to a standard type.
-                dgPoles("pole type", e.RowIndex).Value = "User Defined"
+                ' not locked to a standard type. Mono raises RowEnter for the new row before it holds
+                ' its data row, and again once it does.
+                If dgPoles.Rows(e.RowIndex).DataBoundItem IsNot Nothing Then dgPoles("pole type", e.RowIndex).Value = "User Defined"
             Else
                 IDOldValue = dgPoles("id", e.RowIndex).Value
             End If

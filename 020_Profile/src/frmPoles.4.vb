@@ -27,9 +27,9 @@ Partial Public Class frmPoles
             Dim drvM As DataRowView = BindS1.Current
             If drvM Is Nothing Then Exit Sub
             aRow = drvM.Row
-            ID_polesummary = aRow("id")
-            ' ID_polesummary is already updated when this exits, but the grid keeps its previous
-            ' rows.
+            ID_polesummary = aRow("id").ToString
+            ' ID_polesummary is already updated when this exits (empty for a new row, which has no ID
+            ' yet), but the grid keeps its previous rows.
             If IsDBNull(aRow("heightag")) Then Exit Sub
             dgSummary.Rows.Clear()
             With dgSummary

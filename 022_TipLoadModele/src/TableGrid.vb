@@ -1,7 +1,7 @@
 Imports System.Reflection
 
 ''' <summary>
-''' The grid of a table whose rows the user types in: the tip load's circuits, the profile's ground and
+''' The grid of a table whose rows the user types in: the tip load's circuits, the profile's ground, poles and
 ''' other objects. Mono 6.8's DataGridView, bound to a table, cannot take a typed row: entering its new
 ''' row adds a data row, and the move onto that row, coming from the new row, cancels it and adds
 ''' another, so the DataView commits the first one empty and the grid falls a row out of step; ending
