@@ -14,20 +14,8 @@ Public Class ProfileTests
 
     ''' <summary>Starts the API as 007 does and opens the profile window as its Profile button does.</summary>
     Public Sub New()
-        Dim src = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "SylaVia", "polesnwires")
-        Dim dir = NewTempDir()
-        For Each f In {"pnw.ini", "pnwdb.xml", "options.ini"}
-            File.Copy(Path.Combine(src, f), Path.Combine(dir, f))
-        Next
-        clsPnWAPI.Options("polesnwiresinipath") = Path.Combine(dir, "pnw.ini")
-        clsPnWAPI.Options("optionsinipath") = Path.Combine(dir, "options.ini")
         clsPnWAPI.Options("version_full") = "7.test"
-        clsPnWAPI.Metric = True
-        For Each c In {CondDB, CondDB_orig, clsPnWAPI.StructuresDB, StructuresDB_orig, SpeciesDB, PlantDB, ConstrDB}
-            c.Clear()
-        Next
-        api = New clsPnWAPI("blahblah")
-        api.pPnWDB = Path.Combine(dir, "pnwdb.xml")
+        api = StartApi()
         api.LoadOpts()
         ' the wind directions a tip load steps through, as 007's start sets them
         api.iStep = api.GetPnWOpt("tiploads", "step")
