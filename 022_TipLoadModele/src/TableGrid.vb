@@ -20,8 +20,10 @@ Public Class TableGrid
     Private Shared ReadOnly NewRowEditing As FieldInfo = GetType(DataGridView).GetField("new_row_editing", BindingFlags.NonPublic Or BindingFlags.Instance)
     ''' <summary>Set when a cell of the new row ends its edit, after which Mono moves into a fresh new row.</summary>
     Private skipMove As Boolean
-    ''' <summary>Set when a cell of the new row ends its edit: a value the code set there is not typing.</summary>
+    ''' <summary>Set when the user begins an edit in the new row: a value the code set there is not typing.</summary>
     Private typedInNewRow As Boolean
+    ''' <summary>Set while the grid's own row handling runs: the moves it makes are not the user's.</summary>
+    Private busy As Boolean
 
     Private ReadOnly Property Manager As CurrencyManager
         Get
@@ -31,9 +33,15 @@ Public Class TableGrid
 
     ''' <summary>Drops the second showing of a committed new row (each grid row shows the data row of its index).</summary>
     Private Sub DropRepeats()
-        Do While DataSource IsNot Nothing AndAlso Rows.Count > Manager.Count + 1
-            Rows.RemoveAt(Rows.Count - 2)
-        Loop
+        Dim was = busy
+        busy = True
+        Try
+            Do While DataSource IsNot Nothing AndAlso Rows.Count > Manager.Count + 1
+                Rows.RemoveAt(Rows.Count - 2)
+            Loop
+        Finally
+            busy = was
+        End Try
     End Sub
 
     ''' <summary>Leaves the current row: a new row with nothing typed in is dropped, any other row is
@@ -41,26 +49,32 @@ Public Class TableGrid
     Private Function LeaveRow() As Boolean
         Dim item = TryCast(CurrentRow.DataBoundItem, DataRowView)
         Dim added = item IsNot Nothing AndAlso item.IsNew
-        If added AndAlso Not typedInNewRow Then
-            Manager.CancelCurrentEdit()
-        Else
-            Dim e As New DataGridViewCellCancelEventArgs(CurrentCell.ColumnIndex, CurrentCell.RowIndex)
-            OnRowValidating(e)
-            If e.Cancel Then Return False
-            Manager.EndCurrentEdit()
-        End If
-        If added Then
-            typedInNewRow = False
-            ' A new row goes back below the rows.
-            AllowUserToAddRows = False
-            AllowUserToAddRows = True
-        End If
-        DropRepeats()
+        Dim was = busy
+        busy = True
+        Try
+            If added AndAlso Not typedInNewRow Then
+                Manager.CancelCurrentEdit()
+            Else
+                Dim e As New DataGridViewCellCancelEventArgs(CurrentCell.ColumnIndex, CurrentCell.RowIndex)
+                OnRowValidating(e)
+                If e.Cancel Then Return False
+                Manager.EndCurrentEdit()
+            End If
+            If added Then
+                typedInNewRow = False
+                ' A new row goes back below the rows.
+                AllowUserToAddRows = False
+                AllowUserToAddRows = True
+            End If
+            DropRepeats()
+        Finally
+            busy = was
+        End Try
         Return True
     End Function
 
     Protected Overrides Sub OnUserAddedRow(e As DataGridViewRowEventArgs)
-        If NewRowEditing Is Nothing Then
+        If NewRowEditing Is Nothing OrElse busy Then
             MyBase.OnUserAddedRow(e)
         ElseIf e.Row.DataBoundItem IsNot Nothing Then
             ' A move within the new row, which already holds its data row.
@@ -72,23 +86,32 @@ Public Class TableGrid
             ' The row typed before is committed while the new row still stands below it, and the
             ' current cell is let go, so that Mono's move onto the added row leaves no new row.
             Dim col = CurrentCell.ColumnIndex
-            Manager.EndCurrentEdit()
-            DropRepeats()
-            CurrentCell = Nothing
-            MyBase.OnUserAddedRow(e)
-            NewRowEditing.SetValue(Me, False)
+            busy = True
+            Try
+                Manager.EndCurrentEdit()
+                DropRepeats()
+                CurrentCell = Nothing
+                MyBase.OnUserAddedRow(e)
+                NewRowEditing.SetValue(Me, False)
+            Finally
+                busy = False
+            End Try
             CurrentCell = Rows(NewRowIndex).Cells(col)
         End If
     End Sub
 
     Protected Overrides Sub OnCellEndEdit(e As DataGridViewCellEventArgs)
         skipMove = NewRowEditing IsNot Nothing AndAlso e.RowIndex = NewRowIndex
-        typedInNewRow = typedInNewRow OrElse skipMove
         MyBase.OnCellEndEdit(e)
     End Sub
 
+    Protected Overrides Sub OnCellBeginEdit(e As DataGridViewCellCancelEventArgs)
+        MyBase.OnCellBeginEdit(e)
+        typedInNewRow = typedInNewRow OrElse (Not e.Cancel AndAlso e.RowIndex = NewRowIndex)
+    End Sub
+
     Protected Overrides Function SetCurrentCellAddressCore(columnIndex As Integer, rowIndex As Integer, setAnchorCellAddress As Boolean, validateCurrentCell As Boolean, throughMouseClick As Boolean) As Boolean
-        If NewRowEditing IsNot Nothing Then
+        If NewRowEditing IsNot Nothing AndAlso Not busy Then
             If skipMove Then
                 skipMove = False
                 Return True
@@ -111,6 +134,15 @@ Public Class TableGrid
         Dim hit = HitTest(e.X, e.Y)
         If NewRowEditing IsNot Nothing AndAlso hit.Type = DataGridViewHitTestType.RowHeader Then
             OnRowHeaderMouseClick(New DataGridViewCellMouseEventArgs(-1, hit.RowIndex, e.X, e.Y, e))
+        End If
+    End Sub
+
+    Protected Overrides Sub OnDataError(displayErrorDialogIfNoHandler As Boolean, e As DataGridViewDataErrorEventArgs)
+        MyBase.OnDataError(displayErrorDialogIfNoHandler, e)
+        ' Mono keeps the refused text with no keyboard in it: it is dropped, to be typed again.
+        If NewRowEditing IsNot Nothing Then
+            CancelEdit()
+            Focus()
         End If
     End Sub
 
