@@ -4,13 +4,9 @@ Imports PnWAPI.clsPnWAPI
 ''' <summary>019 PnWAPI with the shipped data and its plug-ins (tensiontable.dll, ice.dll, srf.dll).</summary>
 Public Class PnWAPITests
 
-    Private Shared Function Start() As clsPnWAPI
-        Return StartApi()
-    End Function
-
     <Fact>
     Public Sub StartReadsTheOptionsAndLoadsTheDatabaseAndAMissingDatabaseIsReported()
-        Dim api = Start()
+        Dim api = StartApi()
         Assert.Equal("pnwdb.xml", api.GetPnWOpt("misc", "database"))
         Assert.Equal(7, CondDB.Count)
         Assert.Equal(3, StructuresDB.Count)
@@ -31,7 +27,7 @@ Public Class PnWAPITests
 
     <Fact>
     Public Sub DatabasesWindowSavesAnEditOnlyWhenUnlocked()
-        Dim api = Start()
+        Dim api = StartApi()
         Dim open = Function() As frmCondLibrary
                        api.ConductorLibrary()
                        Return Application.OpenForms.OfType(Of frmCondLibrary)().Last()
@@ -73,7 +69,7 @@ Public Class PnWAPITests
 
     <Fact>
     Public Sub SelCondReturnsTheFilteredCodeAndNothingWhenNoneIsPicked()
-        Dim api = Start()
+        Dim api = StartApi()
         Dim pick = Sub(text As String)
                        Answering(Sub(d)
                                      Dim f = CType(d, frmFindCond)
@@ -95,7 +91,7 @@ Public Class PnWAPITests
 
     <Fact>
     Public Sub ImportingAv6PoleFileAddsThePoleAndADuplicateAsksToReplace()
-        Dim api = Start()
+        Dim api = StartApi()
         Dim v As New Dictionary(Of Integer, String) From {
             {1, "W14-10"}, {2, "Timber 14 m 10 kN"}, {3, "14"}, {4, ""}, {5, "2"}, {6, "2"}, {7, "2"}, {8, "2"}, {9, "12"},
             {10, "wood"}, {11, "950"}, {12, "0"}, {13, "0"}, {14, "210"}, {15, "210"}, {16, "280"}, {17, "280"}, {18, "330"},
@@ -126,7 +122,7 @@ Public Class PnWAPITests
 
     <Fact>
     Public Sub AddCondAndAddPoleSaveAndReloadAndAnUnknownColumnIsRefused()
-        Dim api = Start()
+        Dim api = StartApi()
         Dim cond As New Collection
         For Each x In {"SULTANA", "Sultana", "4/3/3.00 ACSR/GZ", "ACSR", "7", "3", "none", "0.195", "9", "79", "49.5", "0.0000193", "18.4", "False", "0.7", "0.004", "Distribution", "False"}
             cond.Add(x)
@@ -150,7 +146,7 @@ Public Class PnWAPITests
 
     <Fact>
     Public Sub WorkingSetListGathersTheSetNamesAndIsNothingWithoutADatabase()
-        Dim api = Start()
+        Dim api = StartApi()
         Assert.Equal({"Distribution", "Subtransmission"}, api.WorkingSetList())
         PnWDB = Path.Combine(NewTempDir(), "none.xml")
         Assert.Null(api.WorkingSetList())
@@ -158,7 +154,7 @@ Public Class PnWAPITests
 
     <Fact>
     Public Sub SetPnWOptWritesWhatLoadOptsReadsBackAndAMissingKeyGivesTheDefault()
-        Dim api = Start()
+        Dim api = StartApi()
         Assert.True(api.SetPnWOpt("sagten", "defspan", "120"))
         Assert.True(api.SetPnWOpt("newsect", "key1", "abc"))
         api.LoadOpts()
@@ -170,7 +166,7 @@ Public Class PnWAPITests
 
     <Fact>
     Public Sub IceComesFromIceDllAndAnUnknownConductorIsReported()
-        Dim api = Start()
+        Dim api = StartApi()
         api.Loading = "Heavy ice"
         api.PartialIce = 1
         Dim c = api.GetCondParams("BANANA")
@@ -186,7 +182,7 @@ Public Class PnWAPITests
 
     <Fact>
     Public Sub TensionTableConvertsBothWaysAndRefusesANonNumber()
-        Dim api = Start()
+        Dim api = StartApi()
         ' table value = 1e6 * m * g / (8 * T): Banana 0.268 kg/m at 5 kN gives 65.7
         Assert.Equal("66", api.kN2Table(5, "BANANA"))
         Assert.Equal(4.978F, api.TabletokN("66", "BANANA"), 3)
@@ -197,7 +193,7 @@ Public Class PnWAPITests
 
     <Fact>
     Public Sub SrfReducesLongSpansMoreAndAnUnknownRuleGivesNoReduction()
-        Dim api = Start()
+        Dim api = StartApi()
         Dim rules = CType(api.GetSRF_list(), Array)
         Assert.Equal("None", rules(0))
         Dim rule = CStr(rules(2))
