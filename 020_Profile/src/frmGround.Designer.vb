@@ -23,7 +23,7 @@ Partial Class frmGround
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
-        Me.dg1 = New TipLoadModele.TableGrid()
+        Me.dg1 = New CustomControls.TableGrid()
         Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.InsertBeforeToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.InsertAfterToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -75,7 +75,7 @@ Partial Class frmGround
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents dg1 As TipLoadModele.TableGrid
+    Friend WithEvents dg1 As CustomControls.TableGrid
     Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents InsertBeforeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents InsertAfterToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem

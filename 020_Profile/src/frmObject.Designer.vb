@@ -19,7 +19,7 @@ Partial Class frmObject
 
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.DataGridView1 = New TipLoadModele.TableGrid()
+        Me.DataGridView1 = New CustomControls.TableGrid()
         Me.btnClose = New System.Windows.Forms.Button()
         Me.SuspendLayout()
         '
@@ -55,6 +55,6 @@ Partial Class frmObject
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents DataGridView1 As TipLoadModele.TableGrid
+    Friend WithEvents DataGridView1 As CustomControls.TableGrid
     Friend WithEvents btnClose As System.Windows.Forms.Button
 End Class

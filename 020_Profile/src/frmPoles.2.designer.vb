@@ -1,7 +1,7 @@
 Partial Class frmPoles
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents dgPoles As TipLoadModele.TableGrid
+    Friend WithEvents dgPoles As CustomControls.TableGrid
     Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
     Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
     Friend WithEvents TabPage2 As System.Windows.Forms.TabPage

@@ -8,7 +8,7 @@ Partial Class frmPoles
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmPoles))
-        Me.dgPoles = New TipLoadModele.TableGrid()
+        Me.dgPoles = New CustomControls.TableGrid()
         Me.popup1 = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.ImportPolesToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ExportPolesToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()

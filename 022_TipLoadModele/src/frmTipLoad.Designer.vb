@@ -31,7 +31,7 @@ Partial Class frmTipLoad
         Me.Label1 = New System.Windows.Forms.Label()
         Me.txtFace = New CustomControls.clsxTextBox()
         Me.txtSide = New CustomControls.clsxTextBox()
-        Me.dgCcts = New TableGrid()
+        Me.dgCcts = New CustomControls.TableGrid()
         Me.btnCalc = New System.Windows.Forms.Button()
         Me.btnClear = New System.Windows.Forms.Button()
         Me.SaveFileDialog1 = New System.Windows.Forms.SaveFileDialog()

@@ -50,7 +50,7 @@ Partial Public Class frmTipLoad
     Friend WithEvents lblHt As System.Windows.Forms.Label
     Friend WithEvents txtID As System.Windows.Forms.TextBox
     Friend WithEvents Label1 As System.Windows.Forms.Label
-    Friend WithEvents dgCcts As TableGrid
+    Friend WithEvents dgCcts As CustomControls.TableGrid
     Friend WithEvents btnCalc As System.Windows.Forms.Button
     Friend WithEvents btnClear As System.Windows.Forms.Button
     Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
