@@ -13,8 +13,9 @@ Namespace CustomControls
     ''' shown twice; and RowValidating and RowValidated are never raised. Under Mono this grid gives the new
     ''' row one data row, keeps it while it is typed in, commits it when the row or the grid is left (with
     ''' RowValidating and RowValidated, as .NET's grid does), and drops it when nothing was typed in it.
-    ''' Mono raises no RowHeaderMouseClick either: here a click on a row header raises it. Under .NET it
-    ''' is the plain grid.
+    ''' Mono raises no RowHeaderMouseClick either: here a click on a row header raises it; nor
+    ''' UserDeletingRow on the Delete key: here it is raised before each row goes. Under .NET it is the
+    ''' plain grid.
     ''' </summary>
     Public Class TableGrid
         Inherits DataGridView
@@ -25,6 +26,8 @@ Namespace CustomControls
         Private skipMove As Boolean
         ''' <summary>Set when the user begins an edit in the new row: a value the code set there is not typing.</summary>
         Private typedInNewRow As Boolean
+        ''' <summary>typedInNewRow as it was before the edit that runs now.</summary>
+        Private typedBeforeEdit As Boolean
         ''' <summary>Set while the grid's own row handling runs: the moves it makes are not the user's.</summary>
         Private busy As Boolean
 
@@ -103,13 +106,29 @@ Namespace CustomControls
             End If
         End Sub
 
+        ''' <summary>The data manager moves onto a row the code added, which the grid shows at its new row
+        ''' until it takes the row in: that is no entering of the new row.</summary>
+        Protected Overrides Sub OnRowEnter(e As DataGridViewCellEventArgs)
+            Dim item = If(NewRowEditing Is Nothing OrElse e.RowIndex <> NewRowIndex, Nothing, TryCast(Rows(e.RowIndex).DataBoundItem, DataRowView))
+            If item Is Nothing OrElse item.IsNew Then MyBase.OnRowEnter(e)
+        End Sub
+
         Protected Overrides Sub OnCellEndEdit(e As DataGridViewCellEventArgs)
             skipMove = NewRowEditing IsNot Nothing AndAlso e.RowIndex = NewRowIndex
+            Dim item = TryCast(Rows(e.RowIndex).DataBoundItem, DataRowView)
+            Dim prop = Columns(e.ColumnIndex).DataPropertyName
+            If NewRowEditing IsNot Nothing AndAlso Not typedBeforeEdit AndAlso item IsNot Nothing AndAlso item.IsNew AndAlso prop <> "" AndAlso item(prop).ToString = "" Then
+                ' An edit that left the new row as empty as it found it is no typing, and Mono gives the
+                ' new row's cells no value to tell of.
+                typedInNewRow = False
+                Return
+            End If
             MyBase.OnCellEndEdit(e)
         End Sub
 
         Protected Overrides Sub OnCellBeginEdit(e As DataGridViewCellCancelEventArgs)
             MyBase.OnCellBeginEdit(e)
+            typedBeforeEdit = typedInNewRow
             typedInNewRow = typedInNewRow OrElse (Not e.Cancel AndAlso e.RowIndex = NewRowIndex)
         End Sub
 
@@ -148,6 +167,33 @@ Namespace CustomControls
                 Focus()
             End If
         End Sub
+
+        ''' <summary>Mono's Delete key removes the selected rows without raising UserDeletingRow: here each
+        ''' selected row is offered to UserDeletingRow first, and only the rows not cancelled are removed.</summary>
+        Protected Overrides Function ProcessDataGridViewKey(e As KeyEventArgs) As Boolean
+            If NewRowEditing Is Nothing OrElse e.KeyCode <> Keys.Delete OrElse Not AllowUserToDeleteRows OrElse IsCurrentCellInEditMode Then Return MyBase.ProcessDataGridViewKey(e)
+            ' A typed row the grid still holds open is committed first, as leaving it would.
+            Dim item = If(CurrentRow Is Nothing, Nothing, TryCast(CurrentRow.DataBoundItem, DataRowView))
+            If item IsNot Nothing AndAlso item.IsNew AndAlso Not LeaveRow() Then Return True
+            Dim doomed As New List(Of DataGridViewRow)
+            For Each row As DataGridViewRow In SelectedRows
+                If Not row.IsNewRow Then doomed.Add(row)
+            Next
+            If doomed.Count = 0 Then Return MyBase.ProcessDataGridViewKey(e)
+            For Each row In doomed
+                Dim deleting As New DataGridViewRowCancelEventArgs(row)
+                OnUserDeletingRow(deleting)
+                If Not deleting.Cancel AndAlso row.Index >= 0 Then
+                    If DataSource Is Nothing Then
+                        Rows.Remove(row)
+                    Else
+                        Manager.RemoveAt(row.Index)
+                    End If
+                    OnUserDeletedRow(New DataGridViewRowEventArgs(row))
+                End If
+            Next
+            Return True
+        End Function
 
         Protected Overrides Sub OnLeave(e As EventArgs)
             Dim item = If(CurrentRow Is Nothing, Nothing, TryCast(CurrentRow.DataBoundItem, DataRowView))

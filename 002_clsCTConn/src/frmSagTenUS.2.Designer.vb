@@ -7,7 +7,7 @@ Partial Class frmSagTenUS
     Friend WithEvents TabPage3 As TabPage
     Friend WithEvents MenuStrip1 As MenuStrip
     Friend WithEvents FileToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents dgTemps As DataGridView
+    Friend WithEvents dgTemps As CustomControls.TableGrid
     Friend WithEvents btnSaveLoadings As Button
     Friend WithEvents btnLoadLoadings As Button
     Friend WithEvents dgLoadings As DataGridView

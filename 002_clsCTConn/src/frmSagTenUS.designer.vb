@@ -40,7 +40,7 @@ Partial Class frmSagTenUS
         Me.Label16 = New System.Windows.Forms.Label()
         Me.Label11 = New System.Windows.Forms.Label()
         Me.cmbLoadNames = New System.Windows.Forms.ComboBox()
-        Me.dgTemps = New System.Windows.Forms.DataGridView()
+        Me.dgTemps = New CustomControls.TableGrid()
         Me.btnSaveLoadings = New System.Windows.Forms.Button()
         Me.btnLoadLoadings = New System.Windows.Forms.Button()
         Me.dgLoadings = New System.Windows.Forms.DataGridView()

@@ -22,7 +22,7 @@ Partial Class frmCondLibrary
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.dgConds = New System.Windows.Forms.DataGridView()
+        Me.dgConds = New CustomControls.TableGrid()
         Me.MenuStrip1 = New System.Windows.Forms.MenuStrip()
         Me.ToolStripComboBox1 = New System.Windows.Forms.ToolStripComboBox()
         Me.UnlockToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -97,7 +97,7 @@ Partial Class frmCondLibrary
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents dgConds As System.Windows.Forms.DataGridView
+    Friend WithEvents dgConds As CustomControls.TableGrid
     Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
     Friend WithEvents UnlockToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripComboBox1 As System.Windows.Forms.ToolStripComboBox

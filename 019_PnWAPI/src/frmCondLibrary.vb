@@ -548,7 +548,8 @@ Public Class frmCondLibrary
             If e.RowIndex = dgConds.NewRowIndex Then
                 Select Case ToolStripComboBox1.Text
                     Case Is = "poles"
-                        dgConds("geometry", e.RowIndex).Value = True 'circular
+                        ' Mono raises RowEnter for the new row before it holds its data row, and again once it does.
+                        If dgConds.Rows(e.RowIndex).DataBoundItem IsNot Nothing Then dgConds("geometry", e.RowIndex).Value = True 'circular
                 End Select
             End If
         Catch ex As Exception

@@ -36,7 +36,7 @@ Partial Class frmPoles
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents Constructions As System.Windows.Forms.TabPage
-    Friend WithEvents dgvConstr As System.Windows.Forms.DataGridView
+    Friend WithEvents dgvConstr As CustomControls.TableGrid
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents popup1 As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents ImportPolesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem

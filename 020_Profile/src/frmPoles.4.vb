@@ -372,8 +372,8 @@ Partial Public Class frmPoles
     Private Sub GoToPole()
         Try
             ' The summary is rebuilt only when its tab (index 1) is showing, unless bForced
-            ' requests it.
-            If bForced Or TabControl1.SelectedIndex = 1 Then
+            ' requests it; not again from the PositionChanged that Mono's ResetBindings raises.
+            If (bForced Or TabControl1.SelectedIndex = 1) And Not bJustloading Then
                 bJustloading = True
                 ' False refreshes the bound values without re-reading the schema.
                 BindS1.ResetBindings(False)

@@ -32,7 +32,7 @@ Partial Class frmPoles
         Me.Label3 = New System.Windows.Forms.Label()
         Me.Constructions = New System.Windows.Forms.TabPage()
         Me.btnSpacRules = New System.Windows.Forms.Button()
-        Me.dgvConstr = New System.Windows.Forms.DataGridView()
+        Me.dgvConstr = New CustomControls.TableGrid()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.Plant = New System.Windows.Forms.TabPage()
         Me.cmbPlant = New System.Windows.Forms.ComboBox()

@@ -60,6 +60,8 @@ Partial Public Class frmSegment
     Private Sub frmSegment_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         ' Changes are saved only if bUserChanged is set. Load resets the flag to False.
         If bUserChanged Then SaveChanges()
+        ' Mono leaves a closed form's BindingSource on the table, so the closed window stops following it here.
+        RemoveHandler BindS1.PositionChanged, AddressOf BindS1_PositionChanged
     End Sub
 
     Private Sub SetUpPolesGrid()

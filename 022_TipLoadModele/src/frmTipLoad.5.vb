@@ -87,17 +87,17 @@ Partial Public Class frmTipLoad
         '
         Try
             str = dgCcts.Columns(e.ColumnIndex).Name
+            ' The new row has no data yet, so an ID or direction is needed before a
+            ' conductor.
+            If str = "conductor" AndAlso e.RowIndex = dgCcts.NewRowIndex Then
+                MsgBox("Enter a Circuit ID or Direction first", MsgBoxStyle.Information, "Conductor")
+                Exit Sub
+            End If
             ' The double click leaves the cell in edit mode; ended first, its editor cannot write
             ' the old text back over the value chosen below.
             dgCcts.EndEdit()
             Select Case str 'this is tne col header title, which must match TlTbView data column
                 Case "conductor"
-                    ' The new row has no data yet, so an ID or direction is needed before a
-                    ' conductor.
-                    If e.RowIndex = dgCcts.NewRowIndex Then
-                        MsgBox("Enter a Circuit ID or Direction first", MsgBoxStyle.Information, "Conductor")
-                        Exit Sub
-                    End If
                     s = api.SelCond()
                     If s.Length > 0 Then
                         dgCcts(e.ColumnIndex, e.RowIndex).Value = s
