@@ -187,6 +187,23 @@ Public Class TipLoadTests
         frm.Dispose()
     End Sub
 
+    <Fact>
+    Public Sub AClickOnALoadsColumnHeaderChangesNoResult()
+        Dim frm = NewForm("Maximum wind", "Heavy ice")
+        AddCct("A", 0, "MARS", 3, 10.5, 80, 10)
+        AddCct("B", 90, "MOON", 3, 9.5, 60, 20)
+        Dim html = Calc(frm)
+        ' one click on the "Load" header, as a user sorts a grid
+        Dim g = frm.dgLoads
+        Dim header = g.GetCellDisplayRectangle(g.Columns("loadname").Index, -1, False)
+        Dim click = {New MouseEventArgs(MouseButtons.Left, 1, header.X + 5, header.Y + 5, 0)}
+        For Each m In {"OnMouseDown", "OnMouseUp", "OnMouseClick"}
+            GetType(DataGridView).GetMethod(m, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, click)
+        Next
+        Assert.Equal(html, Calc(frm))
+        frm.Dispose()
+    End Sub
+
     ''' <summary>Picks a file in a file dialog as a user would: types its path and presses Open or Save.</summary>
     Friend Shared Sub ChooseFile(d As Form, file As String)
         Dim name = AllControls(d).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)

@@ -258,6 +258,9 @@ Partial Public Class frmTipLoad
                 .AllowUserToResizeRows = False
                 .AllowUserToResizeColumns = False
                 .AllowUserToOrderColumns = False
+                For Each col As DataGridViewColumn In .Columns
+                    col.SortMode = DataGridViewColumnSortMode.NotSortable
+                Next
 
             End With
             '-------------------------------------------------------------------
