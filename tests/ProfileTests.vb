@@ -402,6 +402,18 @@ Public Class ProfileTests
                      modProfile.dt_gnd.Select(Nothing, "chainage").Select(Function(r) $"{r("chainage")}:{r("level")}:{r("clearance1")}:{r("clearance2")}"))
         ' the circuits are drawn again between the moved poles
         Assert.Equal({70.0F, 170.0F}, Common_Variables.CCTsegs.Cast(Of CCTDetails).Select(Function(c) c.Lch).Distinct().OrderBy(Function(x) x))
+
+        ' a ground that bends (imported), the ground grid opened before, and a move that takes P2 past the ground's end
+        ImportPoints()
+        Answering(Sub(d)
+                      answered.Add(d)
+                      AllControls(d).OfType(Of TextBox)().First().Text = "70"
+                      Press(d, "OK")
+                  End Sub, Sub() frm.MoveProfileRightToolStripMenuItem.PerformClick())
+        Settle()
+        Assert.Equal({"P1@70:9", "P2@120:10"}, PoleRows())
+        Assert.Equal({"0:10", "70:10", "120:12", "180:11"}, modProfile.dt_gnd.Select(Nothing, "chainage").Select(Function(r) $"{r("chainage")}:{r("level")}"))
+        Assert.Equal(50.0F, modProfile.GetSpanLen("P1", "P2"))
     End Sub
 
     <Fact>

@@ -14,21 +14,7 @@ Partial Public Class frmProfile
             ' ends the command with no change and no message.
             distance = InputBox("Enter distance to move profile to the right", "Move profile right")
             If distance > 0 Then
-                'move profpole values
                 Dim dr As DataRow
-                For Each dr In dt_profpoles.Rows
-                    dr.BeginEdit()
-                    dr("distance") = dr("distance") + distance
-                    Dim en As XY
-                    ' Easting and northing are recomputed from the new distance instead of being
-                    ' shifted, then rounded to 2 decimals.
-                    en = GetPoleEN(dr("distance"))
-                    dr("easting") = Math.Round(en.X, 2)
-                    dr("northing") = Math.Round(en.Y, 2)
-                    dr.EndEdit()
-                    ' the circuits' attachment points move with their pole, as MoveaPole does
-                    UpdateSegmentPoleChainage(dr("id"), dr("distance"))
-                Next
                 'move gndlev values
                 Select Case gndType
                     Case 1 'pchip
@@ -75,6 +61,20 @@ Partial Public Class frmProfile
                             .EndEdit()
                         End With
                 End Select
+                'move profpole values
+                For Each dr In dt_profpoles.Rows
+                    dr.BeginEdit()
+                    dr("distance") = dr("distance") + distance
+                    Dim en As XY
+                    ' Easting and northing are recomputed from the new distance instead of being
+                    ' shifted, then rounded to 2 decimals.
+                    en = GetPoleEN(dr("distance"))
+                    dr("easting") = Math.Round(en.X, 2)
+                    dr("northing") = Math.Round(en.Y, 2)
+                    dr.EndEdit()
+                    ' the circuits' attachment points move with their pole, as MoveaPole does
+                    UpdateSegmentPoleChainage(dr("id"), dr("distance"))
+                Next
                 DrawPic(Nothing, "")
 
             ElseIf distance = 0 Then
