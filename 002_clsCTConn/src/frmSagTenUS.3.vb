@@ -510,8 +510,9 @@ Partial Public Class frmSagTenUS
             Dim dt2 As New DataTable
             Dim td() As DataRow
 
-            ' The file is reloaded into a new table before removing the temporary row, so
-            ' conductorPopertyDataTable in memory keeps it.
+            ' The temporary row is removed from conductorPopertyDataTable in memory and from the
+            ' file, which is reloaded into a new table for it.
+            conductorPopertyDataTable.Rows.Remove(newrow)
             dt2.ReadXml(dbFile)
             td = dt2.Select("concantenatedConductorName='" & newName & "'")
             dt2.Rows.Remove(td(0))
