@@ -390,10 +390,14 @@ Partial Public Class frmPoles
     End Sub
 
     Private Sub picPhoto_Click(sender As Object, e As EventArgs) Handles picPhoto.Click
-        If IO.File.Exists(txtPhoto.Text) Then
-            ' Opens the photo in whatever program the system associates with its type.
-            System.Diagnostics.Process.Start(txtPhoto.Text)
-        End If
+        Try
+            If IO.File.Exists(txtPhoto.Text) Then
+                ' Opens the photo in whatever program the system associates with its type.
+                System.Diagnostics.Process.Start(txtPhoto.Text)
+            End If
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Information, "Photo")
+        End Try
     End Sub
 
     Private Sub btnRemPic_Click(sender As Object, e As EventArgs) Handles btnRemPic.Click
