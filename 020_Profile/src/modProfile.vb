@@ -1066,8 +1066,8 @@ ByVal DistfromXL As Single, ByVal MaxSag As Single) As Single
         Try
 
 
-            Dim MainSection As New MigraDoc.DocumentObjectModel.Section
-            Dim SegSection As New MigraDoc.DocumentObjectModel.Section
+            Dim MainSection As New Section
+            Dim SegSection As New Section
 
 
             wholefilename = System.IO.Path.GetTempFileName & ".pdf"
@@ -1146,7 +1146,7 @@ ByVal DistfromXL As Single, ByVal MaxSag As Single) As Single
         End Try
     End Sub
 
-    Private Sub AddContent(ByVal asec As MigraDoc.DocumentObjectModel.Section)
+    Private Sub AddContent(ByVal asec As Section)
         Try
             With asec
                 Dim segcct As clsPnWAPI.CondParameters
@@ -1357,7 +1357,7 @@ ByVal DistfromXL As Single, ByVal MaxSag As Single) As Single
     End Sub
 
 
-    Private Sub AddContent2(ByVal asec As MigraDoc.DocumentObjectModel.Section)
+    Private Sub AddContent2(ByVal asec As Section)
         Try
             Dim tableT As New DataTable
 

@@ -90,7 +90,7 @@ Module modMiscTipLd
         'read the options in, and create a new doc and add all the pages from the first two into this, write that and show it.
         Try
             Dim doc As New Document(), fpath As String
-            Dim thissection As MigraDoc.DocumentObjectModel.Section = New MigraDoc.DocumentObjectModel.Section()
+            Dim thissection As Section = New Section()
             ' The ".pdf" suffix lets Process.Start open the file with the viewer registered for
             ' PDF.
             Dim tempname As String = System.IO.Path.GetTempFileName() & ".pdf"
@@ -162,14 +162,14 @@ Module modMiscTipLd
     ''' Builds every part of the report into the section. Errors are caught here and shown, so
     ''' Printout still renders and opens whatever was added before the failure.
     ''' </summary>
-    Private Sub AddContent(ByVal asec As MigraDoc.DocumentObjectModel.Section)
+    Private Sub AddContent(ByVal asec As Section)
 
         Dim strData As String = ""
         Dim thisRow As DataRow
         Dim i As Short
         Dim j As Short
 
-        Dim thissec As MigraDoc.DocumentObjectModel.Section = asec, thisTable As Table, strText As String
+        Dim thissec As Section = asec, thisTable As Table, strText As String
         ' Put the text in a string variable
         Dim logoPath As String, cell As Cell
         Dim intCol, intRow As Short
