@@ -1,4 +1,3 @@
-Imports System.IO
 Imports System.Runtime.InteropServices
 
 Namespace PNWCommon
@@ -47,7 +46,7 @@ Namespace PNWCommon
 
         ''' <summary>
         ''' Serial number of the volume holding path: on Windows the volume serial (8 hex digits),
-        ''' elsewhere the UUID of the file system mounted there ("" when the system names none).
+        ''' elsewhere "".
         ''' </summary>
         Public Function GetVolNumber(ByVal path As String) As String
             Try
@@ -60,41 +59,10 @@ Namespace PNWCommon
                     GetVolumeInformation(IO.Path.GetPathRoot(full), Nothing, 0, serial, maxLen, flags, Nothing, 0)
                     Return serial.ToString("X8")
                 End If
-                ' The device of the longest mount point that holds the path, then its UUID link.
-                Dim device As String = ""
-                Dim mountLen As Integer = -1
-                For Each l As String In File.ReadAllLines("/proc/mounts")
-                    Dim f() As String = l.Split(" "c)
-                    If f.Length < 2 Then Continue For
-                    Dim mnt As String = f(1).Replace("\040", " ")
-                    If (full = mnt OrElse full.StartsWith(mnt.TrimEnd("/"c) & "/")) AndAlso mnt.Length > mountLen Then
-                        device = f(0)
-                        mountLen = mnt.Length
-                    End If
-                Next
-                Const byUuid As String = "/dev/disk/by-uuid"
-                If device.StartsWith("/dev/") AndAlso Directory.Exists(byUuid) Then
-                    Dim target As String = New FileInfo(device).FullName
-                    For Each lnk As String In Directory.GetFiles(byUuid)
-                        If ReadLink(lnk) = target Then Return IO.Path.GetFileName(lnk).ToUpper
-                    Next
-                End If
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Information, System.Reflection.MethodBase.GetCurrentMethod().Name)
             End Try
             Return ""
-        End Function
-
-        <DllImport("libc", EntryPoint:="readlink", SetLastError:=True)>
-        Private Function readlink_(ByVal path As String, ByVal buf As Byte(), ByVal size As IntPtr) As IntPtr
-        End Function
-
-        Private Function ReadLink(ByVal lnk As String) As String
-            Dim buf(1023) As Byte
-            Dim n As Integer = readlink_(lnk, buf, New IntPtr(buf.Length)).ToInt32
-            If n <= 0 Then Return ""
-            Dim t As String = Text.Encoding.UTF8.GetString(buf, 0, n)
-            Return IO.Path.GetFullPath(IO.Path.Combine(IO.Path.GetDirectoryName(lnk), t))
         End Function
 
         ''' <summary>
