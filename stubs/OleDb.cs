@@ -14,14 +14,12 @@ namespace System.Data.OleDb
 {
     internal class OleDbConnection
     {
-        public string ConnectionString { get; set; }
         internal string DataSource;
         private bool open;
         internal readonly Dictionary<string, bool> Declared = new Dictionary<string, bool>(StringComparer.OrdinalIgnoreCase);
 
         public OleDbConnection(string connectionString)
         {
-            ConnectionString = connectionString;
             foreach (var part in connectionString.Split(';'))
             {
                 var kv = part.Trim(' ', '\'', '"').Split(new[] { '=' }, 2);

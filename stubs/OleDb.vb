@@ -24,18 +24,13 @@ Namespace Global.System.Data.OleDb
     End Class
 
     Friend Class OleDbConnection
-        Public Property ConnectionString As String
         Friend DataSource As String
         Friend Hdr As Boolean = True
         Friend Imex As Boolean
         Friend IsJet As Boolean
         Private mOpen As Boolean
 
-        Public Sub New()
-        End Sub
-
         Public Sub New(connectionString As String)
-            Me.ConnectionString = connectionString
             For Each part In Regex.Split(connectionString, ";")
                 Dim kv = part.Trim(" "c, "'"c, """"c).Split(New Char() {"="c}, 2)
                 If kv.Length < 2 Then Continue For

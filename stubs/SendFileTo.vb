@@ -39,7 +39,6 @@ Namespace Global.SendFileTo
                 sb.Append("--" & boundary & vbCrLf)
                 sb.Append("Content-Type: application/octet-stream; name=""" & Path.GetFileName(f) & """" & vbCrLf)
                 sb.Append("Content-Disposition: attachment; filename=""" & Path.GetFileName(f) & """" & vbCrLf)
-                sb.Append("X-Attachment-Path: " & Path.GetFullPath(f) & vbCrLf)
                 sb.Append("Content-Transfer-Encoding: base64" & vbCrLf & vbCrLf)
                 sb.Append(Convert.ToBase64String(File.ReadAllBytes(f), Base64FormattingOptions.InsertLineBreaks) & vbCrLf)
             Next

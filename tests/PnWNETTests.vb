@@ -562,8 +562,8 @@ Public Class PnWNETTests
         Assert.Empty(seen)
         Dim mail = File.ReadAllText(Directory.GetFiles(Path.GetTempPath(), "mail_*.eml").Except(before).Single())
         Assert.Contains("To: support@supportdesk.example", mail)
-        Dim zipPath = System.Text.RegularExpressions.Regex.Match(mail, "X-Attachment-Path: (.*\.zip)").Groups(1).Value.Trim()
-        Using zip = IO.Compression.ZipFile.OpenRead(zipPath)
+        Dim zipPart = System.Text.RegularExpressions.Regex.Match(mail, "filename=""[^""]*\.zip""\r\n[^\r\n]*\r\n\r\n([A-Za-z0-9+/=\r\n]+)").Groups(1).Value
+        Using zip As New IO.Compression.ZipArchive(New MemoryStream(Convert.FromBase64String(zipPart)))
             Dim names = zip.Entries.Select(Function(e) e.Name).ToList()
             Assert.Contains("pnw.ini", names)
             Assert.Contains("pnwdb.xml", names)
