@@ -1,7 +1,6 @@
 Imports System.Reflection
 Imports batchtipload
 Imports TipLoadModele
-Imports NPOI.XSSF.UserModel
 
 ''' <summary>015 batch tip load over a sheet of poles (the layout of the notes: a pole row, then its attachment rows).</summary>
 Public Class BatchTipLoadTests
@@ -10,30 +9,14 @@ Public Class BatchTipLoadTests
     Public Sub ASheetOfTwoPolesGivesTwoReportRowsAndTwoProjectsTheTipLoadWindowOpens()
         TipLoadTests.Start()
         Dim dir = NewTempDir()
-        Dim xlsx = Path.Combine(dir, "poles.xlsx")
         ' pole: ID, length, sunk, height, diameter, rows that follow
         ' conductor: ID, angle, "N", conductor, number, attachment, span, MES, cols 14-17 heights at the poles, in span, distance
-        Dim rows As Object()() = {
-            New Object() {"P1", 12.5, 1.85, 10.65, 265, 2},
-            New Object() {"A", 0, "N", "MARS", 3, 10.5, 80, 80, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, 10.5, 10.5, 9.2, 40},
-            New Object() {"B", 180, "N", "MARS", 3, 10.5, 80, 80, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, 10.5, 10.5, 9.2, 40},
-            New Object() {"P2", 11, 1.7, 9.3, 245, 1},
-            New Object() {"C", 90, "N", "MOON", 1, 9, 60, 60, Nothing, Nothing, Nothing, Nothing, 5, Nothing, 9, 9, 8.4, 30}}
-        Dim wb As New XSSFWorkbook()
-        Dim sh = wb.CreateSheet("Sheet1")
-        For r = 0 To rows.Length - 1
-            Dim row = sh.CreateRow(r)
-            For c = 0 To rows(r).Length - 1
-                If TypeOf rows(r)(c) Is String Then
-                    row.CreateCell(c).SetCellValue(CStr(rows(r)(c)))
-                ElseIf rows(r)(c) IsNot Nothing Then
-                    row.CreateCell(c).SetCellValue(CDbl(rows(r)(c)))
-                End If
-            Next
-        Next
-        Using fs = File.Create(xlsx)
-            wb.Write(fs)
-        End Using
+        Dim xlsx = Workbook(Path.Combine(dir, "poles.xlsx"), "Sheet1", {
+            "P1|12.5|1.85|10.65|265|2",
+            "A|0|N|MARS|3|10.5|80|80|||||||10.5|10.5|9.2|40",
+            "B|180|N|MARS|3|10.5|80|80|||||||10.5|10.5|9.2|40",
+            "P2|11|1.7|9.3|245|1",
+            "C|90|N|MOON|1|9|60|60|||||5||9|9|8.4|30"})
 
         Dim frm As New frmBatchTip()
         frm.Show()

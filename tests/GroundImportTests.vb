@@ -1,6 +1,5 @@
 Imports System.Globalization
 Imports System.Reflection
-Imports NPOI.XSSF.UserModel
 Imports PnWAPI
 
 ''' <summary>The ground-profile import plug-ins (009, 012, 016, 017), loaded and called as 020's LoadGnd does.</summary>
@@ -34,28 +33,6 @@ Public Class GroundImportTests
     ''' <summary>The named columns of each row, comma-separated, rows joined by "|".</summary>
     Private Shared Function Rows(dt As DataTable, ParamArray cols() As String) As String
         Return String.Join("|", dt.Rows.Cast(Of DataRow)().Select(Function(r) String.Join(",", cols.Select(Function(c) If(TypeOf r(c) Is Single OrElse TypeOf r(c) Is Double, CDbl(r(c)).ToString("0.###", CultureInfo.InvariantCulture), r(c).ToString())))))
-    End Function
-
-    ''' <summary>Writes an .xlsx: sheet name, then its rows as "a|b|c" (numbers as numbers, empty cells left out).</summary>
-    Friend Shared Function Workbook(file As String, ParamArray sheets() As Object) As String
-        Dim wb As New XSSFWorkbook()
-        For s = 0 To sheets.Length - 1 Step 2
-            Dim sh = wb.CreateSheet(CStr(sheets(s)))
-            Dim lines = CType(sheets(s + 1), String())
-            For r = 0 To lines.Length - 1
-                Dim row = sh.CreateRow(r)
-                Dim cells = lines(r).Split("|"c)
-                For c = 0 To cells.Length - 1
-                    Dim v As Double
-                    If cells(c) = "" Then Continue For
-                    If Double.TryParse(cells(c), NumberStyles.Float, CultureInfo.InvariantCulture, v) Then row.CreateCell(c).SetCellValue(v) Else row.CreateCell(c).SetCellValue(cells(c))
-                Next
-            Next
-        Next
-        Using fs As New FileStream(file, FileMode.Create)
-            wb.Write(fs)
-        End Using
-        Return file
     End Function
 
     ''' <summary>An ASCII DXF of the given version: entities as "TYPE|layer|code|value|code|value...".</summary>

@@ -29,6 +29,7 @@ Public Class PnWNETTests
             TrialMode = False
             started = Told(Sub() Start.Main(), Sub(dlg)
                                     If TypeOf dlg Is activation Then
+                                        frontSeen.Add(dlg.Text)
                                         Press(dlg, "Run in trial mode")
                                     ElseIf TypeOf dlg Is frmFront Then
                                         Dim front = CType(dlg, frmFront)
@@ -56,19 +57,6 @@ Public Class PnWNETTests
         LoadConds()
         TrialMode = True
     End Sub
-
-    ''' <summary>
-    ''' Runs act, answering each dialog with OK (or with answer); gives "title|message" of each (Mono
-    ''' draws a message box's text itself, so it is read from the box).
-    ''' </summary>
-    Private Shared Function Told(act As Action, Optional answer As Action(Of Form) = Nothing) As List(Of String)
-        Dim said As New List(Of String)
-        Answering(Sub(d)
-                      said.Add(d.Text & "|" & If(MessageText(d), ""))
-                      If answer Is Nothing Then Press(d, "OK") Else answer(d)
-                  End Sub, act)
-        Return said
-    End Function
 
     Private Shared Sub CloseAll()
         For Each f In Application.OpenForms.Cast(Of Form)().ToList()
@@ -119,10 +107,9 @@ Public Class PnWNETTests
     <Fact>
     Public Sub TheStartWithNoLicenceOffersTrialAndOpensTheFrontInTrialMode()
         Program()
-        Assert.Equal("Poles 'n' Wires Activation|", started.First())
-        Assert.Contains("Poles 'n' Wires|", started)  ' the front window
+        Assert.Equal({"Poles 'n' Wires Activation", "trial=True"}, frontSeen.Take(2))   ' the activation dialog, then the front window
         ' the trial licence values allow every module; the front opens in trial mode
-        Assert.Equal({"trial=True", "Pole Strength", "Tipload Module", "Profile Module", "Stay calculator", "Stringing Tables"}.OrderBy(Function(s) s), frontSeen.OrderBy(Function(s) s))
+        Assert.Equal({"Pole Strength", "Tipload Module", "Profile Module", "Stay calculator", "Stringing Tables"}.OrderBy(Function(s) s), frontSeen.Skip(2).OrderBy(Function(s) s))
         Assert.Equal("TRIAL MODE", LicColl("company"))
         ' WPF cannot load here: the start went on, and Options ▸ Settings says why it cannot open
         Assert.Contains(started, Function(s) s.StartsWith("Options|") AndAlso s.Contains("needs WPF"))

@@ -79,7 +79,7 @@ Public Class PoleStrengthTests
         Dim frm = Open(api)
         frm.RadioButton3.Checked = True
         frm.Sec2.Text = "100" : frm.Sec3.Text = "100"   ' solid 100 + decay 100 > radius 150
-        Assert.Equal({"Error calculating section modulus." & vbCrLf & "Check section dimensions"}, StaysTests.Said(Sub() frm.btnCalc1.PerformClick()))
+        Assert.Equal({"Pole Strength|Error calculating section modulus." & vbCrLf & "Check section dimensions"}, Told(Sub() frm.btnCalc1.PerformClick()))
         Assert.Equal("0", frm.lblResult1.Text)
         frm.Close()
     End Sub
@@ -118,22 +118,10 @@ Public Class PoleStrengthTests
         Open(api).Close()
         Dim dir = NewTempDir()
         ' the sheet: heading row, then ID, length, height, sunk, species, HARD/SOFT, GL diameter, solid 1, solid 2, decay 1, remarks
-        Dim sheet = Path.Combine(dir, "poles.xlsx")
-        Dim book As New NPOI.XSSF.UserModel.XSSFWorkbook()
-        Dim ws = book.CreateSheet("Sheet1")
-        Dim rows = {New Object() {"ID", "Length", "Height", "Sunk", "Species", "Type", "GL diam", "Solid1", "Solid2", "Decay1", "Remarks"},
-                    New Object() {"B1", 11, 9.2, 1.8, "SPG", "HARD", 300, 150, Nothing, Nothing, "first"},
-                    New Object() {"B2", 12.5, 10.6, 1.9, "BBT", "SOFT", 280, 140, Nothing, Nothing, "second"}}
-        For r = 0 To rows.Length - 1
-            Dim row = ws.CreateRow(r)
-            For c = 0 To rows(r).Length - 1
-                If TypeOf rows(r)(c) Is String Then row.CreateCell(c).SetCellValue(CStr(rows(r)(c)))
-                If rows(r)(c) IsNot Nothing AndAlso Not TypeOf rows(r)(c) Is String Then row.CreateCell(c).SetCellValue(CDbl(rows(r)(c)))
-            Next
-        Next
-        Using fs = File.Create(sheet)
-            book.Write(fs)
-        End Using
+        Dim sheet = Workbook(Path.Combine(dir, "poles.xlsx"), "Sheet1", {
+            "ID|Length|Height|Sunk|Species|Type|GL diam|Solid1|Solid2|Decay1|Remarks",
+            "B1|11|9.2|1.8|SPG|HARD|300|150|||first",
+            "B2|12.5|10.6|1.9|BBT|SOFT|280|140|||second"})
         ' the v6 database (Jet .mdb; its stand-in keeps the tables as DataSet XML)
         Dim mdb = Path.Combine(dir, "v6.mdb")
         Dim v6 As New DataSet("v6")

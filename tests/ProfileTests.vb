@@ -66,11 +66,6 @@ Public Class ProfileTests
         End If
     End Sub
 
-    Private Shared Function MsgText(d As Form) As String
-        Dim f = d.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-        Return d.Text & ": " & If(f Is Nothing, "", CStr(f.GetValue(d)))
-    End Function
-
     ''' <summary>New profile, ground by manual entry, three poles by the pole array, one segment of BANANA.</summary>
     Private Function Build() As frmSegment
         Answering(AddressOf Accept, Sub() frm.NewToolStripMenuItem.PerformClick())
@@ -336,7 +331,7 @@ Public Class ProfileTests
 
     <Fact>
     Public Sub ASegmentIsAddedBesideOneImportedWithConstructions()
-        Dim f = GroundImportTests.Workbook(Path.Combine(NewTempDir(), "route.xlsx"),
+        Dim f = Workbook(Path.Combine(NewTempDir(), "route.xlsx"),
             "groundline", {"E|N|Z|ID|Struct|Rem|Ht|Sunk|Constr|AttHt", "0|0|50|P1|W12.5-8||||11-INT|10.5", "0|100|51|P2|W12.5-8||||11-INT|10.5",
                            "0|200|52|P3|W12.5-8||||11-INT|10.5", "0|300|50|P4|W12.5-8||||11-INT|10.5"},
             "segments", {"Cond|N|CBL|kN|Table|Temps|Pole|Constr|AttHt", "BANANA|3|20|||15,75|P1|11-INT|10.5", "||||||P2|11-INT|10.5", "||||||P3|11-INT|10.5"})

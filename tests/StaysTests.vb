@@ -20,16 +20,6 @@ Public Class StaysTests
         Return frm
     End Function
 
-    ''' <summary>Runs a job, answering its message boxes OK, and returns their texts (Mono's message box paints its text).</summary>
-    Friend Shared Function Said(run As Action) As List(Of String)
-        Dim texts As New List(Of String)
-        Answering(Sub(d)
-                      texts.Add(MessageText(d))
-                      Press(d, "OK")
-                  End Sub, run)
-        Return texts
-    End Function
-
     <Fact>
     Public Sub OneStayGivesTensionVerticalLoadAndWireLoading_CopyFillsStayOne()
         Dim frm = Open()
@@ -67,14 +57,14 @@ Public Class StaysTests
 
         ' both stays on one side of the back bearing: no balance
         frm.txtDir2.Text = "170"
-        Assert.Equal({"Stay configuration is not valid"}, Said(Sub() frm.Button1.PerformClick()))
+        Assert.Equal({"Stays|Stay configuration is not valid"}, Told(Sub() frm.Button1.PerformClick()))
         Assert.Equal("", frm.lblR1.Text)
         ' a stay within 90 deg of the load
         frm.txtDir2.Text = "60"
-        Assert.Equal({"Stay 2 is less than 90° from tipload direction"}, Said(Sub() frm.Button1.PerformClick()))
+        Assert.Equal({"Stays|Stay 2 is less than 90° from tipload direction"}, Told(Sub() frm.Button1.PerformClick()))
         ' a box left empty
         frm.txtG2.Text = ""
-        Assert.Equal({"Please complete all data"}, Said(Sub() frm.Button1.PerformClick()))
+        Assert.Equal({"Stays|Please complete all data"}, Told(Sub() frm.Button1.PerformClick()))
         Assert.Equal("", frm.lblR1.Text)
         frm.Close()
     End Sub
@@ -118,7 +108,7 @@ Public Class StaysTests
         Try
             PNWCommon.modVarious.TrialMode = True
             Dim before = Directory.GetFiles(Path.GetTempPath(), "*.pdf").Length
-            Assert.Equal({"This function is not available in Trial mode"}, Said(Sub() frm.btnRep0.PerformClick()))
+            Assert.Equal({"Trial|This function is not available in Trial mode"}, Told(Sub() frm.btnRep0.PerformClick()))
             Assert.Equal(before, Directory.GetFiles(Path.GetTempPath(), "*.pdf").Length)
             PNWCommon.modVarious.TrialMode = False
             Dim pdfs = NewPdfs(Sub() frm.btnRep0.PerformClick())

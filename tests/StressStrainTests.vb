@@ -48,21 +48,6 @@ Public Class StressStrainTests
         Return Application.OpenForms.OfType(Of frmSagTenUS)().Last()
     End Function
 
-    ''' <summary>Runs a job: each message box is noted as "title|text" and answered OK, any other dialog
-    ''' goes to <paramref name="other"/>.</summary>
-    Private Shared Function Msgs(run As Action, Optional other As Action(Of Form) = Nothing) As List(Of String)
-        Dim seen As New List(Of String)
-        Answering(Sub(d)
-                      If MessageText(d) IsNot Nothing OrElse other Is Nothing Then
-                          If MessageText(d) IsNot Nothing Then seen.Add(d.Text & "|" & MessageText(d))
-                          Press(d, "OK")
-                      Else
-                          other(d)
-                      End If
-                  End Sub, run)
-        Return seen
-    End Function
-
     ''' <summary>Answers a file dialog with <paramref name="file"/>.</summary>
     Private Shared Function Choose(file As String) As Action(Of Form)
         Return Sub(d)
@@ -84,7 +69,7 @@ Public Class StressStrainTests
     Public Sub CalculateGivesSagsAndTensionsThatMoveWithTemperatureAndAMessengerRunsTwice()
         Dim frm = Open()
         Assert.Equal(Drake, frm.concantenated_Conductor_NameComboBox.Text)
-        Assert.Empty(Msgs(Sub() frm.btnCalc.PerformClick()))
+        Assert.Empty(Told(Sub() frm.btnCalc.PerformClick()))
         Dim rows = Unloaded(frm.dgvResults)
         Assert.Equal({0.0, 30, 60, 90, 120, 167, 212}, rows.Select(Function(r) Num(r.Cells("TC").Value)))
         For i = 1 To rows.Count - 1
@@ -114,7 +99,7 @@ Public Class StressStrainTests
         Try
             frm.chkMessenger.Checked = True
             frm.txtNumExtras.Text = "1" : frm.txtDiamExtra.Text = "0.5" : frm.txtWtExtras.Text = "0.3"
-            Assert.Empty(Msgs(Sub() frm.btnCalc.PerformClick()))
+            Assert.Empty(Told(Sub() frm.btnCalc.PerformClick()))
             Assert.True(frm.dgvResults2.Visible)
             Dim rows2 = Unloaded(frm.dgvResults2)
             Assert.Equal(bareFinal.Count, rows2.Count)
@@ -143,12 +128,12 @@ Public Class StressStrainTests
     Public Sub StringingTableExportWritesTheSagsOfTheApiAndIsRefusedInTrial()
         Dim frm = Open()
         Try
-            Msgs(Sub() frm.btnCalc.PerformClick())
+            Told(Sub() frm.btnCalc.PerformClick())
             Dim xls = Path.Combine(NewTempDir(), "str.xls")
             frm.TabControl1.SelectedTab = frm.TabPage3
             frm.txtSave.Text = xls
             frm.txtMin.Text = "100" : frm.txtMax.Text = "300" : frm.txtInc.Text = "100"
-            Assert.Equal({"Stringing tables|File saved"}, Msgs(Sub() frm.btnCalc1.PerformClick()))
+            Assert.Equal({"Stringing tables|File saved"}, Told(Sub() frm.btnCalc1.PerformClick()))
             Dim report = frm.dgvStrTemps.Rows.Cast(Of DataGridViewRow)().ToList()
             Using fs As New FileStream(xls, FileMode.Open, FileAccess.Read)
                 Dim sh = New HSSFWorkbook(fs).GetSheet("Stringing")
@@ -167,7 +152,7 @@ Public Class StressStrainTests
             Dim refused = Path.Combine(NewTempDir(), "trial.xls")
             frm.txtSave.Text = refused
             PNWCommon.modVarious.TrialMode = True
-            Assert.Equal({"Trial|This function is not available in Trial mode"}, Msgs(Sub() frm.btnCalc1.PerformClick()))
+            Assert.Equal({"Trial|This function is not available in Trial mode"}, Told(Sub() frm.btnCalc1.PerformClick()))
             Assert.False(File.Exists(refused))
         Finally
             PNWCommon.modVarious.TrialMode = False
@@ -182,13 +167,13 @@ Public Class StressStrainTests
             frm.TabControl1.SelectedTab = frm.TabPage2
             Dim limits = DirectCast(frm.dgLoadings.DataSource, DataTable)
             limits.Rows(0)("limit") = 55
-            Assert.Empty(Msgs(Sub() frm.btnSaveLoadings.PerformClick(), Choose("light55.xml")))
+            Assert.Empty(Told(Sub() frm.btnSaveLoadings.PerformClick(), Choose("light55.xml")))
             Dim saved = Path.Combine(IniDir, "loadings", "light55.xml")
             Assert.True(File.Exists(saved))
             Assert.Contains("light55", frm.cmbLoadNames.Items.Cast(Of String)())
 
             limits.Rows(0)("limit") = 70
-            Assert.Empty(Msgs(Sub() frm.btnLoadLoadings.PerformClick(), Choose(saved)))
+            Assert.Empty(Told(Sub() frm.btnLoadLoadings.PerformClick(), Choose(saved)))
             Assert.Equal("Load case in use: light55", frm.lblLoad.Text)
             Assert.Equal(55.0, Num(DirectCast(frm.dgLoadings.DataSource, DataTable).Rows(0)("limit")))
             Assert.Equal(55.0, Num(frm.dgLoadings.Rows(0).Cells("limit").Value))
@@ -205,13 +190,13 @@ Public Class StressStrainTests
             frm.concantenated_Conductor_NameComboBox.Text = Hawk
             frm.SPanFtTxtBox.Text = "850" : frm.txtDesc.Text = "Line A" : frm.chkCreep.Checked = False
             frm.chkMessenger.Checked = True : frm.txtNumExtras.Text = "2" : frm.radkMess.Checked = True
-            Assert.Empty(Msgs(Sub() frm.SaveToolStripMenuItem.PerformClick(), Choose(file)))
+            Assert.Empty(Told(Sub() frm.SaveToolStripMenuItem.PerformClick(), Choose(file)))
             Assert.Contains("<saveddata>", IO.File.ReadAllText(file))
 
             frm.concantenated_Conductor_NameComboBox.Text = Drake
             frm.SPanFtTxtBox.Text = "500" : frm.txtDesc.Text = "" : frm.chkCreep.Checked = True
             frm.chkMessenger.Checked = False : frm.txtNumExtras.Text = "" : frm.radkAll.Checked = True
-            Assert.Empty(Msgs(Sub() frm.OpenToolStripMenuItem.PerformClick(), Choose(file)))
+            Assert.Empty(Told(Sub() frm.OpenToolStripMenuItem.PerformClick(), Choose(file)))
             Assert.Equal(Hawk, frm.concantenated_Conductor_NameComboBox.Text)
             Assert.Equal({"850", "Line A", "2"}, {frm.SPanFtTxtBox.Text, frm.txtDesc.Text, frm.txtNumExtras.Text})
             Assert.Equal({False, True, True}, {frm.chkCreep.Checked, frm.chkMessenger.Checked, frm.radkMess.Checked})
@@ -225,7 +210,7 @@ Public Class StressStrainTests
         Start()
         Dim ct As New clsCT1 With {.MES = 600, .InclinedFt = 0, .UseForSegment = True, .DefCond = Hawk}
         Dim tension60 As Object = Nothing, weight60 As Object = Nothing, shown As Boolean, failed As Exception = Nothing
-        Dim seen = Msgs(Sub() ct.DoCalcs(True),
+        Dim seen = Told(Sub() ct.DoCalcs(True),
              Sub(d)
                  Dim frm = DirectCast(d, frmSagTenUS)
                  Try
@@ -261,7 +246,7 @@ Public Class StressStrainTests
         Dim frm = Open()
         Try
             Dim counts As New List(Of Integer), chosen As String = Nothing
-            Dim seen = Msgs(Sub() frm.btnCondsearch.PerformClick(),
+            Dim seen = Told(Sub() frm.btnCondsearch.PerformClick(),
                  Sub(d)
                      Dim s = DirectCast(d, frmCondSearch)
                      s.cmbFields.Text = "Material" : s.TextBox1.Text = "ACSR" : s.btnFilter.PerformClick()
@@ -287,7 +272,7 @@ Public Class StressStrainTests
     Public Sub CalculateWithNoConductorChosenReportsIt()
         Dim frm = Open()
         Try
-            Dim seen = Msgs(Sub()
+            Dim seen = Told(Sub()
                                 frm.concantenated_Conductor_NameComboBox.SelectedIndex = -1
                                 frm.concantenated_Conductor_NameComboBox.Text = ""
                                 frm.btnCalc.PerformClick()

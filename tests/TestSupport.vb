@@ -1,4 +1,6 @@
+Imports System.Globalization
 Imports System.Reflection
+Imports NPOI.XSSF.UserModel
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
@@ -30,6 +32,17 @@ Public Module Ui
     ''' <summary>The text of a message box: Mono's box draws it and keeps it in a private field.</summary>
     Public Function MessageText(dlg As Form) As String
         Return CStr(dlg.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(dlg))
+    End Function
+
+    ''' <summary>Runs a job and gives "title|text" of each message box it shows; each window is answered by
+    ''' <paramref name="answer"/>, OK when none is given.</summary>
+    Public Function Told(run As Action, Optional answer As Action(Of Form) = Nothing) As List(Of String)
+        Dim said As New List(Of String)
+        Answering(Sub(d)
+                      If MessageText(d) IsNot Nothing Then said.Add(d.Text & "|" & MessageText(d))
+                      If answer Is Nothing Then Press(d, "OK") Else answer(d)
+                  End Sub, run)
+        Return said
     End Function
 
     ''' <summary>Closes a dialog by pressing the button whose text is given (OK, Yes, No, Cancel, ...).</summary>
@@ -95,6 +108,28 @@ Public Module Ui
         Dim before As New HashSet(Of String)(Directory.GetFiles(Path.GetTempPath(), "*.pdf"))
         seen = Answering(Sub(d) Press(d, "OK"), run)
         Return Directory.GetFiles(Path.GetTempPath(), "*.pdf").Where(Function(f) Not before.Contains(f)).ToList()
+    End Function
+
+    ''' <summary>Writes an .xlsx: sheet name, then its rows as "a|b|c" (numbers as numbers, empty cells left out).</summary>
+    Public Function Workbook(file As String, ParamArray sheets() As Object) As String
+        Dim wb As New XSSFWorkbook()
+        For s = 0 To sheets.Length - 1 Step 2
+            Dim sh = wb.CreateSheet(CStr(sheets(s)))
+            Dim lines = CType(sheets(s + 1), String())
+            For r = 0 To lines.Length - 1
+                Dim row = sh.CreateRow(r)
+                Dim cells = lines(r).Split("|"c)
+                For c = 0 To cells.Length - 1
+                    Dim v As Double
+                    If cells(c) = "" Then Continue For
+                    If Double.TryParse(cells(c), NumberStyles.Float, CultureInfo.InvariantCulture, v) Then row.CreateCell(c).SetCellValue(v) Else row.CreateCell(c).SetCellValue(cells(c))
+                Next
+            Next
+        Next
+        Using fs As New FileStream(file, FileMode.Create)
+            wb.Write(fs)
+        End Using
+        Return file
     End Function
 
     Public Function NewTempDir() As String

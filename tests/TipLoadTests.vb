@@ -2,7 +2,6 @@ Imports System.Reflection
 Imports PnWAPI
 Imports PnWAPI.clsPnWAPI
 Imports TipLoadModele
-Imports NPOI.XSSF.UserModel
 
 ''' <summary>022 tip-load window on the shipped data, with the API started as 007 starts it.</summary>
 Public Class TipLoadTests
@@ -274,28 +273,12 @@ Public Class TipLoadTests
     <Fact>
     Public Sub ImportsCircuitsAndAStayFromASpreadsheet()
         Dim frm = NewForm("Maximum wind")
-        Dim xlsx = Path.Combine(NewTempDir(), "ccts.xlsx")
-        Dim wb As New XSSFWorkbook()
-        Dim sh = wb.CreateSheet("Sheet1")
-        Dim rows As Object()() = {
-            New Object() {"ID", "Angle", "Type", "Conductor", "Number", "Attach", "Span", "MES", "", "%CBL", "Tension"},
-            New Object() {"L1", 0, "N", "mars", 3, 10.5, 80, 80, "", 12},
-            New Object() {"L2", 180, "N", "MOON", 1, 9, 60, 60, "", "", 2.5},
-            New Object() {"L3", 90, "N", "NOSUCH", 1, 9, 60, 60, "", 10},
-            New Object() {"S", 225, "Y", "", 45, 9.5}}
-        For r = 0 To rows.Length - 1
-            Dim row = sh.CreateRow(r)
-            For c = 0 To rows(r).Length - 1
-                If TypeOf rows(r)(c) Is String Then
-                    If CStr(rows(r)(c)) <> "" Then row.CreateCell(c).SetCellValue(CStr(rows(r)(c)))
-                Else
-                    row.CreateCell(c).SetCellValue(CDbl(rows(r)(c)))
-                End If
-            Next
-        Next
-        Using fs = File.Create(xlsx)
-            wb.Write(fs)
-        End Using
+        Dim xlsx = Workbook(Path.Combine(NewTempDir(), "ccts.xlsx"), "Sheet1", {
+            "ID|Angle|Type|Conductor|Number|Attach|Span|MES||%CBL|Tension",
+            "L1|0|N|mars|3|10.5|80|80||12",
+            "L2|180|N|MOON|1|9|60|60|||2.5",
+            "L3|90|N|NOSUCH|1|9|60|60||10",
+            "S|225|Y||45|9.5"})
 
         Dim seen = Answering(Sub(d) If AllControls(d).OfType(Of ComboBox).Any() Then ChooseFile(d, xlsx) Else Press(d, "OK"),
                              Sub() frm.ImportFromExcelToolStripMenuItem.PerformClick())
