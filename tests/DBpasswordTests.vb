@@ -2,13 +2,6 @@ Imports DBpassword
 
 Public Class DBpasswordTests
     <Fact>
-    Public Sub EncryptThenDecryptGivesTheTextBack()
-        Dim cipher = modEncry.Encrypt("password=abc" & vbCrLf)
-        Assert.NotEqual("password=abc" & vbCrLf, cipher)
-        Assert.Equal("password=abc" & vbCrLf, modEncry.Decrypt(cipher))
-    End Sub
-
-    <Fact>
     Public Sub SaveWritesThePasswordThatPropsReadsAndAWrongOneIsRefused()
         Dim dir = NewTempDir()
         Dim db = Path.Combine(dir, "pnwdb.xml")

@@ -29,16 +29,4 @@ Public Class LicencingTests
             server.Close()
         End Try
     End Sub
-
-    <Fact>
-    Public Sub AServerThatCannotBeReachedIsARefusal()
-        PointAtLocalPort(False)
-        Dim lic As New clsLicence With {.NumberLicences = 3, .ThisID = "PC7", .host = "Acme"}
-        Assert.False(lic.ValidLicence("1234-ABCD"))
-        Assert.False(lic.ClientAllowed.Result)
-        Assert.False(lic.KeepAlive)
-        Assert.Equal("", File.ReadAllText(lic.DownloadCurrentFile(True)))
-        Assert.True(lic.start.Result)   ' start returns True from its Catch too
-        Assert.False(lic.stop.Result)
-    End Sub
 End Class

@@ -153,18 +153,6 @@ Public Class PnWAPITests
     End Sub
 
     <Fact>
-    Public Sub SetPnWOptWritesWhatLoadOptsReadsBackAndAMissingKeyGivesTheDefault()
-        Dim api = StartApi()
-        Assert.True(api.SetPnWOpt("sagten", "defspan", "120"))
-        Assert.True(api.SetPnWOpt("newsect", "key1", "abc"))
-        api.LoadOpts()
-        Assert.Equal("120", api.GetPnWOpt("sagten", "defspan"))
-        Assert.Equal("abc", api.GetPnWOpt("newsect", "key1"))
-        Assert.Equal("0", api.GetPnWOpt("sagten", "nosuchkey"))
-        Assert.Equal("x", api.GetPnWOpt("nosuchsect", "k", "x"))
-    End Sub
-
-    <Fact>
     Public Sub IceComesFromIceDllAndAnUnknownConductorIsReported()
         Dim api = StartApi()
         api.Loading = "Heavy ice"

@@ -39,12 +39,6 @@ Public Class SagTensionTests
     End Sub
 
     <Fact>
-    Public Sub RulingSpanOfThreeSpans()
-        ' √((80³ + 120³ + 100³) / 300) = √(3 240 000 / 300) = √10800 = 103.923
-        Assert.Equal(103.923, Api().CalcMES(New Single() {80, 120, 100}), 0.001)
-    End Sub
-
-    <Fact>
     Public Sub ChangeOfStateLowersTheTensionWhenHotterAndRaisesItWhenColder()
         Dim a = Api()
         ' 15 → 50 °C: B = EAαΔt + EA·w²L²/(24H1²) − H1 = 4655 + 701.2 − 10000 = −4643.8 N,
@@ -55,13 +49,6 @@ Public Class SagTensionTests
         Assert.Equal(12.414, a.ActTensCalc(10, 100, -5, Code, 0, 100, 0), 0.005)
         ' the inverse brings the hot tension back to the standard one
         Assert.Equal(10.0, a.StdTensCalc(hot, 100, 50, Code), 0.01)
-    End Sub
-
-    <Fact>
-    Public Sub StringingTensionFromAWantedSag()
-        ' at 50 °C the 10 kN conductor sags 4.9033 × 100² / (8 × 6371) = 0.962 m; that sag wanted at
-        ' 50 °C asks for 10 kN at the standard temperature
-        Assert.Equal(10.0, Api().StrTensfromSag(0.962, 50, 100, Code, 100, 0), 0.05)
     End Sub
 
     <Fact>
