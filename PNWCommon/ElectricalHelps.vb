@@ -25,14 +25,20 @@ Namespace ElectricalHelps
             Dim inv = CultureInfo.InvariantCulture
             Dim m = Regex.Match(s, "^(\d+)/(\d+)/([\d.]+)$")
             If m.Success Then
-                c.OuterStrands = CInt(m.Groups(1).Value) : c.CoreStrands = CInt(m.Groups(2).Value)
-                c.OuterDiam = Single.Parse(m.Groups(3).Value, inv) : c.CoreDiam = c.OuterDiam
+                c.OuterStrands = CInt(m.Groups(1).Value)
+                c.CoreStrands = CInt(m.Groups(2).Value)
+                c.OuterDiam = Single.Parse(m.Groups(3).Value, inv)
+                c.CoreDiam = c.OuterDiam
                 Return c
             End If
             m = Regex.Match(s, "^(\d+)/([\d.]+)(?:\+(\d+)/([\d.]+))?$")
             If m.Success Then
-                c.OuterStrands = CInt(m.Groups(1).Value) : c.OuterDiam = Single.Parse(m.Groups(2).Value, inv)
-                If m.Groups(3).Success Then c.CoreStrands = CInt(m.Groups(3).Value) : c.CoreDiam = Single.Parse(m.Groups(4).Value, inv)
+                c.OuterStrands = CInt(m.Groups(1).Value)
+                c.OuterDiam = Single.Parse(m.Groups(2).Value, inv)
+                If m.Groups(3).Success Then
+                    c.CoreStrands = CInt(m.Groups(3).Value)
+                    c.CoreDiam = Single.Parse(m.Groups(4).Value, inv)
+                End If
             End If
             Return c
         End Function

@@ -117,7 +117,10 @@ Public Class frmFront
     End Sub
 
     Private Sub OptionsToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OptionsToolStripMenuItem1.Click
-        If OptionsUnavailable <> "" Then MsgBox("The options dialog needs WPF, which cannot load here:" & vbCrLf & OptionsUnavailable, MsgBoxStyle.Information, "Options") : Exit Sub
+        If OptionsUnavailable <> "" Then
+            MsgBox("The options dialog needs WPF, which cannot load here:" & vbCrLf & OptionsUnavailable, MsgBoxStyle.Information, "Options")
+            Exit Sub
+        End If
         OptionsWPF.API.Display("", False)
         ' The dialog may have changed options, so the cached values are reloaded here. The factors
         ' default to "1" when their keys are missing.
