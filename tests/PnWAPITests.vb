@@ -63,6 +63,28 @@ Public Class PnWAPITests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub AConductorAndAPoleTypedIntoTheDatabasesWindowAreSaved()
+        Dim api = StartApi()
+        api.ConductorLibrary()
+        Dim frm = Application.OpenForms.OfType(Of frmCondLibrary)().Last()
+        Dim seen = Told(Sub()
+                            frm.ToolStripComboBox1.SelectedItem = "Conductors"
+                            frm.UnlockToolStripMenuItem.PerformClick()
+                            TypeRow(frm.dgConds, "code", "KIWI", "name1", "Kiwi")
+                            frm.ToolStripComboBox1.SelectedItem = "Poles"
+                            frm.UnlockToolStripMenuItem.PerformClick()
+                            TypeRow(frm.dgConds, "code", "W9-4", "description", "Timber 9 m")
+                        End Sub)
+        Assert.Empty(seen)
+        Told(Sub() frm.Close(), Sub(d) Press(d, If(HasYes(d), "Yes", "OK")))
+        Dim ds As New DataSet
+        ds.ReadXml(PnWDB)
+        Assert.Equal("Kiwi", ds.Tables("CONDUCT").Select("code='KIWI'").Single()("name1"))
+        ' a new pole is round
+        Assert.Equal("true", ds.Tables("Structures1").Select("code='W9-4'").Single()("geometry").ToString.ToLower)
+    End Sub
+
     Private Shared Function HasYes(d As Form) As Boolean
         Return AllControls(d).Any(Function(c) c.Text.Replace("&", "") = "Yes")
     End Function

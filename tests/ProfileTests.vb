@@ -329,13 +329,50 @@ Public Class ProfileTests
         Assert.Equal({11.0F, 1.5F}, {CSng(modProfile.dt_profpoles.Rows(0)("Length")), CSng(modProfile.dt_profpoles.Rows(0)("Sunk"))})
     End Sub
 
-    <Fact>
-    Public Sub ASegmentIsAddedBesideOneImportedWithConstructions()
-        Dim f = Workbook(Path.Combine(NewTempDir(), "route.xlsx"),
+    ''' <summary>A workbook for import_miviVia: poles P1 to P4 of W12.5-8 with constructions, one segment of BANANA over P1 to P3.</summary>
+    Private Shared Function Route() As String
+        Return Workbook(Path.Combine(NewTempDir(), "route.xlsx"),
             "groundline", {"E|N|Z|ID|Struct|Rem|Ht|Sunk|Constr|AttHt", "0|0|50|P1|W12.5-8||||11-INT|10.5", "0|100|51|P2|W12.5-8||||11-INT|10.5",
                            "0|200|52|P3|W12.5-8||||11-INT|10.5", "0|300|50|P4|W12.5-8||||11-INT|10.5"},
             "segments", {"Cond|N|CBL|kN|Table|Temps|Pole|Constr|AttHt", "BANANA|3|20|||15,75|P1|11-INT|10.5", "||||||P2|11-INT|10.5", "||||||P3|11-INT|10.5"})
-        ImportThrough("poles with constructions", f)
+    End Function
+
+    <Fact>
+    Public Sub APoleTableLeftOpenDuringAnImportKeepsThePoleTypesAndItsDetailsTabStepsThroughThePoles()
+        frm.PoleSummaryToolStripMenuItem.PerformClick()
+        Dim pf = Application.OpenForms.OfType(Of frmPoles)().Single()
+        ImportThrough("poles with constructions", Route())
+        Assert.Equal({"P1:W12.5-8", "P2:W12.5-8", "P3:W12.5-8", "P4:W12.5-8"}, modProfile.dt_profpoles.Rows.Cast(Of DataRow).Select(Function(r) $"{r("ID")}:{r("structure")}"))
+        pf.TabControl1.SelectedIndex = 1
+        Dim seen = Told(Sub() pf.BindingNavigatorMoveNextItem.PerformClick())
+        Assert.Empty(seen)
+        Assert.Equal("P2", pf.dgSummary(1, 0).Value)
+    End Sub
+
+    <Fact>
+    Public Sub DeletingAPoleThatASegmentUsesAsksThenTakesItOutOfTheSegment()
+        ImportThrough("poles with constructions", Route())
+        frm.PoleSummaryToolStripMenuItem.PerformClick()
+        Dim dg = Application.OpenForms.OfType(Of frmPoles)().Single().dgPoles
+        ' P2's row header clicked, then the Delete key: No keeps the pole, Yes deletes it
+        Dim pick = Sub()
+                       dg.CurrentCell = dg.Rows(1).Cells("id")
+                       dg.ClearSelection()
+                       dg.Rows(1).Selected = True
+                   End Sub
+        pick()
+        Assert.Equal({"Poles|Are you sure you want to delete this pole?"}, Told(Sub() KeyDown(dg, Keys.Delete), Sub(d) Press(d, "No")))
+        Assert.Equal(4, modProfile.dt_profpoles.Rows.Count)
+        pick()
+        Told(Sub() KeyDown(dg, Keys.Delete), Sub(d) Press(d, "Yes"))
+        Settle()
+        Assert.Equal({"P1", "P3", "P4"}, modProfile.dt_profpoles.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("ID"))))
+        Assert.Equal({"SS1:P1-P3"}, Common_Variables.CCTsegs.Cast(Of CCTDetails).Select(Function(c) $"{c.Segment}:{c.LPole}-{c.rPole}").Distinct())
+    End Sub
+
+    <Fact>
+    Public Sub ASegmentIsAddedBesideOneImportedWithConstructions()
+        ImportThrough("poles with constructions", Route())
         Dim seen = Answering(Sub(d)
                                  answered.Add(d)
                                  Press(d, "OK")

@@ -110,7 +110,7 @@ Public Class StressStrainTests
             ' the loaded messenger: sqrt((2.0878 + 0.3 + 0.6180 ice on the cable)² + (4 · (2.108 + 1.5)/12)²) + 2 × 0.31
             Assert.Equal(3.857, Num(frm.dgvResults2.Rows(0).Cells("effectiveWeight").Value), 3)
             ' a second messenger calculation in the window: the wire files keep their own conductors only
-            Assert.Empty(Msgs(Sub() frm.btnCalc.PerformClick()))
+            Assert.Empty(Told(Sub() frm.btnCalc.PerformClick()))
             Dim dt As New DataTable
             dt.ReadXml(wires)
             Assert.Equal({Drake, Hawk}, dt.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("ConcantenatedConductorName"))).OrderBy(Function(n) n))

@@ -66,6 +66,11 @@ Public Module Ui
         grid.CurrentCell = grid.Rows(grid.NewRowIndex).Cells(cellsAndTexts(0))
     End Sub
 
+    ''' <summary>Presses a key in a grid that has the keyboard, as the keyboard does.</summary>
+    Public Sub KeyDown(grid As DataGridView, key As Keys)
+        GetType(DataGridView).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(grid, {New KeyEventArgs(key)})
+    End Sub
+
     Public Function AllControls(c As Control) As IEnumerable(Of Control)
         Dim list As New List(Of Control)
         For Each child As Control In c.Controls

@@ -169,6 +169,22 @@ Public Class TipLoadTests
     End Sub
 
     <Fact>
+    Public Sub ADoubleClickOnTheConductorOfTheUntouchedNewRowAsksForACircuitFirst()
+        Dim frm = NewForm("Maximum wind")
+        Dim g = frm.dgCcts
+        ' the double click leaves the new row's cell in edit mode; then a click elsewhere
+        g.CurrentCell = g.Rows(g.NewRowIndex).Cells("Conductor")
+        g.BeginEdit(True)
+        Dim seen = Told(Sub()
+                            GetType(DataGridView).GetMethod("OnCellDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New DataGridViewCellEventArgs(g.CurrentCell.ColumnIndex, g.NewRowIndex)})
+                            GetType(DataGridView).GetMethod("OnLeave", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {EventArgs.Empty})
+                        End Sub)
+        Assert.Equal({"Conductor|Enter a Circuit ID or Direction first"}, seen)
+        Assert.Equal(0, modMiscTipLd.dt_Tip.Rows.Count)
+        frm.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub MirrorRowOpensFromARightClickOnTheRowHeader()
         Dim frm = NewForm("Maximum wind")
         AddCct("A", 30, "MARS", 3, 10.5, 80, 10)
