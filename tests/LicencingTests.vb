@@ -1,19 +1,19 @@
 Imports licencing
 
 Public Class LicencingTests
-    ' points the client at a fresh port on 127.0.0.1; with stand-in, the licence-server stand-in listens there
-    Private Shared Function PointAtLocalPort(withStandIn As Boolean) As Net.HttpListener
+    ' points the client at a fresh port on 127.0.0.1, where the licence-server stand-in listens
+    Private Shared Function PointAtLocalPort() As Net.HttpListener
         Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         probe.Start()
         Dim port = CType(probe.LocalEndpoint, Net.IPEndPoint).Port
         probe.Stop()
         Environment.SetEnvironmentVariable("PNW_LICENCE_SERVER", "http://127.0.0.1:" & port & "/response2.php")
-        Return If(withStandIn, LicenceServer.Listen(port), Nothing)
+        Return LicenceServer.Listen(port)
     End Function
 
     <Fact>
     Public Sub TheServerRefusesEveryRequestAndTheClientGrantsNothing()
-        Dim server = PointAtLocalPort(True)
+        Dim server = PointAtLocalPort()
         Try
             Dim lic As New clsLicence With {.NumberLicences = 3, .ThisID = "PC7", .host = "Acme"}
             Assert.False(lic.ValidLicence("1234-ABCD"))
