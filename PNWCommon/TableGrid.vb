@@ -184,11 +184,16 @@ Namespace CustomControls
                 Dim deleting As New DataGridViewRowCancelEventArgs(row)
                 OnUserDeletingRow(deleting)
                 If Not deleting.Cancel AndAlso row.Index >= 0 Then
-                    If DataSource Is Nothing Then
-                        Rows.Remove(row)
-                    Else
-                        Manager.RemoveAt(row.Index)
-                    End If
+                    busy = True
+                    Try
+                        If DataSource Is Nothing Then
+                            Rows.Remove(row)
+                        Else
+                            Manager.RemoveAt(row.Index)
+                        End If
+                    Finally
+                        busy = False
+                    End Try
                     OnUserDeletedRow(New DataGridViewRowEventArgs(row))
                 End If
             Next
