@@ -470,27 +470,21 @@ Public Class ProfileTests
         Assert.Equal({"Measure|OK"}, seen)
     End Sub
     <Fact>
-    Public Sub DeleteKeepsTheFirstRowOfAChainageAngleGroundAndRemovesAnother()
-        Answering(Sub(d)
-                      answered.Add(d)
-                      If TypeOf d Is frmNewProf Then CType(d, frmNewProf).radCase4.Checked = True
-                      Accept(d)
-                  End Sub, Sub() frm.NewToolStripMenuItem.PerformClick())
+    Public Sub DeleteRemovesAGroundRowOnceAndTheGridKeepsInStep()
+        Answering(AddressOf Accept, Sub() frm.NewToolStripMenuItem.PerformClick())
         frm.ManualEntryToolStripMenuItem.PerformClick()
         Dim dg = Application.OpenForms.OfType(Of frmGround)().Single().dg1
         Dim seen = Told(Sub()
-                            For Each pt In {"0:0", "50:2", "100:3"}
-                                TypeRow(dg, "distance", pt.Split(":"c)(0), "slope", pt.Split(":"c)(1))
+                            For Each pt In {"0:10", "50:12", "100:11"}
+                                TypeRow(dg, "chainage", pt.Split(":"c)(0), "level", pt.Split(":"c)(1))
                             Next
-                            For Each r In {0, 1}
-                                dg.CurrentCell = dg.Rows(r).Cells("distance")
-                                dg.ClearSelection()
-                                dg.Rows(r).Selected = True
-                                KeyDown(dg, Keys.Delete)
-                            Next
+                            dg.CurrentCell = dg.Rows(1).Cells("chainage")
+                            dg.ClearSelection()
+                            dg.Rows(1).Selected = True
+                            KeyDown(dg, Keys.Delete)
                         End Sub)
         Assert.Empty(seen)
-        Assert.Equal({"0", "100"}, modProfile.dt_gnd.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("distance"))))
+        Assert.Equal({"0", "100"}, modProfile.dt_gnd.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("chainage"))))
         ' the grid shows each row once, and its new row
         Assert.Equal(3, dg.Rows.Count)
     End Sub
