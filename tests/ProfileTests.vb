@@ -473,7 +473,8 @@ Public Class ProfileTests
     Public Sub DeleteRemovesAGroundRowOnceAndTheGridKeepsInStep()
         Answering(AddressOf Accept, Sub() frm.NewToolStripMenuItem.PerformClick())
         frm.ManualEntryToolStripMenuItem.PerformClick()
-        Dim dg = Application.OpenForms.OfType(Of frmGround)().Single().dg1
+        Dim g = Application.OpenForms.OfType(Of frmGround)().Single()
+        Dim dg = g.dg1
         Dim seen = Told(Sub()
                             For Each pt In {"0:10", "50:12", "100:11"}
                                 TypeRow(dg, "chainage", pt.Split(":"c)(0), "level", pt.Split(":"c)(1))
@@ -487,5 +488,6 @@ Public Class ProfileTests
         Assert.Equal({"0", "100"}, modProfile.dt_gnd.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("chainage"))))
         ' the grid shows each row once, and its new row
         Assert.Equal(3, dg.Rows.Count)
+        g.Dispose()
     End Sub
 End Class
