@@ -4,9 +4,9 @@ Imports System.Data
 Namespace CustomControls
 
     ''' <summary>
-    ''' The grid of a table whose rows the user types in: the tip load's circuits, the profile's ground, poles and
-    ''' other objects. Mono 6.8's DataGridView, bound to a table, cannot take a typed row: entering its new
-    ''' row adds a data row, and the move onto that row, coming from the new row, cancels it and adds
+    ''' The grid of a table whose rows the user types in: the tip load's circuits, the profile's ground, poles,
+    ''' constructions and other objects, the databases window's tables and the sag-tension temperatures.
+    ''' Mono 6.8's DataGridView, bound to a table, cannot take a typed row: entering its new row adds a data row, and the move onto that row, coming from the new row, cancels it and adds
     ''' another, so the DataView commits the first one empty and the grid falls a row out of step; ending
     ''' the edit of the new row's first cell moves into a fresh new row, which commits the row half typed;
     ''' any move within the untouched new row cancels it; a committed new row is reported added twice and
@@ -186,11 +186,7 @@ Namespace CustomControls
                 If Not deleting.Cancel AndAlso row.Index >= 0 Then
                     busy = True
                     Try
-                        If DataSource Is Nothing Then
-                            Rows.Remove(row)
-                        Else
-                            Manager.RemoveAt(row.Index)
-                        End If
+                        Manager.RemoveAt(row.Index)
                     Finally
                         busy = False
                     End Try
