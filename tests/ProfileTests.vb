@@ -350,6 +350,40 @@ Public Class ProfileTests
     End Sub
 
     <Fact>
+    Public Sub APoleTableClosedOnItsDetailsTabNoLongerFollowsTheNextImport()
+        ImportThrough("poles with constructions", Route())
+        frm.PoleSummaryToolStripMenuItem.PerformClick()
+        Dim pf = Application.OpenForms.OfType(Of frmPoles)().Single()
+        pf.TabControl1.SelectedIndex = 1
+        pf.Close()
+        ImportThrough("poles with constructions", Route())
+        ' the closed window's summary would say "Load Summary|DataGridView has no columns."
+        Assert.DoesNotContain(answered, Function(d) d.Text = "Load Summary")
+    End Sub
+
+    <Fact>
+    Public Sub APhotoBrowsedForAPoleStaysWithItAndIsSaved()
+        ImportThrough("poles with constructions", Route())
+        frm.PoleSummaryToolStripMenuItem.PerformClick()
+        Dim pf = Application.OpenForms.OfType(Of frmPoles)().Single()
+        pf.TabControl1.SelectedIndex = 1
+        Dim png = Path.Combine(NewTempDir(), "p1.png")
+        Using b As New Bitmap(4, 4)
+            b.Save(png, Imaging.ImageFormat.Png)
+        End Using
+        Answering(Sub(d)
+                      AllControls(d).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = png
+                      Press(d, "Open")
+                  End Sub, Sub() pf.btnBrowse1.PerformClick())
+        pf.BindingNavigatorMoveNextItem.PerformClick()
+        pf.BindingNavigatorMovePreviousItem.PerformClick()
+        Assert.Equal(png, pf.txtPhoto.Text)
+        Dim file = Path.Combine(NewTempDir(), "photo.pnwx")
+        frm.SaveFile(file)
+        Assert.Equal(png, XDocument.Load(file).Root.<Table2>.<Table2>.First().<photo>.Value)
+    End Sub
+
+    <Fact>
     Public Sub DeletingAPoleThatASegmentUsesAsksThenTakesItOutOfTheSegment()
         ImportThrough("poles with constructions", Route())
         frm.PoleSummaryToolStripMenuItem.PerformClick()

@@ -267,5 +267,9 @@ Partial Public Class frmPoles
     Private Sub frmPoles_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         ' Pushes any pending row edit into the bound data before the form closes.
         BindS1.EndEdit()
+        ' The table and BindS1 outlive this window, so its handlers go with it and a closed window no
+        ' longer follows later imports. GoToPole takes the event's arguments so that RemoveHandler finds it.
+        RemoveHandler BindS1.PositionChanged, AddressOf GoToPole
+        RemoveHandler dt_profpoles.RowChanged, AddressOf PoleRowChanged
     End Sub
 End Class

@@ -369,7 +369,7 @@ Partial Public Class frmPoles
         End Try
     End Sub
 
-    Private Sub GoToPole()
+    Private Sub GoToPole(sender As Object, e As EventArgs)
         Try
             ' The summary is rebuilt only when its tab (index 1) is showing, unless bForced
             ' requests it; not again from the PositionChanged that Mono's ResetBindings raises.
@@ -415,6 +415,8 @@ Partial Public Class frmPoles
 
             If .ShowDialog() = Windows.Forms.DialogResult.OK Then
                 txtPhoto.Text = .FileName
+                ' Mono may never pass a value set by code in a bound box on to its row, so it is written there.
+                txtPhoto.DataBindings("Text").WriteValue()
             End If
         End With
     End Sub
