@@ -26,11 +26,7 @@ Public Class MESTests
         Dim frm As New frmMESfromSag
         frm.Show()
         Dim dgv = frm.DataGridView1
-        Dim said As New List(Of String)
-        Answering(Sub(d)
-                      said.Add(d.Text & "|" & MessageText(d))
-                      Press(d, "OK")
-                  End Sub, Sub()
+        Dim said = Told(Sub()
                                dgv.CurrentCell = dgv.Rows(dgv.NewRowIndex).Cells(0)
                                dgv.BeginEdit(True)
                                dgv.EditingControl.Text = "abc"

@@ -395,19 +395,8 @@ Public Class PnWNETTests
     Public Sub SurveyToDxfWritesAPointAndALabelForEachStation()
         Program()
         Dim dir = NewTempDir()
-        Dim xls = Path.Combine(dir, "survey.xls"), dxf = Path.Combine(dir, "survey.dxf")
-        Dim wb As New NPOI.HSSF.UserModel.HSSFWorkbook
-        Dim sh = wb.CreateSheet("Sheet1")
-        Dim cells = {New Object() {"x", "y", "z", "station"}, New Object() {100.0, 200.0, 5.0, "S1"}, New Object() {110.0, 205.0, 6.5, "S2"}, New Object() {120.0, 210.0, 7.0, "S3"}}
-        For i = 0 To cells.Length - 1
-            Dim row = sh.CreateRow(i)
-            For j = 0 To 3
-                If TypeOf cells(i)(j) Is Double Then row.CreateCell(j).SetCellValue(CDbl(cells(i)(j))) Else row.CreateCell(j).SetCellValue(CStr(cells(i)(j)))
-            Next
-        Next
-        Using fs = File.Create(xls)
-            wb.Write(fs)
-        End Using
+        Dim dxf = Path.Combine(dir, "survey.dxf")
+        Dim xls = Workbook(Path.Combine(dir, "survey.xlsx"), "Sheet1", {"x|y|z|station", "100|200|5|S1", "110|205|6.5|S2", "120|210|7|S3"})
         Dim front As New frmFront
         front.Show()
         Dim answers As New Queue(Of String)({xls, dxf})

@@ -4,7 +4,7 @@ Imports Profile
 Imports Profile.modProfile
 
 ''' <summary>
-''' 020's outputs (Step 15) on a profile the test builds in the window's own tables: three poles 100 m
+''' 020's outputs on a profile the test builds in the window's own tables: three poles 100 m
 ''' apart, ground level but for a 6 m hump under the second span, one strain section of BANANA at two
 ''' temperatures. PDF report, DXF, the three schedules, plan view DXF, clearance checks, trial refusals.
 ''' </summary>

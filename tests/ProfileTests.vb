@@ -384,6 +384,67 @@ Public Class ProfileTests
     End Sub
 
     <Fact>
+    Public Sub AConstructionPickedInAPolesNewRowIsFilledInAndStaysWithThePole()
+        ImportThrough("poles with constructions", Workbook(Path.Combine(NewTempDir(), "poles.xlsx"),
+            "groundline", {"E|N|Z|ID|Struct|Rem|Ht|Sunk|Constr|AttHt", "0|0|50|P1|W12.5-8", "0|100|51|P2|W12.5-8"}))
+        frm.PoleSummaryToolStripMenuItem.PerformClick()
+        Dim pf = Application.OpenForms.OfType(Of frmPoles)().Single()
+        pf.TabControl1.SelectedIndex = 1
+        pf.TabControl2.SelectedTab = pf.Constructions
+        Dim g = pf.dgvConstr
+        ' 11-INT chosen in the new row's Construction cell, then Tab and a click below
+        Dim seen = Told(Sub()
+                            g.CurrentCell = g.Rows(g.NewRowIndex).Cells("construct")
+                            g.BeginEdit(True)
+                            g.EditingControl.Text = "11-INT"
+                            g.NotifyCurrentCellDirty(True)
+                            g.CurrentCell = g.Rows(0).Cells("attht")
+                            g.CurrentCell = g.Rows(g.NewRowIndex).Cells("attht")
+                        End Sub)
+        Assert.Empty(seen)
+        Assert.Equal({"P1:11-INT:11-INT (0)"}, modProfile.dt_constr.Rows.Cast(Of DataRow).Select(Function(r) $"{r("pole")}:{r("code")}:{r("descr")}"))
+        ' on to P2 and back: the grid, bound again to P1's constructions, keeps its columns
+        pf.BindingNavigatorMoveNextItem.PerformClick()
+        pf.BindingNavigatorMovePreviousItem.PerformClick()
+        Assert.Equal(1, g.Rows.Count - 1)
+        Assert.False(g.Columns("unique").Visible)
+    End Sub
+
+    <Fact>
+    Public Sub ChainageAngleRowsTakeTheirLevelsWhenLeftAndTheFirstRowStaysWhicheverHeaderIsClicked()
+        Answering(Sub(d)
+                      answered.Add(d)
+                      Dim angle = AllControls(d).OfType(Of RadioButton)().FirstOrDefault(Function(r) r.Text = "Chainage/angle")
+                      If angle IsNot Nothing Then angle.Checked = True
+                      Press(d, "OK")
+                  End Sub, Sub() frm.NewToolStripMenuItem.PerformClick())
+        frm.ManualEntryToolStripMenuItem.PerformClick()
+        Dim gf = Application.OpenForms.OfType(Of frmGround)().Single()
+        Dim dg = gf.dg1
+        ' distance Tab angle Enter: the angle's edit is still open when the row is left
+        Dim seen = Told(Sub()
+                            For Each pt In {"100:5", "100:-3", "100:2"}
+                                TypeRow(dg, "distance", pt.Split(":"c)(0))
+                                dg.CurrentCell = dg.Rows(dg.NewRowIndex - 1).Cells("slope")
+                                dg.BeginEdit(True)
+                                dg.EditingControl.Text = pt.Split(":"c)(1)
+                                dg.NotifyCurrentCellDirty(True)
+                                dg.CurrentCell = dg.Rows(dg.NewRowIndex).Cells("slope")
+                            Next
+                        End Sub)
+        Assert.Empty(seen)
+        Assert.Equal({8.75, 3.51, 7.0}, modProfile.dt_gnd.Rows.Cast(Of DataRow).Select(Function(r) Math.Round(CDbl(r("level")), 2)))
+        ' from row 2, a click on row 0's header and Delete
+        dg.CurrentCell = dg.Rows(2).Cells("distance")
+        Dim header = dg.GetCellDisplayRectangle(-1, 0, False)
+        GetType(Control).GetMethod("OnMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dg, {New MouseEventArgs(MouseButtons.Left, 1, header.X + 5, header.Y + 5, 0)})
+        dg.Rows(0).Selected = True
+        KeyDown(dg, Keys.Delete)
+        Assert.Equal(3, modProfile.dt_gnd.Rows.Count)
+        gf.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub DeletingAPoleThatASegmentUsesAsksThenTakesItOutOfTheSegment()
         ImportThrough("poles with constructions", Route())
         frm.PoleSummaryToolStripMenuItem.PerformClick()

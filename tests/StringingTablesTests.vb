@@ -16,14 +16,9 @@ Public Class StringingTablesTests
     ''' <summary>Presses a generate button with TrialMode as given; returns the message boxes shown as "title|text".</summary>
     Private Shared Function Generate(btn As Button, trial As Boolean) As List(Of String)
         Dim was = PNWCommon.modVarious.TrialMode
-        Dim shown As New List(Of String)
         Try
             PNWCommon.modVarious.TrialMode = trial
-            Answering(Sub(d)
-                          shown.Add(d.Text & "|" & MessageText(d))
-                          Press(d, "OK")
-                      End Sub, Sub() btn.PerformClick())
-            Return shown
+            Return Told(Sub() btn.PerformClick())
         Finally
             PNWCommon.modVarious.TrialMode = was
         End Try

@@ -185,6 +185,37 @@ Public Class TipLoadTests
     End Sub
 
     <Fact>
+    Public Sub ACircuitTypedAfterTheCircuitFirstMessageLandsAsOneRow()
+        Dim frm = NewForm("Maximum wind")
+        Dim g = frm.dgCcts
+        g.CurrentCell = g.Rows(g.NewRowIndex).Cells("Conductor")
+        g.BeginEdit(True)
+        Dim seen = Told(Sub()
+                            GetType(DataGridView).GetMethod("OnCellDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New DataGridViewCellEventArgs(g.CurrentCell.ColumnIndex, g.NewRowIndex)})
+                            TypeRow(g, "Circuit ID", "A", "Angle", "0", "Conductor", "MOON", "Num Conductors", "3",
+                                    "Attach Ht", "10.5", "Span Length", "80", "vertical", "0", "tensvalue", "10")
+                        End Sub)
+        Assert.Equal({"Conductor|Enter a Circuit ID or Direction first"}, seen)
+        Assert.Equal({"A:MOON"}, modMiscTipLd.dt_Tip.Rows.Cast(Of DataRow).Select(Function(r) $"{r("Circuit ID")}:{r("Conductor")}"))
+        frm.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub DeletingACircuitAsksOnceAndRemovesIt()
+        Dim frm = NewForm("Maximum wind")
+        AddCct("A", 0, "MARS", 3, 10.5, 80, 10)
+        AddCct("B", 90, "MOON", 3, 9.5, 60, 20)
+        Dim g = frm.dgCcts
+        g.CurrentCell = g.Rows(0).Cells("Circuit ID")
+        g.ClearSelection()
+        g.Rows(0).Selected = True
+        Dim seen = Told(Sub() KeyDown(g, Keys.Delete), Sub(d) Press(d, If(AllControls(d).Any(Function(c) c.Text = "Yes"), "Yes", "OK")))
+        Assert.Equal({"Tipload|Are you sure you want to delete this circuit?"}, seen)
+        Assert.Equal({"B"}, modMiscTipLd.dt_Tip.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Circuit ID"))))
+        frm.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub MirrorRowOpensFromARightClickOnTheRowHeader()
         Dim frm = NewForm("Maximum wind")
         AddCct("A", 30, "MARS", 3, 10.5, 80, 10)
