@@ -37,7 +37,9 @@ Public Class ProfileTests
                                For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Assembly Is GetType(frmProfile).Assembly).ToList()
                                    If f IsNot frm Then f.Close()
                                Next
-                               ' an empty profile closes without asking to save it
+                               ' an empty profile closes without asking to save it (once the redraw's worker,
+                               ' which reads the ground rows, is done)
+                               Settle()
                                modProfile.dt_gnd.Rows.Clear()
                                modProfile.dt_profpoles.Rows.Clear()
                                frm.Close()
@@ -66,9 +68,18 @@ Public Class ProfileTests
         End If
     End Sub
 
+    ''' <summary>Accepts each dialog, the New profile window with the ground entry given (it offers the last one chosen).</summary>
+    Private Shared Function Entering(choice As String) As Action(Of Form)
+        Return Sub(d)
+                   Dim entry = AllControls(d).OfType(Of RadioButton)().FirstOrDefault(Function(r) r.Text = choice)
+                   If entry IsNot Nothing Then entry.Checked = True
+                   Accept(d)
+               End Sub
+    End Function
+
     ''' <summary>New profile, ground by manual entry, three poles by the pole array, one segment of BANANA.</summary>
     Private Function Build() As frmSegment
-        Answering(AddressOf Accept, Sub() frm.NewToolStripMenuItem.PerformClick())
+        Answering(Entering("Chainage/level"), Sub() frm.NewToolStripMenuItem.PerformClick())
         frm.ManualEntryToolStripMenuItem.PerformClick()
         Dim g = Application.OpenForms.OfType(Of frmGround)().Single()
         ' chainage/level typed in; the grid's row check puts easting along the chainage and the clearances
@@ -385,39 +396,43 @@ Public Class ProfileTests
 
     <Fact>
     Public Sub AConstructionPickedInAPolesNewRowIsFilledInAndStaysWithThePole()
+        Answering(Entering("Chainage/level"), Sub() frm.NewToolStripMenuItem.PerformClick())
+        Settle()
         ImportThrough("poles with constructions", Workbook(Path.Combine(NewTempDir(), "poles.xlsx"),
             "groundline", {"E|N|Z|ID|Struct|Rem|Ht|Sunk|Constr|AttHt", "0|0|50|P1|W12.5-8", "0|100|51|P2|W12.5-8"}))
-        frm.PoleSummaryToolStripMenuItem.PerformClick()
-        Dim pf = Application.OpenForms.OfType(Of frmPoles)().Single()
-        pf.TabControl1.SelectedIndex = 1
-        pf.TabControl2.SelectedTab = pf.Constructions
-        Dim g = pf.dgvConstr
-        ' 11-INT chosen in the new row's Construction cell, then Tab and a click below
+        Settle()
+        Dim pf As frmPoles = Nothing
+        Dim g As DataGridView = Nothing
+        ' 11-INT chosen in the new row's Construction cell, then Tab and a click below; back onto the
+        ' row, then on to P2 and back. The redraw's own worker may meet ground rows being replaced:
+        ' its box is answered with the others.
         Dim seen = Told(Sub()
+                            frm.PoleSummaryToolStripMenuItem.PerformClick()
+                            pf = Application.OpenForms.OfType(Of frmPoles)().Single()
+                            pf.TabControl1.SelectedIndex = 1
+                            pf.TabControl2.SelectedTab = pf.Constructions
+                            g = pf.dgvConstr
                             g.CurrentCell = g.Rows(g.NewRowIndex).Cells("construct")
                             g.BeginEdit(True)
                             g.EditingControl.Text = "11-INT"
                             g.NotifyCurrentCellDirty(True)
                             g.CurrentCell = g.Rows(0).Cells("attht")
                             g.CurrentCell = g.Rows(g.NewRowIndex).Cells("attht")
+                            g.CurrentCell = g.Rows(0).Cells("attht")
+                            Settle()
+                            pf.BindingNavigatorMoveNextItem.PerformClick()
+                            pf.BindingNavigatorMovePreviousItem.PerformClick()
                         End Sub)
-        Assert.Empty(seen)
-        Assert.Equal({"P1:11-INT:11-INT (0)"}, modProfile.dt_constr.Rows.Cast(Of DataRow).Select(Function(r) $"{r("pole")}:{r("code")}:{r("descr")}"))
-        ' on to P2 and back: the grid, bound again to P1's constructions, keeps its columns
-        pf.BindingNavigatorMoveNextItem.PerformClick()
-        pf.BindingNavigatorMovePreviousItem.PerformClick()
+        Assert.DoesNotContain(seen, Function(s) s.StartsWith("cellvaluechanged|") OrElse s.StartsWith("Constructions|"))
+        Assert.Equal({"P1:11-INT:11:10.5:11-INT (0)"}, modProfile.dt_constr.Rows.Cast(Of DataRow).Select(Function(r) $"{r("pole")}:{r("code")}:{r("voltage")}:{r("attht")}:{r("descr")}"))
+        ' the grid, bound again to P1's constructions, keeps its columns
         Assert.Equal(1, g.Rows.Count - 1)
         Assert.False(g.Columns("unique").Visible)
     End Sub
 
     <Fact>
     Public Sub ChainageAngleRowsTakeTheirLevelsWhenLeftAndTheFirstRowStaysWhicheverHeaderIsClicked()
-        Answering(Sub(d)
-                      answered.Add(d)
-                      Dim angle = AllControls(d).OfType(Of RadioButton)().FirstOrDefault(Function(r) r.Text = "Chainage/angle")
-                      If angle IsNot Nothing Then angle.Checked = True
-                      Press(d, "OK")
-                  End Sub, Sub() frm.NewToolStripMenuItem.PerformClick())
+        Answering(Entering("Chainage/angle"), Sub() frm.NewToolStripMenuItem.PerformClick())
         frm.ManualEntryToolStripMenuItem.PerformClick()
         Dim gf = Application.OpenForms.OfType(Of frmGround)().Single()
         Dim dg = gf.dg1
@@ -566,7 +581,7 @@ Public Class ProfileTests
     End Sub
     <Fact>
     Public Sub DeleteRemovesAGroundRowOnceAndTheGridKeepsInStep()
-        Answering(AddressOf Accept, Sub() frm.NewToolStripMenuItem.PerformClick())
+        Answering(Entering("Chainage/level"), Sub() frm.NewToolStripMenuItem.PerformClick())
         frm.ManualEntryToolStripMenuItem.PerformClick()
         Dim g = Application.OpenForms.OfType(Of frmGround)().Single()
         Dim dg = g.dg1

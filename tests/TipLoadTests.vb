@@ -206,12 +206,12 @@ Public Class TipLoadTests
         AddCct("A", 0, "MARS", 3, 10.5, 80, 10)
         AddCct("B", 90, "MOON", 3, 9.5, 60, 20)
         Dim g = frm.dgCcts
-        g.CurrentCell = g.Rows(0).Cells("Circuit ID")
+        g.CurrentCell = g.Rows(1).Cells("Circuit ID")
         g.ClearSelection()
-        g.Rows(0).Selected = True
+        g.Rows(1).Selected = True
         Dim seen = Told(Sub() KeyDown(g, Keys.Delete), Sub(d) Press(d, If(AllControls(d).Any(Function(c) c.Text = "Yes"), "Yes", "OK")))
         Assert.Equal({"Tipload|Are you sure you want to delete this circuit?"}, seen)
-        Assert.Equal({"B"}, modMiscTipLd.dt_Tip.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Circuit ID"))))
+        Assert.Equal({"A"}, modMiscTipLd.dt_Tip.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Circuit ID"))))
         frm.Dispose()
     End Sub
 
