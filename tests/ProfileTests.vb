@@ -77,11 +77,16 @@ Public Class ProfileTests
                End Sub
     End Function
 
+    ''' <summary>New profile whose ground is entered as given; the ground window of its manual entry.</summary>
+    Private Function NewGround(entry As String) As frmGround
+        Answering(Entering(entry), Sub() frm.NewToolStripMenuItem.PerformClick())
+        frm.ManualEntryToolStripMenuItem.PerformClick()
+        Return Application.OpenForms.OfType(Of frmGround)().Single()
+    End Function
+
     ''' <summary>New profile, ground by manual entry, three poles by the pole array, one segment of BANANA.</summary>
     Private Function Build() As frmSegment
-        Answering(Entering("Chainage/level"), Sub() frm.NewToolStripMenuItem.PerformClick())
-        frm.ManualEntryToolStripMenuItem.PerformClick()
-        Dim g = Application.OpenForms.OfType(Of frmGround)().Single()
+        Dim g = NewGround("Chainage/level")
         ' chainage/level typed in; the grid's row check puts easting along the chainage and the clearances
         Assert.Empty(Answering(AddressOf Accept, Sub()
                                                      For Each pt In {"0:10", "100:12", "200:8", "300:9"}
@@ -432,9 +437,7 @@ Public Class ProfileTests
 
     <Fact>
     Public Sub ChainageAngleRowsTakeTheirLevelsWhenLeftAndTheFirstRowStaysWhicheverHeaderIsClicked()
-        Answering(Entering("Chainage/angle"), Sub() frm.NewToolStripMenuItem.PerformClick())
-        frm.ManualEntryToolStripMenuItem.PerformClick()
-        Dim gf = Application.OpenForms.OfType(Of frmGround)().Single()
+        Dim gf = NewGround("Chainage/angle")
         Dim dg = gf.dg1
         ' distance Tab angle Enter: the angle's edit is still open when the row is left
         Dim seen = Told(Sub()
@@ -581,9 +584,7 @@ Public Class ProfileTests
     End Sub
     <Fact>
     Public Sub DeleteRemovesAGroundRowOnceAndTheGridKeepsInStep()
-        Answering(Entering("Chainage/level"), Sub() frm.NewToolStripMenuItem.PerformClick())
-        frm.ManualEntryToolStripMenuItem.PerformClick()
-        Dim g = Application.OpenForms.OfType(Of frmGround)().Single()
+        Dim g = NewGround("Chainage/level")
         Dim dg = g.dg1
         Dim seen = Told(Sub()
                             For Each pt In {"0:10", "50:12", "100:11"}
