@@ -23,7 +23,8 @@ Public Class ProfileTests
         PNWCommon.ProfOpen = True
         frm = New frmProfile
         frm.Show()
-        Application.DoEvents()
+        ' the first drawing's worker reads the ground rows that the test goes on to replace
+        Settle()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -272,6 +273,8 @@ Public Class ProfileTests
     ''' with <paramref name="desc"/> and gives its file dialog <paramref name="file"/>; returns the plug-ins listed.</summary>
     Private Function ImportThrough(desc As String, file As String) As String()
         Dim plugins As String() = Nothing
+        ' the import replaces the ground rows that the last redraw's worker may still read
+        Settle()
         Answering(Sub(d)
                       answered.Add(d)
                       Dim name = AllControls(d).OfType(Of ComboBox)().FirstOrDefault(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
@@ -397,20 +400,24 @@ Public Class ProfileTests
         Dim file = Path.Combine(NewTempDir(), "photo.pnwx")
         frm.SaveFile(file)
         Assert.Equal(png, XDocument.Load(file).Root.<Table2>.<Table2>.First().<photo>.Value)
+        ' Clear picture goes with the pole too
+        pf.btnRemPic.PerformClick()
+        pf.BindingNavigatorMoveNextItem.PerformClick()
+        pf.BindingNavigatorMovePreviousItem.PerformClick()
+        Assert.Equal("", pf.txtPhoto.Text)
+        frm.SaveFile(file)
+        Assert.Equal("", XDocument.Load(file).Root.<Table2>.<Table2>.First().<photo>.Value)
     End Sub
 
     <Fact>
     Public Sub AConstructionPickedInAPolesNewRowIsFilledInAndStaysWithThePole()
         Answering(Entering("Chainage/level"), Sub() frm.NewToolStripMenuItem.PerformClick())
-        Settle()
         ImportThrough("poles with constructions", Workbook(Path.Combine(NewTempDir(), "poles.xlsx"),
             "groundline", {"E|N|Z|ID|Struct|Rem|Ht|Sunk|Constr|AttHt", "0|0|50|P1|W12.5-8", "0|100|51|P2|W12.5-8"}))
-        Settle()
         Dim pf As frmPoles = Nothing
         Dim g As DataGridView = Nothing
         ' 11-INT chosen in the new row's Construction cell, then Tab and a click below; back onto the
-        ' row, then on to P2 and back. The redraw's own worker may meet ground rows being replaced:
-        ' its box is answered with the others.
+        ' row, then on to P2 and back.
         Dim seen = Told(Sub()
                             frm.PoleSummaryToolStripMenuItem.PerformClick()
                             pf = Application.OpenForms.OfType(Of frmPoles)().Single()
@@ -464,6 +471,10 @@ Public Class ProfileTests
 
     <Fact>
     Public Sub DeletingAPoleThatASegmentUsesAsksThenTakesItOutOfTheSegment()
+        ' a pole table opened and closed untouched before the import that the next one shows
+        ImportThrough("poles with constructions", Route())
+        frm.PoleSummaryToolStripMenuItem.PerformClick()
+        Application.OpenForms.OfType(Of frmPoles)().Single().Close()
         ImportThrough("poles with constructions", Route())
         frm.PoleSummaryToolStripMenuItem.PerformClick()
         Dim dg = Application.OpenForms.OfType(Of frmPoles)().Single().dgPoles
@@ -480,6 +491,9 @@ Public Class ProfileTests
         Told(Sub() KeyDown(dg, Keys.Delete), Sub(d) Press(d, "Yes"))
         Settle()
         Assert.Equal({"P1", "P3", "P4"}, modProfile.dt_profpoles.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("ID"))))
+        ' the grid shows each pole once and its new row, and goes on to P1
+        Assert.Equal({"P1", "P3", "P4", ""}, dg.Rows.Cast(Of DataGridViewRow).Select(Function(r) $"{r.Cells("id").Value}"))
+        dg.CurrentCell = dg.Rows(0).Cells("id")
         Assert.Equal({"SS1:P1-P3"}, Common_Variables.CCTsegs.Cast(Of CCTDetails).Select(Function(c) $"{c.Segment}:{c.LPole}-{c.rPole}").Distinct())
     End Sub
 
@@ -590,6 +604,8 @@ Public Class ProfileTests
                             For Each pt In {"0:10", "50:12", "100:11"}
                                 TypeRow(dg, "chainage", pt.Split(":"c)(0), "level", pt.Split(":"c)(1))
                             Next
+                            ' at a person's pace: the last row's redraw worker, which reads the rows, is done
+                            Settle()
                             dg.CurrentCell = dg.Rows(1).Cells("chainage")
                             dg.ClearSelection()
                             dg.Rows(1).Selected = True

@@ -201,17 +201,40 @@ Public Class TipLoadTests
     End Sub
 
     <Fact>
-    Public Sub DeletingACircuitAsksOnceAndRemovesIt()
-        Dim frm = NewForm("Maximum wind")
+    Public Sub DeletingACircuitAsksOnceRemovesTheOneShownAndTheGridGoesOn()
+        Dim frm = NewForm("Sustained load")
         AddCct("A", 0, "MARS", 3, 10.5, 80, 10)
         AddCct("B", 90, "MOON", 3, 9.5, 60, 20)
         Dim g = frm.dgCcts
+        ' the Direction header clicked twice: B above A
+        Dim header = g.GetCellDisplayRectangle(g.Columns("Angle").Index, -1, False)
+        Dim click = {New MouseEventArgs(MouseButtons.Left, 1, header.X + 5, header.Y + 5, 0)}
+        For i = 1 To 2
+            For Each m In {"OnMouseDown", "OnMouseUp", "OnMouseClick"}
+                GetType(DataGridView).GetMethod(m, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, click)
+            Next
+        Next
+        Dim yes = Sub(d As Form) Press(d, If(AllControls(d).Any(Function(c) c.Text = "Yes"), "Yes", "OK"))
+        ' A, shown last, selected and deleted
         g.CurrentCell = g.Rows(1).Cells("Circuit ID")
         g.ClearSelection()
         g.Rows(1).Selected = True
-        Dim seen = Told(Sub() KeyDown(g, Keys.Delete), Sub(d) Press(d, If(AllControls(d).Any(Function(c) c.Text = "Yes"), "Yes", "OK")))
+        Dim seen = Told(Sub() KeyDown(g, Keys.Delete), yes)
         Assert.Equal({"Tipload|Are you sure you want to delete this circuit?"}, seen)
-        Assert.Equal({"A"}, modMiscTipLd.dt_Tip.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Circuit ID"))))
+        Assert.Equal({"B"}, modMiscTipLd.dt_Tip.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Circuit ID"))))
+        ' a click on B, which is deleted too; then a click into the new row (which gives it its defaults) and a circuit typed
+        g.CurrentCell = g.Rows(0).Cells("Angle")
+        g.Rows(0).Selected = True
+        Told(Sub() KeyDown(g, Keys.Delete), yes)
+        Assert.Equal(0, modMiscTipLd.dt_Tip.Rows.Count)
+        g.CurrentCell = g.Rows(g.NewRowIndex).Cells("Circuit ID")
+        Dim inNewRow = New DataGridViewCellMouseEventArgs(g.CurrentCell.ColumnIndex, g.NewRowIndex, 5, 5, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+        Assert.Empty(Told(Sub()
+                              GetType(DataGridView).GetMethod("OnCellMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {inNewRow})
+                              TypeRow(g, "Circuit ID", "C", "Angle", "45", "Conductor", "MARS")
+                          End Sub))
+        Calc(frm)
+        Assert.Equal(45.0F, CSng(Result("Sustained load", "direction")))
         frm.Dispose()
     End Sub
 

@@ -403,6 +403,7 @@ Partial Public Class frmPoles
     Private Sub btnRemPic_Click(sender As Object, e As EventArgs) Handles btnRemPic.Click
         'Remove photo from this pole
         txtPhoto.Text = ""
+        txtPhoto.DataBindings("Text").WriteValue()
     End Sub
 
     Private Sub btnBrowse1_Click(sender As Object, e As EventArgs) Handles btnBrowse1.Click

@@ -482,7 +482,7 @@ Partial Public Class frmTipLoad
             Case MsgBoxResult.Yes
                 ' On Yes the row is removed from dt_Tip directly, and the grid's own delete is
                 ' cancelled so the row is not removed twice. No and Cancel keep the row.
-                dt_Tip.Rows.Remove(dt_Tip.Rows(e.Row.Index))
+                dt_Tip.Rows.Remove(e.Row.DataBoundItem.Row)
                 e.Cancel = True
             Case MsgBoxResult.No
                 e.Cancel = True
