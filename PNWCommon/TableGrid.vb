@@ -254,6 +254,17 @@ Namespace CustomControls
             Return True
         End Function
 
+        ''' <summary>Mono keeps a disposed grid bound to its table's view, where it goes on to commit the
+        ''' new row that the next window's grid begins: the grid leaves its own new row, as leaving it does,
+        ''' and lets go of its data, as .NET's does.</summary>
+        Protected Overrides Sub Dispose(disposing As Boolean)
+            If disposing AndAlso NewRowEditing IsNot Nothing AndAlso DataSource IsNot Nothing Then
+                OnLeave(EventArgs.Empty)
+                DataSource = Nothing
+            End If
+            MyBase.Dispose(disposing)
+        End Sub
+
         Protected Overrides Sub OnLeave(e As EventArgs)
             Dim item = If(CurrentRow Is Nothing, Nothing, TryCast(CurrentRow.DataBoundItem, DataRowView))
             If NewRowEditing IsNot Nothing AndAlso item IsNot Nothing AndAlso item.IsNew AndAlso EndEdit() Then

@@ -325,6 +325,20 @@ Public Class ProfileTests
                                                End Sub)
         Assert.Empty(seen)
         Assert.Equal({"P1@50:9:User Defined", "P2@150:10:User Defined"}, modProfile.dt_profpoles.Rows.Cast(Of DataRow).Select(Function(r) $"{r("ID")}@{r("Distance")}:{r("HeightAG")}:{r("structure")}"))
+        ' the table closed on its new row, and Show tables' poles opened and closed: in the next table, onto
+        ' the new row, nothing typed, and back onto P1
+        Application.OpenForms.OfType(Of frmPoles)().Single().Close()
+        frm.ShowTablesToolStripMenuItem.PerformClick()
+        Application.OpenForms.OfType(Of frmTables)().Single().PolesToolStripMenuItem.PerformClick()
+        Application.OpenForms.OfType(Of frmTables)().Single().Close()
+        frm.PoleSummaryToolStripMenuItem.PerformClick()
+        Dim again = Application.OpenForms.OfType(Of frmPoles)().Single().dgPoles
+        Assert.Empty(Told(Sub()
+                              again.CurrentCell = again.Rows(again.NewRowIndex).Cells("id")
+                              again.CurrentCell = again.Rows(0).Cells("id")
+                          End Sub))
+        Assert.Equal({"P1", "P2", ""}, again.Rows.Cast(Of DataGridViewRow).Select(Function(r) $"{r.Cells("id").Value}"))
+        Assert.Equal(2, modProfile.dt_profpoles.Rows.Count)
     End Sub
 
     <Fact>

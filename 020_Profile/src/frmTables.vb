@@ -61,6 +61,12 @@ Public Class frmTables
         End Try
     End Sub
 
+    ''' <summary>Mono keeps the grid of a closed window bound to the table's view, where it goes on to
+    ''' commit the new row that the next window's grid begins: the grid lets go of its table.</summary>
+    Private Sub frmTables_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        Me.DataGridView1.DataSource = Nothing
+    End Sub
+
     Private Sub CctLabelsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CctLabelsToolStripMenuItem.Click
         Me.DataGridView1.DataSource = dt_cctLabels
         BkColour(Me.CctLabelsToolStripMenuItem)
