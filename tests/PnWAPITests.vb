@@ -72,15 +72,32 @@ Public Class PnWAPITests
                             frm.ToolStripComboBox1.SelectedItem = "Conductors"
                             frm.UnlockToolStripMenuItem.PerformClick()
                             TypeRow(frm.dgConds, "code", "KIWI", "name1", "Kiwi")
+                            ' a value refused in a new record is typed again, and the record goes on
+                            Dim g = frm.dgConds
+                            Dim typeTab = Sub(cell As String, text As String, key As Keys)
+                                              g.CurrentCell = g.Rows(If(cell = "code", g.NewRowIndex, g.CurrentCell.RowIndex)).Cells(cell)
+                                              g.BeginEdit(True)
+                                              g.EditingControl.Text = text
+                                              g.NotifyCurrentCellDirty(True)
+                                              KeyDown(g, key)
+                                          End Sub
+                            typeTab("code", "ZBAD", Keys.Tab)
+                            typeTab("name1", "Zbad", Keys.Tab)
+                            typeTab("strands", "abc", Keys.Tab)
+                            typeTab("strands", "12", Keys.Tab)
+                            typeTab("strdia_mm", "2.5", Keys.Enter)
+                            g.CurrentCell = g.Rows(1).Cells("name1")
                             frm.ToolStripComboBox1.SelectedItem = "Poles"
                             frm.UnlockToolStripMenuItem.PerformClick()
                             TypeRow(frm.dgConds, "code", "W9-4", "description", "Timber 9 m")
                         End Sub)
-        Assert.Empty(seen)
+        Assert.Equal({"Databases|abc is not a valid value for Int16."}, seen.Select(Function(x) x.Split(vbLf(0))(0)))
         Told(Sub() frm.Close(), Sub(d) Press(d, If(HasYes(d), "Yes", "OK")))
         Dim ds As New DataSet
         ds.ReadXml(PnWDB)
         Assert.Equal("Kiwi", ds.Tables("CONDUCT").Select("code='KIWI'").Single()("name1"))
+        Assert.Equal("12:2.5", ds.Tables("CONDUCT").Select("code='ZBAD'").Select(Function(r) $"{r("strands")}:{r("strdia_mm")}").Single())
+        Assert.Empty(ds.Tables("CONDUCT").Select("code IS NULL"))
         ' a new pole is round
         Assert.Equal("true", ds.Tables("Structures1").Select("code='W9-4'").Single()("geometry").ToString.ToLower)
     End Sub

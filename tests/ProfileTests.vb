@@ -454,6 +454,50 @@ Public Class ProfileTests
         ' the grid, bound again to P1's constructions, keeps its columns
         Assert.Equal(1, g.Rows.Count - 1)
         Assert.False(g.Columns("unique").Visible)
+        ' 11-TERM picked in the new row; an Attach Ht then typed into the first row with Enter goes into
+        ' that row alone, which the grid's sort moves below the other
+        Dim constructions = Function() modProfile.dt_constr.Rows.Cast(Of DataRow).Select(Function(r) $"{r("pole")}:{r("code")}:{r("attht")}").ToArray()
+        seen = Told(Sub()
+                        g.CurrentCell = g.Rows(g.NewRowIndex).Cells("construct")
+                        g.BeginEdit(True)
+                        g.EditingControl.Text = "11-TERM"
+                        g.NotifyCurrentCellDirty(True)
+                        g.CurrentCell = g.Rows(0).Cells("attht")
+                        g.BeginEdit(True)
+                        g.EditingControl.Text = "5"
+                        g.NotifyCurrentCellDirty(True)
+                        KeyDown(g, Keys.Enter)
+                    End Sub)
+        Assert.Empty(seen)
+        Assert.Equal({"P1:11-INT:5", "P1:11-TERM:10.5"}, constructions())
+        ' from the first row's Attach Ht, one click into the new row's Construction cell (the pointer
+        ' over it makes the cell edit on entry) makes the new row current and changes no row
+        Dim pointAt = Sub(col As String, row As Integer) GetType(DataGridView).GetMethod("OnCellMouseMove", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New DataGridViewCellMouseEventArgs(g.Columns(col).Index, row, 0, 0, New MouseEventArgs(MouseButtons.None, 0, 0, 0, 0))})
+        seen = Told(Sub()
+                        g.CurrentCell = g.Rows(0).Cells("attht")
+                        pointAt("construct", g.NewRowIndex)
+                        g.CurrentCell = g.Rows(g.NewRowIndex).Cells("construct")
+                    End Sub)
+        Assert.Empty(seen)
+        Assert.Equal({"P1:11-INT:5", "P1:11-TERM:10.5"}, constructions())
+        Assert.True(g.CurrentRow.IsNewRow)
+        ' then one click on the first row's Construction cell: the grid's own moves as the untyped new row
+        ' goes begin no edit in another row
+        seen = Told(Sub() g.CurrentCell = g.Rows(0).Cells("construct"))
+        Assert.Empty(seen)
+        Assert.Equal({"P1:11-INT:5", "P1:11-TERM:10.5"}, constructions())
+        ' an Attach Ht typed with Tab: the current cell stays with its row, which the sort moves
+        seen = Told(Sub()
+                        pointAt("attht", 0)
+                        g.CurrentCell = g.Rows(0).Cells("attht")
+                        g.BeginEdit(True)
+                        g.EditingControl.Text = "4"
+                        g.NotifyCurrentCellDirty(True)
+                        KeyDown(g, Keys.Tab)
+                    End Sub)
+        Assert.Empty(seen)
+        Assert.Equal({"P1:11-INT:5", "P1:11-TERM:4"}, constructions())
+        Assert.Equal("11-TERM", g.CurrentRow.Cells("code").Value)
     End Sub
 
     <Fact>
