@@ -213,7 +213,10 @@ Namespace CustomControls
                 ' A value that ends its edit in a sorted column can move its row: a move within the row follows it.
                 If rowIndex = row AndAlso item IsNot Nothing AndAlso Not item.IsNew AndAlso IsCurrentCellInEditMode Then
                     If Not EndEdit() Then Return False
-                    rowIndex = Rows.Cast(Of DataGridViewRow)().First(Function(r) TypeOf r.DataBoundItem Is DataRowView AndAlso CType(r.DataBoundItem, DataRowView).Row Is item.Row).Index
+                    Dim edited = Rows.Cast(Of DataGridViewRow)().FirstOrDefault(Function(r) TypeOf r.DataBoundItem Is DataRowView AndAlso CType(r.DataBoundItem, DataRowView).Row Is item.Row)
+                    ' A row that its value took out of the view leaves the current cell where Mono put it.
+                    If edited Is Nothing Then Return False
+                    rowIndex = edited.Index
                 End If
                 If row >= 0 AndAlso rowIndex >= 0 AndAlso rowIndex <> row Then
                     Dim col = CurrentCell.ColumnIndex

@@ -74,18 +74,11 @@ Public Class PnWAPITests
                             TypeRow(frm.dgConds, "code", "KIWI", "name1", "Kiwi")
                             ' a value refused in a new record is typed again, and the record goes on
                             Dim g = frm.dgConds
-                            Dim typeTab = Sub(cell As String, text As String, key As Keys)
-                                              g.CurrentCell = g.Rows(If(cell = "code", g.NewRowIndex, g.CurrentCell.RowIndex)).Cells(cell)
-                                              g.BeginEdit(True)
-                                              g.EditingControl.Text = text
-                                              g.NotifyCurrentCellDirty(True)
-                                              KeyDown(g, key)
-                                          End Sub
-                            typeTab("code", "ZBAD", Keys.Tab)
-                            typeTab("name1", "Zbad", Keys.Tab)
-                            typeTab("strands", "abc", Keys.Tab)
-                            typeTab("strands", "12", Keys.Tab)
-                            typeTab("strdia_mm", "2.5", Keys.Enter)
+                            TypeThenPress(g, g.NewRowIndex, "code", "ZBAD", Keys.Tab)
+                            TypeThenPress(g, g.CurrentCell.RowIndex, "name1", "Zbad", Keys.Tab)
+                            TypeThenPress(g, g.CurrentCell.RowIndex, "strands", "abc", Keys.Tab)
+                            TypeThenPress(g, g.CurrentCell.RowIndex, "strands", "12", Keys.Tab)
+                            TypeThenPress(g, g.CurrentCell.RowIndex, "strdia_mm", "2.5", Keys.Enter)
                             g.CurrentCell = g.Rows(1).Cells("name1")
                             frm.ToolStripComboBox1.SelectedItem = "Poles"
                             frm.UnlockToolStripMenuItem.PerformClick()

@@ -462,11 +462,7 @@ Public Class ProfileTests
                         g.BeginEdit(True)
                         g.EditingControl.Text = "11-TERM"
                         g.NotifyCurrentCellDirty(True)
-                        g.CurrentCell = g.Rows(0).Cells("attht")
-                        g.BeginEdit(True)
-                        g.EditingControl.Text = "5"
-                        g.NotifyCurrentCellDirty(True)
-                        KeyDown(g, Keys.Enter)
+                        TypeThenPress(g, 0, "attht", "5", Keys.Enter)
                     End Sub)
         Assert.Empty(seen)
         Assert.Equal({"P1:11-INT:5", "P1:11-TERM:10.5"}, constructions())
@@ -489,11 +485,7 @@ Public Class ProfileTests
         ' an Attach Ht typed with Tab: the current cell stays with its row, which the sort moves
         seen = Told(Sub()
                         pointAt("attht", 0)
-                        g.CurrentCell = g.Rows(0).Cells("attht")
-                        g.BeginEdit(True)
-                        g.EditingControl.Text = "4"
-                        g.NotifyCurrentCellDirty(True)
-                        KeyDown(g, Keys.Tab)
+                        TypeThenPress(g, 0, "attht", "4", Keys.Tab)
                     End Sub)
         Assert.Empty(seen)
         Assert.Equal({"P1:11-INT:5", "P1:11-TERM:4"}, constructions())

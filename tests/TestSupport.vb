@@ -66,6 +66,15 @@ Public Module Ui
         grid.CurrentCell = grid.Rows(grid.NewRowIndex).Cells(cellsAndTexts(0))
     End Sub
 
+    ''' <summary>Types a text into a cell and presses a key, as a user does.</summary>
+    Public Sub TypeThenPress(grid As DataGridView, row As Integer, cell As String, text As String, key As Keys)
+        grid.CurrentCell = grid.Rows(row).Cells(cell)
+        grid.BeginEdit(True)
+        grid.EditingControl.Text = text
+        grid.NotifyCurrentCellDirty(True)
+        KeyDown(grid, key)
+    End Sub
+
     ''' <summary>Presses a key in a grid that has the keyboard, as the keyboard does.</summary>
     Public Sub KeyDown(grid As DataGridView, key As Keys)
         GetType(DataGridView).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(grid, {New KeyEventArgs(key)})
