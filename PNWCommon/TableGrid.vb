@@ -86,8 +86,8 @@ Namespace CustomControls
         End Sub
 
         ''' <summary>Leaves the current row: a new row with nothing typed in is dropped, any other row is
-        ''' validated and committed. False when RowValidating cancels.</summary>
-        Private Function LeaveRow() As Boolean
+        ''' validated (unless <paramref name="validate"/> is False) and committed. False when RowValidating cancels.</summary>
+        Private Function LeaveRow(Optional validate As Boolean = True) As Boolean
             Dim item = TryCast(CurrentRow.DataBoundItem, DataRowView)
             Dim added = item IsNot Nothing AndAlso item.IsNew
             Dim was = busy
@@ -97,7 +97,7 @@ Namespace CustomControls
                     Manager.CancelCurrentEdit()
                 Else
                     Dim e As New DataGridViewCellCancelEventArgs(CurrentCell.ColumnIndex, CurrentCell.RowIndex)
-                    OnRowValidating(e)
+                    If validate Then OnRowValidating(e)
                     If e.Cancel Then Return False
                     Manager.EndCurrentEdit()
                 End If
@@ -262,18 +262,54 @@ Namespace CustomControls
             MyBase.OnDataError(displayErrorDialogIfNoHandler, e)
             ' Mono keeps the refused text with no keyboard in it: it is dropped, to be typed again.
             If NewRowEditing IsNot Nothing Then
-                CancelEdit()
+                CancelCellEdit()
                 Focus()
-                ' Mono then commits the row of the refused value: a new row typed in is left, as leaving it
-                ' commits it, so that it shows once and the next new row starts untyped.
+                ' Mono then commits the row of the refused value, even one that RowValidating refuses: a new
+                ' row is left, as leaving it commits or drops it, so that it shows once and the next new
+                ' row starts untyped.
                 Dim item = If(CurrentRow Is Nothing, Nothing, TryCast(CurrentRow.DataBoundItem, DataRowView))
-                If e.Context = DataGridViewDataErrorContexts.Commit AndAlso item IsNot Nothing AndAlso item.IsNew Then LeaveRow()
+                If e.Context = DataGridViewDataErrorContexts.Commit AndAlso item IsNot Nothing AndAlso item.IsNew AndAlso Not LeaveRow() Then LeaveRow(False)
             End If
         End Sub
 
+        ''' <summary>Ends the current cell's edit and drops what it typed, as Escape does. Mono's CancelEdit in
+        ''' the new row cancels its data row too and loses the current cell with it: here the cell's edit
+        ''' alone ends, and the new row counts as typed in only if it did before this edit.</summary>
+        Private Sub CancelCellEdit()
+            Dim item = If(CurrentRow Is Nothing, Nothing, TryCast(CurrentRow.DataBoundItem, DataRowView))
+            If item Is Nothing OrElse Not item.IsNew Then
+                CancelEdit()
+                Return
+            End If
+            typedInNewRow = typedBeforeEdit
+            Dim col = CurrentCell.ColumnIndex
+            Dim was = busy
+            busy = True
+            Try
+                ' With no new row to tell of, Mono's CancelEdit ends the cell's edit alone.
+                AllowUserToAddRows = False
+                CancelEdit()
+                ' A new row with nothing typed left in it is dropped, as leaving it does.
+                If Not typedInNewRow Then Manager.CancelCurrentEdit()
+                AllowUserToAddRows = True
+                If typedInNewRow Then Return
+                CurrentCell = Nothing
+            Finally
+                busy = was
+            End Try
+            ' The new row is the row to type in again, once Mono has done with the edit.
+            BeginInvoke(New Action(Sub() CurrentCell = Rows(NewRowIndex).Cells(col)))
+        End Sub
+
         ''' <summary>Mono's Delete key removes the selected rows without raising UserDeletingRow: here each
-        ''' selected row is offered to UserDeletingRow first, and only the rows not cancelled are removed.</summary>
+        ''' selected row is offered to UserDeletingRow first, and only the rows not cancelled are removed.
+        ''' Escape in an edit cancels it with CancelCellEdit, and the grid keeps the keyboard.</summary>
         Protected Overrides Function ProcessDataGridViewKey(e As KeyEventArgs) As Boolean
+            If NewRowEditing IsNot Nothing AndAlso e.KeyCode = Keys.Escape AndAlso IsCurrentCellInEditMode Then
+                CancelCellEdit()
+                Focus()
+                Return True
+            End If
             If NewRowEditing Is Nothing OrElse e.KeyCode <> Keys.Delete OrElse Not AllowUserToDeleteRows OrElse IsCurrentCellInEditMode Then Return MyBase.ProcessDataGridViewKey(e)
             ' A typed row the grid still holds open is committed first, as leaving it would.
             Dim item = If(CurrentRow Is Nothing, Nothing, TryCast(CurrentRow.DataBoundItem, DataRowView))

@@ -72,8 +72,11 @@ Public Class PnWAPITests
                             frm.ToolStripComboBox1.SelectedItem = "Conductors"
                             frm.UnlockToolStripMenuItem.PerformClick()
                             TypeRow(frm.dgConds, "code", "KIWI", "name1", "Kiwi")
-                            ' a value refused in a new record is typed again, and the record goes on
                             Dim g = frm.dgConds
+                            ' a value refused as a new record's first entry makes no record
+                            TypeThenPress(g, g.NewRowIndex, "strands", "abc", Keys.Enter)
+                            Application.DoEvents()
+                            ' a value refused in a new record is typed again, and the record goes on
                             TypeThenPress(g, g.NewRowIndex, "code", "ZBAD", Keys.Tab)
                             TypeThenPress(g, g.CurrentCell.RowIndex, "name1", "Zbad", Keys.Tab)
                             TypeThenPress(g, g.CurrentCell.RowIndex, "strands", "abc", Keys.Tab)

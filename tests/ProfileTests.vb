@@ -325,12 +325,14 @@ Public Class ProfileTests
                                                End Sub)
         Assert.Empty(seen)
         Assert.Equal({"P1@50:9:User Defined", "P2@150:10:User Defined"}, modProfile.dt_profpoles.Rows.Cast(Of DataRow).Select(Function(r) $"{r("ID")}@{r("Distance")}:{r("HeightAG")}:{r("structure")}"))
-        ' the table closed on its new row, and Show tables' poles opened and closed: in the next table, onto
-        ' the new row, nothing typed, and back onto P1
+        ' the table closed on its new row, and Show tables' poles opened and closed on its new row: in the next
+        ' table, onto the new row, nothing typed, and back onto P1
         Application.OpenForms.OfType(Of frmPoles)().Single().Close()
         frm.ShowTablesToolStripMenuItem.PerformClick()
-        Application.OpenForms.OfType(Of frmTables)().Single().PolesToolStripMenuItem.PerformClick()
-        Application.OpenForms.OfType(Of frmTables)().Single().Close()
+        Dim shown = Application.OpenForms.OfType(Of frmTables)().Single()
+        shown.PolesToolStripMenuItem.PerformClick()
+        shown.DataGridView1.CurrentCell = shown.DataGridView1.Rows(shown.DataGridView1.NewRowIndex).Cells("ID")
+        shown.Close()
         frm.PoleSummaryToolStripMenuItem.PerformClick()
         Dim again = Application.OpenForms.OfType(Of frmPoles)().Single().dgPoles
         Assert.Empty(Told(Sub()

@@ -150,11 +150,28 @@ Public Class TipLoadTests
     <Fact>
     Public Sub ACircuitTypedIntoTheNewRowLandsAsOneRow()
         Dim frm = NewForm("Maximum wind")
+        Dim g = frm.dgCcts
+        ' a refused first entry leaves the new row empty, and it takes the next one
+        Assert.Equal({"Tip Load|Data error in column 2"}, Told(Sub() TypeThenPress(g, g.NewRowIndex, "Angle", "abc", Keys.Enter)).Select(Function(s) s.Split(vbCr(0))(0)))
+        Application.DoEvents()
         Assert.Empty(Answering(Sub(d) Press(d, "OK"),
-                               Sub() TypeRow(frm.dgCcts, "Circuit ID", "C1", "Angle", "30", "Conductor", "MOON", "Num Conductors", "3",
+                               Sub() TypeRow(g, "Circuit ID", "C1", "Angle", "30", "Conductor", "MOON", "Num Conductors", "3",
                                              "Attach Ht", "10.5", "Span Length", "80", "vertical", "0", "tensvalue", "10")))
         Assert.Equal({"C1:30:MOON:3:10.5:80:80:80:%CBL:10"}, modMiscTipLd.dt_Tip.Rows.Cast(Of DataRow).Select(
                      Function(r) String.Join(":", {"Circuit ID", "Angle", "Conductor", "Num Conductors", "Attach Ht", "Span Length", "MES", "sectlen", "tenstype", "tensvalue"}.Select(Function(c) CStr(r(c))))))
+        ' Escape drops what was typed in the new row, and leaving it leaves no row
+        Assert.Empty(Told(Sub()
+                              TypeThenPress(g, g.NewRowIndex, "Circuit ID", "x", Keys.Escape)
+                              Application.DoEvents()
+                              g.CurrentCell = g.Rows(0).Cells("Circuit ID")
+                          End Sub))
+        ' a refused direction after a typed circuit ID: the row stays, shown once, to be corrected
+        Dim seen = Told(Sub()
+                            TypeThenPress(g, g.NewRowIndex, "Circuit ID", "C", Keys.Tab)
+                            TypeThenPress(g, g.CurrentCell.RowIndex, "Angle", "abc", Keys.Tab)
+                        End Sub)
+        Assert.StartsWith("Tip Load|Data error in column 2", seen(0))
+        Assert.Equal({"C1", "C", ""}, g.Rows.Cast(Of DataGridViewRow).Select(Function(r) $"{r.Cells("Circuit ID").Value}"))
         frm.Dispose()
     End Sub
 
