@@ -72,6 +72,13 @@ Namespace CustomControls
             End Get
         End Property
 
+        ''' <summary>The data row of the current row, if any.</summary>
+        Private ReadOnly Property CurrentItem As DataRowView
+            Get
+                Return TryCast(CurrentRow?.DataBoundItem, DataRowView)
+            End Get
+        End Property
+
         ''' <summary>Drops the second showing of a committed new row (each grid row shows the data row of its index).</summary>
         Private Sub DropRepeats()
             Dim was = busy
@@ -267,7 +274,7 @@ Namespace CustomControls
                 ' Mono then commits the row of the refused value, even one that RowValidating refuses: a new
                 ' row is left, as leaving it commits or drops it, so that it shows once and the next new
                 ' row starts untyped.
-                Dim item = If(CurrentRow Is Nothing, Nothing, TryCast(CurrentRow.DataBoundItem, DataRowView))
+                Dim item = CurrentItem
                 If e.Context = DataGridViewDataErrorContexts.Commit AndAlso item IsNot Nothing AndAlso item.IsNew AndAlso Not LeaveRow() Then LeaveRow(False)
             End If
         End Sub
@@ -276,7 +283,7 @@ Namespace CustomControls
         ''' the new row cancels its data row too and loses the current cell with it: here the cell's edit
         ''' alone ends, and the new row counts as typed in only if it did before this edit.</summary>
         Private Sub CancelCellEdit()
-            Dim item = If(CurrentRow Is Nothing, Nothing, TryCast(CurrentRow.DataBoundItem, DataRowView))
+            Dim item = CurrentItem
             If item Is Nothing OrElse Not item.IsNew Then
                 CancelEdit()
                 Return
@@ -312,7 +319,7 @@ Namespace CustomControls
             End If
             If NewRowEditing Is Nothing OrElse e.KeyCode <> Keys.Delete OrElse Not AllowUserToDeleteRows OrElse IsCurrentCellInEditMode Then Return MyBase.ProcessDataGridViewKey(e)
             ' A typed row the grid still holds open is committed first, as leaving it would.
-            Dim item = If(CurrentRow Is Nothing, Nothing, TryCast(CurrentRow.DataBoundItem, DataRowView))
+            Dim item = CurrentItem
             If item IsNot Nothing AndAlso item.IsNew AndAlso Not LeaveRow() Then Return True
             Dim doomed As New List(Of DataGridViewRow)
             For Each row As DataGridViewRow In SelectedRows
@@ -351,7 +358,7 @@ Namespace CustomControls
         End Sub
 
         Protected Overrides Sub OnLeave(e As EventArgs)
-            Dim item = If(CurrentRow Is Nothing, Nothing, TryCast(CurrentRow.DataBoundItem, DataRowView))
+            Dim item = CurrentItem
             If NewRowEditing IsNot Nothing AndAlso item IsNot Nothing AndAlso item.IsNew AndAlso EndEdit() Then
                 Dim left As New DataGridViewCellEventArgs(CurrentCell.ColumnIndex, CurrentCell.RowIndex)
                 If LeaveRow() Then OnRowValidated(left)
