@@ -5,7 +5,7 @@ Namespace CustomControls
 
     ''' <summary>
     ''' The grid of a table whose rows the user types in: the tip load's circuits, the profile's ground, poles,
-    ''' constructions and other objects, the databases window's tables and the sag-tension temperatures.
+    ''' constructions, other objects and Show tables, the databases window's tables and the sag-tension temperatures.
     ''' Mono 6.8's DataGridView, bound to a table, cannot take a typed row: entering its new row adds a
     ''' data row, and the move onto that row, coming from the new row, cancels it and adds another, so the
     ''' DataView commits the first one empty and the grid falls a row out of step; ending
@@ -53,7 +53,8 @@ Namespace CustomControls
         End Sub
 
         ''' <summary>Mono's move onto the first row of a grid bound again begins no edit: Mono leaves that edit
-        ''' open, with the text of the row it began in, over the rows of the next binding.</summary>
+        ''' open, with the text of the row it began in, over the rows of the next binding. As in .NET, the
+        ''' columns bound to fields that the new data lacks go.</summary>
         Public Shadows Property DataSource As Object
             Get
                 Return MyBase.DataSource
@@ -61,6 +62,12 @@ Namespace CustomControls
             Set(value As Object)
                 Dim mode = EditMode
                 If NewRowEditing IsNot Nothing Then EditMode = DataGridViewEditMode.EditProgrammatically
+                If NewRowEditing IsNot Nothing AndAlso value IsNot Nothing Then
+                    Dim fields = ListBindingHelper.GetListItemProperties(value)
+                    For Each col In Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.DataPropertyName <> "" AndAlso fields.Find(c.DataPropertyName, True) Is Nothing).ToList()
+                        Columns.Remove(col)
+                    Next
+                End If
                 MyBase.DataSource = value
                 EditMode = mode
             End Set
@@ -281,14 +288,15 @@ Namespace CustomControls
 
         ''' <summary>Ends the current cell's edit and drops what it typed, as Escape does. Mono's CancelEdit in
         ''' the new row cancels its data row too and loses the current cell with it: here the cell's edit
-        ''' alone ends, and the new row counts as typed in only if it did before this edit.</summary>
+        ''' alone ends, and the new row counts as typed in only if it did before this edit. Out of an edit,
+        ''' a new row is dropped whole, as Escape does there in .NET.</summary>
         Private Sub CancelCellEdit()
             Dim item = CurrentItem
             If item Is Nothing OrElse Not item.IsNew Then
                 CancelEdit()
                 Return
             End If
-            typedInNewRow = typedBeforeEdit
+            typedInNewRow = typedBeforeEdit AndAlso IsCurrentCellInEditMode
             Dim col = CurrentCell.ColumnIndex
             Dim was = busy
             busy = True
@@ -310,9 +318,9 @@ Namespace CustomControls
 
         ''' <summary>Mono's Delete key removes the selected rows without raising UserDeletingRow: here each
         ''' selected row is offered to UserDeletingRow first, and only the rows not cancelled are removed.
-        ''' Escape in an edit cancels it with CancelCellEdit, and the grid keeps the keyboard.</summary>
+        ''' Escape in an edit, or in a new row, cancels it with CancelCellEdit, and the grid keeps the keyboard.</summary>
         Protected Overrides Function ProcessDataGridViewKey(e As KeyEventArgs) As Boolean
-            If NewRowEditing IsNot Nothing AndAlso e.KeyCode = Keys.Escape AndAlso IsCurrentCellInEditMode Then
+            If NewRowEditing IsNot Nothing AndAlso e.KeyCode = Keys.Escape AndAlso (IsCurrentCellInEditMode OrElse (CurrentItem IsNot Nothing AndAlso CurrentItem.IsNew)) Then
                 CancelCellEdit()
                 Focus()
                 Return True

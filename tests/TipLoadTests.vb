@@ -165,6 +165,14 @@ Public Class TipLoadTests
                               Application.DoEvents()
                               g.CurrentCell = g.Rows(0).Cells("Circuit ID")
                           End Sub))
+        ' a second Escape, out of the edit, drops the typed new row, and the new row is current again
+        TypeThenPress(g, g.NewRowIndex, "Circuit ID", "C", Keys.Tab)
+        TypeThenPress(g, g.CurrentCell.RowIndex, "Angle", "30", Keys.Escape)
+        KeyDown(g, Keys.Escape)
+        Application.DoEvents()
+        Assert.Equal({"C1", ""}, g.Rows.Cast(Of DataGridViewRow).Select(Function(r) $"{r.Cells("Circuit ID").Value}"))
+        Assert.Equal(1, modMiscTipLd.dt_Tip.Rows.Count)
+        Assert.True(g.CurrentRow.IsNewRow)
         ' a refused direction after a typed circuit ID: the row stays, shown once, to be corrected
         Dim seen = Told(Sub()
                             TypeThenPress(g, g.NewRowIndex, "Circuit ID", "C", Keys.Tab)
@@ -191,6 +199,16 @@ Public Class TipLoadTests
                   Sub() GetType(DataGridView).GetMethod("OnCellDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New DataGridViewCellEventArgs(g.CurrentCell.ColumnIndex, 0)}))
         g.CurrentCell = g.Rows(0).Cells("Angle")              ' one click elsewhere
         Assert.Equal("MOON", modMiscTipLd.dt_Tip.Rows(0)("Conductor"))
+        ' a double click on a blank direction leaves it to be typed in, with no data-error box
+        g.CurrentCell = g.Rows(0).Cells("Circuit ID")
+        modMiscTipLd.dt_Tip.Rows(0)("Angle") = DBNull.Value
+        g.CurrentCell = g.Rows(0).Cells("Angle")
+        g.BeginEdit(True)
+        Assert.Empty(Told(Sub() GetType(DataGridView).GetMethod("OnCellDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New DataGridViewCellEventArgs(g.CurrentCell.ColumnIndex, 0)})))
+        g.EditingControl.Text = "30"
+        g.NotifyCurrentCellDirty(True)
+        g.EndEdit()
+        Assert.Equal(30, CInt(modMiscTipLd.dt_Tip.Rows(0)("Angle")))
         frm.Dispose()
     End Sub
 

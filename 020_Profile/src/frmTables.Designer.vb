@@ -22,7 +22,7 @@ Partial Class frmTables
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.DataGridView1 = New System.Windows.Forms.DataGridView()
+        Me.DataGridView1 = New CustomControls.TableGrid()
         Me.MenuStrip1 = New System.Windows.Forms.MenuStrip()
         Me.GroundlineToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.PolesToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -113,7 +113,7 @@ Partial Class frmTables
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents DataGridView1 As System.Windows.Forms.DataGridView
+    Friend WithEvents DataGridView1 As CustomControls.TableGrid
     Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
     Friend WithEvents GroundlineToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents PolesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem

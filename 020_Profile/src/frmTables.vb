@@ -61,16 +61,6 @@ Public Class frmTables
         End Try
     End Sub
 
-    ''' <summary>Mono keeps the grid of a closed window bound to the table's view, where it goes on to
-    ''' commit the new row that the next window's grid begins: the grid lets go of its table. Letting go,
-    ''' Mono's grid commits the row it began for its own new row: that row is dropped, as leaving it does.</summary>
-    Private Sub frmTables_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
-        Dim item = TryCast(Me.DataGridView1.CurrentRow?.DataBoundItem, DataRowView)
-        Me.DataGridView1.AllowUserToAddRows = False
-        Me.DataGridView1.DataSource = Nothing
-        If item IsNot Nothing AndAlso item.IsNew Then item.CancelEdit()
-    End Sub
-
     Private Sub CctLabelsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CctLabelsToolStripMenuItem.Click
         Me.DataGridView1.DataSource = dt_cctLabels
         BkColour(Me.CctLabelsToolStripMenuItem)

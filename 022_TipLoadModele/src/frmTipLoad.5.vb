@@ -93,23 +93,25 @@ Partial Public Class frmTipLoad
                 MsgBox("Enter a Circuit ID or Direction first", MsgBoxStyle.Information, "Conductor")
                 Exit Sub
             End If
-            ' The double click leaves the cell in edit mode; ended first, its editor cannot write
-            ' the old text back over the value chosen below.
-            dgCcts.EndEdit()
+            ' The double click leaves the cell in edit mode; a cell whose value is chosen below ends
+            ' it first, so that its editor cannot write the old text back over that value.
             Select Case str 'this is tne col header title, which must match TlTbView data column
                 Case "conductor"
+                    dgCcts.EndEdit()
                     s = api.SelCond()
                     If s.Length > 0 Then
                         dgCcts(e.ColumnIndex, e.RowIndex).Value = s
                         dgCcts("Conductor", e.RowIndex).Value = dgCcts("Conductor", e.RowIndex).Value.ToString.ToUpper
                     End If
                 Case "Attach Ht"
+                    dgCcts.EndEdit()
                     f = New frmAttHt
                     f.PoleHt = txtHt.ToSingle
                     f.ShowDialog()
                     ' The dialog's result is written back however the dialog was closed.
                     dgCcts(e.ColumnIndex, e.RowIndex).Value = f.RetVal
                 Case "MES"
+                    dgCcts.EndEdit()
                     f2 = New LoadMESform.frmMESfromSag
                     f2.ShowDialog()
                     dgCcts(e.ColumnIndex, e.RowIndex).Value = f2.MES
