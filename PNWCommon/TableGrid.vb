@@ -61,12 +61,14 @@ Namespace CustomControls
             End Get
             Set(value As Object)
                 Dim mode = EditMode
-                If NewRowEditing IsNot Nothing Then EditMode = DataGridViewEditMode.EditProgrammatically
-                If NewRowEditing IsNot Nothing AndAlso value IsNot Nothing Then
-                    Dim fields = ListBindingHelper.GetListItemProperties(value)
-                    For Each col In Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.DataPropertyName <> "" AndAlso fields.Find(c.DataPropertyName, True) Is Nothing).ToList()
-                        Columns.Remove(col)
-                    Next
+                If NewRowEditing IsNot Nothing Then
+                    EditMode = DataGridViewEditMode.EditProgrammatically
+                    If value IsNot Nothing Then
+                        Dim fields = ListBindingHelper.GetListItemProperties(value)
+                        For Each col In Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.DataPropertyName <> "" AndAlso fields.Find(c.DataPropertyName, True) Is Nothing).ToList()
+                            Columns.Remove(col)
+                        Next
+                    End If
                 End If
                 MyBase.DataSource = value
                 EditMode = mode
@@ -320,7 +322,7 @@ Namespace CustomControls
         ''' selected row is offered to UserDeletingRow first, and only the rows not cancelled are removed.
         ''' Escape in an edit, or in a new row, cancels it with CancelCellEdit, and the grid keeps the keyboard.</summary>
         Protected Overrides Function ProcessDataGridViewKey(e As KeyEventArgs) As Boolean
-            If NewRowEditing IsNot Nothing AndAlso e.KeyCode = Keys.Escape AndAlso (IsCurrentCellInEditMode OrElse (CurrentItem IsNot Nothing AndAlso CurrentItem.IsNew)) Then
+            If NewRowEditing IsNot Nothing AndAlso e.KeyCode = Keys.Escape AndAlso (IsCurrentCellInEditMode OrElse If(CurrentItem?.IsNew, False)) Then
                 CancelCellEdit()
                 Focus()
                 Return True

@@ -330,17 +330,17 @@ Public Class ProfileTests
         Application.OpenForms.OfType(Of frmPoles)().Single().Close()
         frm.ShowTablesToolStripMenuItem.PerformClick()
         Dim shown = Application.OpenForms.OfType(Of frmTables)().Single()
+        Dim sg = shown.DataGridView1
         shown.GroundlineToolStripMenuItem.PerformClick()
         shown.PolesToolStripMenuItem.PerformClick()
-        Assert.Equal(modProfile.dt_profpoles.Columns.Count, shown.DataGridView1.Columns.Count)
+        Assert.Equal(modProfile.dt_profpoles.Columns.Count, sg.Columns.Count)
         ' onto its new row and back onto P1 while it stays open: no row is made
-        Dim sg = shown.DataGridView1
         Assert.Empty(Told(Sub()
                               sg.CurrentCell = sg.Rows(sg.NewRowIndex).Cells("ID")
                               sg.CurrentCell = sg.Rows(0).Cells("ID")
                           End Sub))
         Assert.Equal(2, modProfile.dt_profpoles.Rows.Count)
-        shown.DataGridView1.CurrentCell = shown.DataGridView1.Rows(shown.DataGridView1.NewRowIndex).Cells("ID")
+        sg.CurrentCell = sg.Rows(sg.NewRowIndex).Cells("ID")
         shown.Close()
         frm.PoleSummaryToolStripMenuItem.PerformClick()
         Dim again = Application.OpenForms.OfType(Of frmPoles)().Single().dgPoles

@@ -188,6 +188,7 @@ Public Class TipLoadTests
         Dim frm = NewForm("Maximum wind")
         AddCct("A", 0, "BANANA", 3, 10.5, 80, 10)
         Dim g = frm.dgCcts
+        Dim doubleClick = Sub() GetType(DataGridView).GetMethod("OnCellDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New DataGridViewCellEventArgs(g.CurrentCell.ColumnIndex, g.CurrentCell.RowIndex)})
         ' the double click leaves the cell in edit mode; MOON is picked and Use pressed
         g.CurrentCell = g.Rows(0).Cells("Conductor")
         g.BeginEdit(True)
@@ -196,7 +197,7 @@ Public Class TipLoadTests
                       list.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("code").Value) = "MOON").Selected = True
                       Press(d, "Use")
                   End Sub,
-                  Sub() GetType(DataGridView).GetMethod("OnCellDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New DataGridViewCellEventArgs(g.CurrentCell.ColumnIndex, 0)}))
+                  doubleClick)
         g.CurrentCell = g.Rows(0).Cells("Angle")              ' one click elsewhere
         Assert.Equal("MOON", modMiscTipLd.dt_Tip.Rows(0)("Conductor"))
         ' a double click on a blank direction leaves it to be typed in, with no data-error box
@@ -204,7 +205,7 @@ Public Class TipLoadTests
         modMiscTipLd.dt_Tip.Rows(0)("Angle") = DBNull.Value
         g.CurrentCell = g.Rows(0).Cells("Angle")
         g.BeginEdit(True)
-        Assert.Empty(Told(Sub() GetType(DataGridView).GetMethod("OnCellDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New DataGridViewCellEventArgs(g.CurrentCell.ColumnIndex, 0)})))
+        Assert.Empty(Told(doubleClick))
         g.EditingControl.Text = "30"
         g.NotifyCurrentCellDirty(True)
         g.EndEdit()
