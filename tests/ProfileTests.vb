@@ -340,6 +340,15 @@ Public Class ProfileTests
                               sg.CurrentCell = sg.Rows(0).Cells("ID")
                           End Sub))
         Assert.Equal(2, modProfile.dt_profpoles.Rows.Count)
+        ' scrolled to the poles' last column, then seg Attpts, of fewer columns: the grid draws them
+        Dim thrown As Exception = Nothing
+        Dim onThrown As Threading.ThreadExceptionEventHandler = Sub(s, e) thrown = e.Exception
+        AddHandler Application.ThreadException, onThrown
+        sg.CurrentCell = sg.Rows(0).Cells(sg.Columns.Count - 1)
+        shown.SegAttptsToolStripMenuItem.PerformClick()
+        RemoveHandler Application.ThreadException, onThrown
+        Assert.Null(thrown)
+        shown.PolesToolStripMenuItem.PerformClick()
         sg.CurrentCell = sg.Rows(sg.NewRowIndex).Cells("ID")
         shown.Close()
         frm.PoleSummaryToolStripMenuItem.PerformClick()
@@ -387,6 +396,22 @@ Public Class ProfileTests
         Dim pf = Application.OpenForms.OfType(Of frmPoles)().Single()
         ImportThrough("poles with constructions", Route())
         Assert.Equal({"P1:W12.5-8", "P2:W12.5-8", "P3:W12.5-8", "P4:W12.5-8"}, modProfile.dt_profpoles.Rows.Cast(Of DataRow).Select(Function(r) $"{r("ID")}:{r("structure")}"))
+        ' each pole's type list opens on its own type and, left without a pick, changes nothing in the pole
+        Dim poles = Function() modProfile.dt_profpoles.Rows.Cast(Of DataRow).Select(Function(r) $"{r("structure")}:{r("HeightAG")}:{r("Length")}:{r("Sunk")}:{r("diam")}").ToArray()
+        Dim opened As New List(Of String)
+        Dim visit = Sub(openList As Boolean)
+                        For row = 0 To 3
+                            pf.dgPoles.CurrentCell = pf.dgPoles.Rows(row).Cells("pole type")
+                            If openList Then pf.dgPoles.BeginEdit(True) : opened.Add(pf.dgPoles.EditingControl.Text)
+                            pf.dgPoles.CurrentCell = pf.dgPoles.Rows(row).Cells("id")
+                        Next
+                        pf.dgPoles.CurrentCell = pf.dgPoles.Rows(0).Cells("id")
+                    End Sub
+        Assert.Empty(Told(Sub() visit(False)))
+        Dim shown = poles()
+        Assert.Empty(Told(Sub() visit(True)))
+        Assert.Equal({"W12.5-8", "W12.5-8", "W12.5-8", "W12.5-8"}, opened)
+        Assert.Equal(shown, poles())
         pf.TabControl1.SelectedIndex = 1
         Dim seen = Told(Sub() pf.BindingNavigatorMoveNextItem.PerformClick())
         Assert.Empty(seen)
