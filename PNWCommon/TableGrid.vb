@@ -48,7 +48,8 @@ Namespace CustomControls
         ''' <summary>The row whose edited cell is being committed: its value waits in the row until the cell's
         ''' edit has ended.</summary>
         Private committing As DataRowView
-        ''' <summary>The value of the list cell in edit, and its item in the list, as the edit began; Nothing when no such cell is in edit.</summary>
+        ''' <summary>The value of a list cell whose items come from a table, and its item in the list, as the edit
+        ''' that showed the list began; Nothing when the last editor shown was no such list.</summary>
         Private listValue As Object
         Private listIndex As Integer
 
