@@ -408,10 +408,10 @@ Public Class ProfileTests
                         pf.dgPoles.CurrentCell = pf.dgPoles.Rows(0).Cells("id")
                     End Sub
         Assert.Empty(Told(Sub() visit(False)))
-        Dim shown = poles()
+        Dim visited = poles()
         Assert.Empty(Told(Sub() visit(True)))
         Assert.Equal({"W12.5-8", "W12.5-8", "W12.5-8", "W12.5-8"}, opened)
-        Assert.Equal(shown, poles())
+        Assert.Equal(visited, poles())
         pf.TabControl1.SelectedIndex = 1
         Dim seen = Told(Sub() pf.BindingNavigatorMoveNextItem.PerformClick())
         Assert.Empty(seen)
