@@ -210,6 +210,14 @@ Public Class TipLoadTests
         g.NotifyCurrentCellDirty(True)
         g.EndEdit()
         Assert.Equal(30, CInt(modMiscTipLd.dt_Tip.Rows(0)("Angle")))
+        ' a double click on the new row's Span, nothing typed, then a click on A: no data-error box, and no row
+        Assert.Empty(Told(Sub()
+                              ClickCell(g, g.NewRowIndex, "Span Length")
+                              g.BeginEdit(True)
+                              doubleClick()
+                              ClickCell(g, 0, "Circuit ID")
+                          End Sub))
+        Assert.Equal(1, modMiscTipLd.dt_Tip.Rows.Count)
         frm.Dispose()
     End Sub
 
