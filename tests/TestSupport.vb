@@ -80,7 +80,8 @@ Public Module Ui
         GetType(DataGridView).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(grid, {New KeyEventArgs(key)})
     End Sub
 
-    ''' <summary>One click on a cell, as the mouse gives it: the grid ends the edit in hand, then moves.</summary>
+    ''' <summary>One click on a cell (a column header at row -1), as the mouse gives it: the grid ends the edit
+    ''' in hand, then moves.</summary>
     Public Sub ClickCell(grid As DataGridView, row As Integer, cell As String)
         Dim at = grid.GetCellDisplayRectangle(grid.Columns(cell).Index, row, False)
         Dim click = {New MouseEventArgs(MouseButtons.Left, 1, at.X + 5, at.Y + 5, 0)}

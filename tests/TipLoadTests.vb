@@ -61,15 +61,6 @@ Public Class TipLoadTests
         Assert.Empty(seen)
     End Sub
 
-    ''' <summary>One click on a column header, as a user sorts a grid.</summary>
-    Private Shared Sub ClickHeader(g As DataGridView, column As String)
-        Dim header = g.GetCellDisplayRectangle(g.Columns(column).Index, -1, False)
-        Dim click = {New MouseEventArgs(MouseButtons.Left, 1, header.X + 5, header.Y + 5, 0)}
-        For Each m In {"OnMouseDown", "OnMouseUp", "OnMouseClick"}
-            GetType(DataGridView).GetMethod(m, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, click)
-        Next
-    End Sub
-
     Private Shared Function Result(load As String, key As String) As Object
         Return CType(modMiscTipLd.dictResults(load), Dictionary(Of String, Object))(key)
     End Function
@@ -260,8 +251,8 @@ Public Class TipLoadTests
         AddCct("B", 90, "MOON", 3, 9.5, 60, 20)
         Dim g = frm.dgCcts
         ' the Direction header clicked twice: B above A
-        ClickHeader(g, "Angle")
-        ClickHeader(g, "Angle")
+        ClickCell(g, -1, "Angle")
+        ClickCell(g, -1, "Angle")
         Dim yes = Sub(d As Form) Press(d, If(AllControls(d).Any(Function(c) c.Text = "Yes"), "Yes", "OK"))
         ' A, shown last, selected and deleted
         g.CurrentCell = g.Rows(1).Cells("Circuit ID")
@@ -311,7 +302,7 @@ Public Class TipLoadTests
         AddCct("B", 90, "MOON", 3, 9.5, 60, 20)
         Dim html = Calc(frm)
         ' one click on the "Load" header
-        ClickHeader(frm.dgLoads, "loadname")
+        ClickCell(frm.dgLoads, -1, "loadname")
         Assert.Equal(html, Calc(frm))
         frm.Dispose()
     End Sub
