@@ -181,14 +181,16 @@ Namespace CustomControls
         End Sub
 
         Protected Overrides Sub OnCellValueChanged(e As DataGridViewCellEventArgs)
+            ' The value comes from ending this cell's edit.
+            Dim fromEdit = IsCurrentCellInEditMode AndAlso CurrentCellAddress = New Point(e.ColumnIndex, e.RowIndex)
             ' A list cell left without a pick keeps its value, as in .NET: Mono writes the list's text back
             ' (a blank as "") and tells of a change, which goes no further.
-            If listValue IsNot Nothing AndAlso IsCurrentCellInEditMode AndAlso CurrentCellAddress = New Point(e.ColumnIndex, e.RowIndex) AndAlso TypeOf CurrentCell Is DataGridViewComboBoxCell AndAlso CType(EditingControl, ComboBox).SelectedIndex = listIndex Then
+            If listValue IsNot Nothing AndAlso fromEdit AndAlso TypeOf CurrentCell Is DataGridViewComboBoxCell AndAlso CType(EditingControl, ComboBox).SelectedIndex = listIndex Then
                 CType(Rows(e.RowIndex).DataBoundItem, DataRowView)(Columns(e.ColumnIndex).DataPropertyName) = listValue
                 Return
             End If
             ' An empty text that ends its edit in the new row is no change, as in .NET, where the cell is not dirty.
-            If NewRowEditing IsNot Nothing AndAlso e.RowIndex = NewRowIndex AndAlso IsCurrentCellInEditMode AndAlso CurrentCellAddress = New Point(e.ColumnIndex, e.RowIndex) AndAlso "".Equals(EditingControl?.Text) Then Return
+            If NewRowEditing IsNot Nothing AndAlso e.RowIndex = NewRowIndex AndAlso fromEdit AndAlso "".Equals(EditingControl?.Text) Then Return
             If NewRowEditing IsNot Nothing AndAlso typedInNewRow AndAlso e.RowIndex >= 0 AndAlso e.RowIndex = NewRowIndex AndAlso Rows(e.RowIndex).DataBoundItem IsNot Nothing Then
                 ' Mono reads the cells of the new row as empty: as in .NET, a new row that the user gives
                 ' a value is a row of the grid, over a fresh new row, as ending its edit makes it.

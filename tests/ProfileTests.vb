@@ -222,8 +222,7 @@ Public Class ProfileTests
                                                    TypeRow(o.DataGridView1, "ID", "O2", "Distance", "250", "HeightAG", "7")
                                                    ' a double click into the new row's ID, nothing typed, then a click on O1: no row, and O1 current
                                                    Dim g = o.DataGridView1
-                                                   ClickCell(g, g.NewRowIndex, "ID")
-                                                   g.BeginEdit(True)
+                                                   DoubleClickCell(g, g.NewRowIndex, "ID")
                                                    ClickCell(g, 0, "ID")
                                                    Assert.Equal({"O1", "O2", ""}, g.Rows.Cast(Of DataGridViewRow).Select(Function(r) $"{r.Cells("ID").Value}"))
                                                    Assert.Equal(0, g.CurrentCell.RowIndex)
@@ -368,9 +367,7 @@ Public Class ProfileTests
         Assert.Equal(2, modProfile.dt_profpoles.Rows.Count)
         ' a double click into the new row's Chainage, its window closed with nothing chosen, then a click on P1: no box, and no row
         Assert.Empty(Told(Sub()
-                              ClickCell(again, again.NewRowIndex, "distance")
-                              again.BeginEdit(True)
-                              GetType(DataGridView).GetMethod("OnCellDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(again, {New DataGridViewCellEventArgs(again.CurrentCell.ColumnIndex, again.NewRowIndex)})
+                              DoubleClickCell(again, again.NewRowIndex, "distance")
                               ClickCell(again, 0, "id")
                           End Sub, Sub(d) d.Close()))
         Assert.Equal({"P1", "P2", ""}, again.Rows.Cast(Of DataGridViewRow).Select(Function(r) $"{r.Cells("id").Value}"))
@@ -430,8 +427,7 @@ Public Class ProfileTests
         Assert.Equal(visited, poles())
         ' the new row's list opens on the User Defined that the new row is given, and left without a pick makes no row
         Assert.Empty(Told(Sub()
-                              ClickCell(pf.dgPoles, pf.dgPoles.NewRowIndex, "pole type")
-                              pf.dgPoles.BeginEdit(True)
+                              DoubleClickCell(pf.dgPoles, pf.dgPoles.NewRowIndex, "pole type")
                               opened.Add(pf.dgPoles.EditingControl.Text)
                               ClickCell(pf.dgPoles, 0, "id")
                           End Sub))

@@ -90,6 +90,13 @@ Public Module Ui
         Next
     End Sub
 
+    ''' <summary>A double click on a cell, as the mouse gives it: a click, then the cell's edit and the grid's CellDoubleClick.</summary>
+    Public Sub DoubleClickCell(grid As DataGridView, row As Integer, cell As String)
+        ClickCell(grid, row, cell)
+        grid.BeginEdit(True)
+        GetType(DataGridView).GetMethod("OnCellDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(grid, {New DataGridViewCellEventArgs(grid.CurrentCell.ColumnIndex, grid.CurrentCell.RowIndex)})
+    End Sub
+
     Public Function AllControls(c As Control) As IEnumerable(Of Control)
         Dim list As New List(Of Control)
         For Each child As Control In c.Controls

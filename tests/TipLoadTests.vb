@@ -203,9 +203,7 @@ Public Class TipLoadTests
         Assert.Equal(30, CInt(modMiscTipLd.dt_Tip.Rows(0)("Angle")))
         ' a double click on the new row's Span, nothing typed, then a click on A: no data-error box, and no row
         Assert.Empty(Told(Sub()
-                              ClickCell(g, g.NewRowIndex, "Span Length")
-                              g.BeginEdit(True)
-                              doubleClick()
+                              DoubleClickCell(g, g.NewRowIndex, "Span Length")
                               ClickCell(g, 0, "Circuit ID")
                           End Sub))
         Assert.Equal(1, modMiscTipLd.dt_Tip.Rows.Count)
