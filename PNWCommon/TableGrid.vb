@@ -277,8 +277,10 @@ Namespace CustomControls
         Protected Overrides Function SetCurrentCellAddressCore(columnIndex As Integer, rowIndex As Integer, setAnchorCellAddress As Boolean, validateCurrentCell As Boolean, throughMouseClick As Boolean) As Boolean
             If NewRowEditing IsNot Nothing AndAlso Not busy Then
                 If skipMove Then
+                    ' Refused, so that Mono scrolls no rows to the fresh new row: under a click, the rows stay
+                    ' where they were until the cell clicked is found.
                     skipMove = False
-                    Return True
+                    Return False
                 End If
                 If entering AndAlso rowIndex <> NewRowIndex Then Return False
                 Dim row = If(CurrentCell Is Nothing, -1, CurrentCell.RowIndex)
@@ -421,20 +423,27 @@ Namespace CustomControls
         ''' and lets go of its data, as .NET's does.</summary>
         Protected Overrides Sub Dispose(disposing As Boolean)
             If disposing AndAlso NewRowEditing IsNot Nothing AndAlso DataSource IsNot Nothing Then
-                OnLeave(EventArgs.Empty)
+                If If(CurrentItem?.IsNew, False) Then LeaveGrid()
                 DataSource = Nothing
             End If
             MyBase.Dispose(disposing)
         End Sub
 
-        Protected Overrides Sub OnLeave(e As EventArgs)
-            Dim item = CurrentItem
-            If NewRowEditing IsNot Nothing AndAlso item IsNot Nothing AndAlso item.IsNew AndAlso EndEdit() Then
-                Dim left As New DataGridViewCellEventArgs(CurrentCell.ColumnIndex, CurrentCell.RowIndex)
-                If LeaveRow() Then OnRowValidated(left)
-            End If
-            MyBase.OnLeave(e)
+        ''' <summary>As .NET's grid, the grid left for another control of its window checks its current row
+        ''' (RowValidating, then RowValidated) and commits it; a cancel keeps the focus in the grid.</summary>
+        Protected Overrides Sub OnValidating(e As ComponentModel.CancelEventArgs)
+            If NewRowEditing IsNot Nothing AndAlso CurrentItem IsNot Nothing Then e.Cancel = Not LeaveGrid()
+            MyBase.OnValidating(e)
         End Sub
+
+        ''' <summary>Leaves the current row as leaving the grid does. False when the edit or RowValidating refuses.</summary>
+        Private Function LeaveGrid() As Boolean
+            If Not EndEdit() Then Return False
+            Dim left As New DataGridViewCellEventArgs(CurrentCell.ColumnIndex, CurrentCell.RowIndex)
+            If Not LeaveRow() Then Return False
+            OnRowValidated(left)
+            Return True
+        End Function
     End Class
 
 End Namespace

@@ -166,6 +166,14 @@ Public Class StressStrainTests
         Dim frm = Open()
         Try
             frm.TabControl1.SelectedTab = frm.TabPage2
+            ' the temperatures scrolled down by the wheel, a double click into the new row's temperature, nothing
+            ' typed, then a click on 212: the click lands there, and no row is added
+            Dim g = frm.dgTemps
+            GetType(DataGridView).GetMethod("OnMouseWheel", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New MouseEventArgs(MouseButtons.None, 0, 5, 50, -120)})
+            DoubleClickCell(g, g.NewRowIndex, "temp")
+            ClickCell(g, 6, "temp")
+            Assert.Equal("212", $"{g.CurrentCell.Value}")
+            Assert.Equal({"0", "30", "60", "90", "120", "167", "212", ""}, g.Rows.Cast(Of DataGridViewRow).Select(Function(r) $"{r.Cells("temp").Value}"))
             Dim limits = DirectCast(frm.dgLoadings.DataSource, DataTable)
             limits.Rows(0)("limit") = 55
             Assert.Empty(Told(Sub() frm.btnSaveLoadings.PerformClick(), Choose("light55.xml")))

@@ -97,6 +97,13 @@ Public Module Ui
         GetType(DataGridView).GetMethod("OnCellDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(grid, {New DataGridViewCellEventArgs(grid.CurrentCell.ColumnIndex, grid.CurrentCell.RowIndex)})
     End Sub
 
+    ''' <summary>A click on a button, as the mouse gives it: pressed (the button takes the focus), then let go.</summary>
+    Public Sub ClickButton(btn As Button)
+        For Each msg In {&H201, &H202}  ' WM_LBUTTONDOWN, WM_LBUTTONUP
+            GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(btn, {Message.Create(btn.Handle, msg, New IntPtr(If(msg = &H201, 1, 0)), New IntPtr(5 << 16 Or 5))})
+        Next
+    End Sub
+
     Public Function AllControls(c As Control) As IEnumerable(Of Control)
         Dim list As New List(Of Control)
         For Each child As Control In c.Controls

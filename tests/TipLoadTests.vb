@@ -139,6 +139,32 @@ Public Class TipLoadTests
     End Sub
 
     <Fact>
+    Public Sub CalculateClickedFromACircuitWithABlankValueIsRefusedAndTheGridKeepsTheFocus()
+        Dim frm = NewForm("Maximum wind")
+        AddCct("A", 0, "MARS", 3, 10.5, 80, 10)
+        Dim g = frm.dgCcts
+        Dim full = Calc(frm)
+        ' A's direction cleared in the grid, then Calculate: the grid, left for the button, refuses the row,
+        ' keeps the focus, and nothing is computed
+        g.Focus()
+        Dim seen = Told(Sub()
+                            TypeThenPress(g, 0, "Angle", "", Keys.Tab)
+                            ClickButton(frm.btnCalc)
+                        End Sub)
+        Assert.Equal({"Tipload|Blank value in this row. Correct before proceeding."}, seen)
+        Assert.Same(g, frm.ActiveControl)
+        Assert.Equal(full, frm.HtmlPanel1.Text)
+        ' 0 typed back: the first click computes A again
+        Assert.Empty(Told(Sub()
+                              TypeThenPress(g, 0, "Angle", "0", Keys.Tab)
+                              frm.HtmlPanel1.Text = ""
+                              ClickButton(frm.btnCalc)
+                          End Sub))
+        Assert.Equal(full, frm.HtmlPanel1.Text)
+        frm.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub ACircuitTypedIntoTheNewRowLandsAsOneRow()
         Dim frm = NewForm("Maximum wind")
         Dim g = frm.dgCcts
@@ -219,7 +245,7 @@ Public Class TipLoadTests
         g.BeginEdit(True)
         Dim seen = Told(Sub()
                             GetType(DataGridView).GetMethod("OnCellDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New DataGridViewCellEventArgs(g.CurrentCell.ColumnIndex, g.NewRowIndex)})
-                            GetType(DataGridView).GetMethod("OnLeave", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {EventArgs.Empty})
+                            GetType(DataGridView).GetMethod("OnValidating", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New ComponentModel.CancelEventArgs()})
                         End Sub)
         Assert.Equal({"Conductor|Enter a Circuit ID or Direction first"}, seen)
         Assert.Equal(0, modMiscTipLd.dt_Tip.Rows.Count)
