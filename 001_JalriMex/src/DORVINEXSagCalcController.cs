@@ -611,13 +611,24 @@ namespace JalriMex
                 myModel.Conductor.OneCaseOfInstallation.YearCreepCalc.AfterTenYearCreep.ebp = mySagCalculation.theYearCreepCalc.valAft10yrCreepLoading.ebp;
 
                 // Creep after extreme weather starts from the after-loading strains of the
-                // wind-ice case. That case must therefore have been written to the model earlier
-                // in the same run.
+                // wind-ice case. When that case has no result in the model, the
+                // after-installation strains are used instead.
                 CalcHaHbH.StrainLoadingValue extrmWeatherAfterLoadVar = new CalcHaHbH.StrainLoadingValue();
-                extrmWeatherAfterLoadVar.eam = myModel.Conductor.OneCaseOfInstallation.WindIceAndColdTSag.ValueAfterLoading.eam;
-                extrmWeatherAfterLoadVar.eap = myModel.Conductor.OneCaseOfInstallation.WindIceAndColdTSag.ValueAfterLoading.eap;
-                extrmWeatherAfterLoadVar.ebm = myModel.Conductor.OneCaseOfInstallation.WindIceAndColdTSag.ValueAfterLoading.ebm;
-                extrmWeatherAfterLoadVar.ebp = myModel.Conductor.OneCaseOfInstallation.WindIceAndColdTSag.ValueAfterLoading.ebp;
+                LoadingValue windIceAftLoad = myModel.Conductor.OneCaseOfInstallation.WindIceAndColdTSag == null ? null : myModel.Conductor.OneCaseOfInstallation.WindIceAndColdTSag.ValueAfterLoading;
+                if (windIceAftLoad != null)
+                {
+                    extrmWeatherAfterLoadVar.eam = windIceAftLoad.eam;
+                    extrmWeatherAfterLoadVar.eap = windIceAftLoad.eap;
+                    extrmWeatherAfterLoadVar.ebm = windIceAftLoad.ebm;
+                    extrmWeatherAfterLoadVar.ebp = windIceAftLoad.ebp;
+                }
+                else
+                {
+                    extrmWeatherAfterLoadVar.eam = mySagCalculation.theInitialInstallCalc.valAftLoading.eam;
+                    extrmWeatherAfterLoadVar.eap = mySagCalculation.theInitialInstallCalc.valAftLoading.eap;
+                    extrmWeatherAfterLoadVar.ebm = mySagCalculation.theInitialInstallCalc.valAftLoading.ebm;
+                    extrmWeatherAfterLoadVar.ebp = mySagCalculation.theInitialInstallCalc.valAftLoading.ebp;
+                }
 
                 decimal startingTempr, endingTempr, temprSteps;
                 startingTempr = myModel.Conductor.OneCaseOfInstallation.YearCreepCalc.ThirtyYrCreep.CreepYearCalcInput.StartTemperature;
@@ -711,10 +722,8 @@ namespace JalriMex
                 interVarCalc = new CreepYearTypeCreepYearCalcOutput();
                 mySagCalculation.theYearCreepCalc.year = creepyr;
                 mySagCalculation.theYearCreepCalc.TC = Convert.ToDouble(temperature);
-                // The effective weight is reassigned to itself, so the sweep uses whatever weight
-                // the solver held on entry. On later calls that is the installation case weight
-                // set at the end of the previous call.
-                mySagCalculation.theYearCreepCalc.effectiveWeightForCalc = mySagCalculation.theYearCreepCalc.effectiveWeightForCalc;
+                // The temperature sweep uses the bare conductor weight on every call.
+                mySagCalculation.theYearCreepCalc.effectiveWeightForCalc = mySagCalculation.theConductor.wUnitWeight;
                 mySagCalculation.theYearCreepCalc.doNYearCreep(creepyr, myModel.Conductor.OneCaseOfInstallation.YearCreepCalc.CreepA, myModel.Conductor.OneCaseOfInstallation.YearCreepCalc.Creepb);
                 copycalcToModel(interVarCalc, mySagCalculation.theYearCreepCalc, true);
                 arrayYearCreepOut.Add(interVarCalc);
@@ -769,8 +778,8 @@ namespace JalriMex
                 afterExtremCalc = new CreepYearTypeCreepYearCalcOutputAfterExtrmLoad();
                 mySagCalculation.theYearCreepCalc.year = creepyr;
                 mySagCalculation.theYearCreepCalc.TC = Convert.ToDouble(temperature);
-                // The weight recorded here is read before the solve. It is the weight left by the
-                // last weather case above, the installation case.
+                // The temperature sweep uses the bare conductor weight, as above.
+                mySagCalculation.theYearCreepCalc.effectiveWeightForCalc = mySagCalculation.theConductor.wUnitWeight;
                 afterExtremCalc.effectiveWeight.Value = mySagCalculation.theYearCreepCalc.effectiveWeightForCalc;
                 mySagCalculation.theYearCreepCalc.doNYearCreepAfterExtrmWeather(creepyr, myModel.Conductor.OneCaseOfInstallation.YearCreepCalc.CreepA, myModel.Conductor.OneCaseOfInstallation.YearCreepCalc.Creepb, extrmWeatherAfterLoadVar);
                 copycalcToModel(afterExtremCalc, mySagCalculation.theYearCreepCalc, true);
@@ -874,11 +883,12 @@ namespace JalriMex
             if (!Directory.Exists(LogFileOutFullPath))
                 Directory.CreateDirectory(LogFileOutFullPath);
             LogFileOutFullPath += Path.DirectorySeparatorChar;
-            // The log name carries the current time in 12-hour form without AM/PM. Runs at the
-            // same second of day and night map to the same file, and because the writer appends,
-            // their output is combined.
-            LogFileOutFullPath = LogFileOutFullPath + DateTime.Now.ToString("MM.dd.yyyy.hh.mm.ss") + ".log";
+            // The log name carries the current time in 24-hour form, so runs at the same clock
+            // second of day and night map to different files. The writer appends.
+            LogFileOutFullPath = LogFileOutFullPath + DateTime.Now.ToString("MM.dd.yyyy.HH.mm.ss") + ".log";
             LoggerWriter = new StreamWriter(LogFileOutFullPath, true);
+            try
+            {
             mySagCalculation = new CalcHaHbH(LoggerWriter);
 
             // conductor data is read from the xml data file
@@ -1357,8 +1367,12 @@ namespace JalriMex
             performCreep();
 
             // The log writer is closed at the end of every run, and the next run opens a new one.
+            }
+            finally
+            {
             LoggerWriter.Flush();
             LoggerWriter.Close();
+            }
             return myModel;
         }
         
@@ -1388,6 +1402,7 @@ namespace JalriMex
             // This variant returns null unless exactly one database row matches the trimmed name.
             if (dtTable.Rows.Count != 1)
             {
+                LoggerWriter.Close();
                 return null;
             }
             DataRow drw = dtTable.Rows[0];
