@@ -615,13 +615,13 @@ namespace JalriMex
 
             /// <summary>
             /// Updates the strain history after a converged solve. eam becomes the largest strain
-            /// reached so far. If the new strain exceeds the old permanent strain, eap is set to
+            /// reached so far. If the new strain exceeds the old maximum strain, eap is set to
             /// where an elastic unload from eam along slope A*E would reach zero load.
             /// </summary>
             public void LoadAfterValueAfterScuccessCalc()
             {
                 valAftLoading.eam = Math.Max(this.ea, this.valBfLoading.eam);
-                if (this.ea > this.valBfLoading.eap)
+                if (this.ea > this.valBfLoading.eam)
                 {
                     // Example: eam=0.3, Halb=1000, A=0.5, E=40000. Then 1000/(0.5*40000)=0.05,
                     // giving eap=0.25.
@@ -634,7 +634,7 @@ namespace JalriMex
 
                 valAftLoading.ebm = Math.Max(this.eb, this.valBfLoading.ebm);
                 // With no load-bearing core (E<=1), the core history is carried over unchanged.
-                if (this.eb > this.valBfLoading.ebp && this.condVal.coreStrand.EfinalModulusElasticity > 1)
+                if (this.eb > this.valBfLoading.ebm && this.condVal.coreStrand.EfinalModulusElasticity > 1)
                 {
                     valAftLoading.ebp = this.valAftLoading.ebm - this.Hblb / (this.condVal.AConductorArea * this.condVal.coreStrand.EfinalModulusElasticity);
                 }
@@ -1107,13 +1107,13 @@ namespace JalriMex
                                 {
                                     EaCalcRegions[ThisKey].RegionMoreCalcResult = true;
                                     calculationSuccess = true;
-                                    EaCalcRegions[ThisKey].RegionLessTargetValueReached = this.TargetConvergence;
+                                    EaCalcRegions[ThisKey].RegionMoreTargetValueReached = this.TargetConvergence;
                                     break;
                                 }
                                 else
                                 {
                                     EaCalcRegions[ThisKey].RegionMoreCalcResult = false;
-                                    EaCalcRegions[ThisKey].RegionLessTargetValueReached = this.TargetConvergence;
+                                    EaCalcRegions[ThisKey].RegionMoreTargetValueReached = this.TargetConvergence;
                                 }
                         }
 
@@ -1570,7 +1570,7 @@ namespace JalriMex
                 }
                 else if (this.valBfLoading.eam < ea && ea <= 0.5)
                 {
-                    toReturn = this.condVal.AConductorArea * (this.condVal.outerStrand.a1 * CoshSinder2 + 2 * this.condVal.outerStrand.a2 * this.eb * CoshSinder2 + 3 * this.condVal.outerStrand.a3 * Math.Pow(ea, 2) * CoshSinder2 + 4 * this.condVal.outerStrand.a4 * Math.Pow(ea, 3) * CoshSinder2);
+                    toReturn = this.condVal.AConductorArea * (this.condVal.outerStrand.a1 * CoshSinder2 + 2 * this.condVal.outerStrand.a2 * ea * CoshSinder2 + 3 * this.condVal.outerStrand.a3 * Math.Pow(ea, 2) * CoshSinder2 + 4 * this.condVal.outerStrand.a4 * Math.Pow(ea, 3) * CoshSinder2);
                 }
                 else if (ea > this.valBfLoading.eap && ea <= this.valBfLoading.eam)
                 {
@@ -1694,10 +1694,10 @@ namespace JalriMex
                     {
                         break;
                     }
-                    // Steps beyond the last mark move halfway from the proposed point to that
+                    // Steps beyond the last mark move halfway from the current H to that
                     // mark. Steps below the first mark move halfway from the current H to it.
                     if (NewtonXkp1 > this.HCalcRegions.Last().Value.MarkValueDbl)
-                        H = (NewtonXkp1 + this.HCalcRegions.Last().Value.MarkValueDbl) / 2;
+                        H = (H + this.HCalcRegions.Last().Value.MarkValueDbl) / 2;
                     else if (NewtonXkp1 < this.HCalcRegions.First().Value.MarkValueDbl)
                         H = (H + this.HCalcRegions.First().Value.MarkValueDbl) / 2;
                     else
@@ -2213,8 +2213,8 @@ namespace JalriMex
                     toReturn=false;
                     int litterMax=100*Math.Max(this.MaxIteration,20);
                     int k=litterMax;
-                    // The bisection updates its marks with updateMark, so a midpoint replaces a
-                    // mark only when it is closer to zero.
+                    // The bisection updates its marks with shrinkAndUpdateBisectMark, so a midpoint
+                    // always replaces the mark on its residual's side.
                     while (!toReturn)
                         {
                             NewtonX_I = (this.bisectPairs.pMark.MarkValue + this.bisectPairs.nMark.MarkValue)/2;
@@ -2222,6 +2222,8 @@ namespace JalriMex
                             NewtonEr_I = this.HaPlusHbMinusH();
                             if (Math.Abs(NewtonEr_I) <= CalcHaHbH.Convergence)
                             {
+                                this.LoadAfterValueAfterScuccessCalc();
+                                TargetConvergence = Math.Abs(NewtonEr_I);
                                 toReturn=true;
                                 break;
                             }
@@ -2230,7 +2232,7 @@ namespace JalriMex
                             {
                                 break;
                             }
-                            this.bisectPairs.updateMark(this.TC, NewtonEr_I);
+                            this.bisectPairs.shrinkAndUpdateBisectMark(this.TC, NewtonEr_I);
                         }
                     return toReturn;
                 }
@@ -2358,13 +2360,13 @@ namespace JalriMex
                                     {
                                         TCalcRegions[ThisKey].RegionMoreCalcResult = true;
                                         calculationSuccess = true;
-                                        TCalcRegions[ThisKey].RegionLessTargetValueReached = TargetConvergence;
+                                        TCalcRegions[ThisKey].RegionMoreTargetValueReached = TargetConvergence;
                                         break;
                                     }
                                     else
                                     {
                                         TCalcRegions[ThisKey].RegionMoreCalcResult = false;
-                                        TCalcRegions[ThisKey].RegionLessTargetValueReached = TargetConvergence;
+                                        TCalcRegions[ThisKey].RegionMoreTargetValueReached = TargetConvergence;
                                     }
 
                             }
@@ -2526,7 +2528,7 @@ namespace JalriMex
                 // for closed equation form calculation
                 double dumpr1 = HDivWbSinhYZ / (Math.Sqrt(Math.Pow(this.condVal.Sspan, 2) + Math.Pow(this.condVal.Sinclination, 2)) * Math.Sqrt(Math.Pow(this.condVal.Sinclination, 2) + Math.Pow(HDivWbSinhYZ, 2)));
                 double dumpr2 = dumpr1 * ((200 / this.effectiveWeightForCalc) * Math.Sinh(Wb_over_2T) - 100 * this.condVal.Sspan * Math.Cosh(Wb_over_2T) / this.H);
-                dumpd1 = this.condVal.AConductorArea * (this.condVal.outerStrand.c1 * dumpr2 + 2 * this.condVal.outerStrand.c2 * this.eb * dumpr2 + 3 * this.condVal.outerStrand.c3 * Math.Pow(this.ea, 2) * dumpr2 + 4 * this.condVal.outerStrand.c4 * Math.Pow(this.ea, 3) * dumpr2);
+                dumpd1 = this.condVal.AConductorArea * (this.condVal.outerStrand.c1 * dumpr2 + 2 * this.condVal.outerStrand.c2 * this.ea * dumpr2 + 3 * this.condVal.outerStrand.c3 * Math.Pow(this.ea, 2) * dumpr2 + 4 * this.condVal.outerStrand.c4 * Math.Pow(this.ea, 3) * dumpr2);
                 return dumpd1;
             }
             protected double HblbGradientHCreep10YR()
