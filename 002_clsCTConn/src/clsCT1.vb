@@ -74,6 +74,7 @@ Public Class clsCT1
         Dim frm As New frmSagTenUS
         If ShowDialog = True Then
             frm.ShowDialog()
+            frm.Dispose()
             frm = Nothing
         Else
             frm.Show()
