@@ -152,10 +152,14 @@ Partial Public Class frmSagTenUS
                 Dim tmpFileName As String = System.IO.Path.GetTempFileName
                 ' The saved XML is written to a temporary file because OpenFile takes a path. The
                 ' writer is closed before OpenFile so that all content is flushed.
-                Dim sw As New System.IO.StreamWriter(tmpFileName)
-                sw.Write(mXMLcontents)
-                sw.Close()
-                OpenFile(tmpFileName)
+                Try
+                    Using sw As New System.IO.StreamWriter(tmpFileName)
+                        sw.Write(mXMLcontents)
+                    End Using
+                    OpenFile(tmpFileName)
+                Finally
+                    System.IO.File.Delete(tmpFileName)
+                End Try
             End If
         Catch ex As Exception
             ' Any failure ends the load at that step, so the setup after it does not run. The
