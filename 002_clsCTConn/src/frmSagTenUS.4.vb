@@ -452,7 +452,7 @@ Partial Public Class frmSagTenUS
             Dim aseptor As String
             Dim strTfile As String
             Dim ColAddName As String
-            If True Then
+            If Me.txtInc.ToSingle <> 0 Then
                 dtStrTable.TableName = "ExcelOut"
                 dtStrTable.Columns.Add("Spans", GetType(System.String))
                 ' Add the first column
@@ -559,6 +559,7 @@ Partial Public Class frmSagTenUS
     'Esta funcion elimina la tabla "Stringing" del libro de excel "<filename>"
     'y luego crea una nueva tabla "Stringing" con los datos provenientes de "dtTable".
     Private Function WriteStrTable2Excel(dtTable As DataTable) As Boolean
+        Dim objMyConn As OleDbConnection = Nothing
 
         Try
             Dim b As Boolean
@@ -571,7 +572,7 @@ Partial Public Class frmSagTenUS
             If SpreadSheetFname <> "" Then
 
                 'Create connection and open the Excel file
-                Dim objMyConn As New OleDbConnection("Provider=Microsoft.ace.OLEDB.12.0;Data Source=" & SpreadSheetFname & ";Extended Properties='Excel 8.0;HDR=YES;'")
+                objMyConn = New OleDbConnection("Provider=Microsoft.ace.OLEDB.12.0;Data Source=" & SpreadSheetFname & ";Extended Properties='Excel 8.0;HDR=YES;'")
                 objMyConn.Open()
 
                 Dim objCmdR As New OleDbCommand
@@ -661,21 +662,27 @@ Partial Public Class frmSagTenUS
 
         Catch ex As Exception
 
+            If objMyConn IsNot Nothing Then objMyConn.Close()
             MsgBox(ex.Message, vbInformation, System.Reflection.MethodBase.GetCurrentMethod().Name)
             Return False
         End Try
     End Function
 
     Private Sub btntoSeg_Click(sender As System.Object, e As System.EventArgs) Handles btntoSeg.Click
-        ReturntoSeg()
-        Me.Close()
+        Try
+            ReturntoSeg()
+            Me.Close()
+        Catch ex As Exception
+            MsgBox(ex.Message, vbInformation, System.Reflection.MethodBase.GetCurrentMethod().Name)
+        End Try
     End Sub
 
 
     Private Sub ReturntoSeg()
         Me.dDict.Clear()
         ' Temperatures are added before "condcode" and "descript", so a grid row labelled with one
-        ' of those names makes the Adds below throw, and nothing here catches it.
+        ' of those names makes the Adds below throw; btntoSeg_Click shows the message and the form
+        ' stays open.
         GetSelectedTemps()
         dDict.Add("condcode", Me.concantenated_Conductor_NameComboBox.Text)
         dDict.Add("descript", Me.txtDesc.Text)
@@ -696,33 +703,29 @@ Partial Public Class frmSagTenUS
         sr = New StreamReader(tempf)
         cont = sr.ReadToEnd
         sr.Close()
+        System.IO.File.Delete(tempf)
 
         mXMLcontents = cont
     End Sub
 
     Private Sub GetSelectedTemps()
-        Try
-            Dim mgrids As System.Windows.Forms.DataGridView()
-            mgrids = {dgvResults, Me.dgvResults2}
+        Dim mgrids As System.Windows.Forms.DataGridView()
+        mgrids = {dgvResults, Me.dgvResults2}
 
-            For Each mgrid As DataGridView In mgrids
-                For Each drow As DataGridViewRow In mgrid.Rows
-                    If CBool(drow.Cells("include").Value) Then
-                        Dim atline As frmSagTenUS.aLine
-                        atline.label = CStr(drow.Cells("label").Value)
-                        atline.tension = CSng(drow.Cells("H final").Value)
-                        atline.weight = CSng(drow.Cells("effectiveWeight").Value)
-                        ' Labels are dictionary keys. Two included rows with the same label, in
-                        ' either grid, make Add throw; the message is shown and rows after it are
-                        ' not returned.
-                        dDict.Add(atline.label, atline)
-                    End If
-                Next
+        For Each mgrid As DataGridView In mgrids
+            For Each drow As DataGridViewRow In mgrid.Rows
+                If CBool(drow.Cells("include").Value) Then
+                    Dim atline As frmSagTenUS.aLine
+                    atline.label = CStr(drow.Cells("label").Value)
+                    atline.tension = CSng(drow.Cells("H final").Value)
+                    atline.weight = CSng(drow.Cells("effectiveWeight").Value)
+                    ' Labels are dictionary keys. Two included rows with the same label, in
+                    ' either grid, make Add throw; btntoSeg_Click shows the message and the
+                    ' form stays open.
+                    dDict.Add(atline.label, atline)
+                End If
             Next
-
-        Catch ex As Exception
-            MsgBox(ex.Message, vbInformation, System.Reflection.MethodBase.GetCurrentMethod().Name)
-        End Try
+        Next
     End Sub
 
 End Class
