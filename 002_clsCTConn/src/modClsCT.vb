@@ -549,10 +549,12 @@ afterbadn0:
 
                 ElseIf colend.SagFt.Value > colyr.SagFt.Value Then
                     Reportingcase = "Loading conditions govern the final sag"
+                ElseIf Not ThereisAfinalLimit Then
+                    Reportingcase = "Creep governs the final sag"
                 Else
                     Reportingcase = "Creep governs the final sag"
                     Dim found As Boolean = False
-                    ' This branch runs when creep governs without an initial worst case. It
+                    ' This branch runs when creep governs without an initial worst case and a final limit is set. It
                     ' bisects the ice-load PcntRTS between maxinitlimit and highstartT until the
                     ' tension in the last 10-year creep row is within 1% of FinalLimit, e.g. 60 ±
                     ' 0.6 percent. If the creep tension is above the limit, the lower bound rises
@@ -561,8 +563,7 @@ afterbadn0:
                     ' midpoint is applied either way.
                     Dim lowstartT As Double = maxinitlimit
                     ' highstartT takes whatever mPcntRTS the final-limit step left behind. That is
-                    ' the ice-load PcntRTS plus 0.001, the bisection midpoint, or 0 when that step
-                    ' did not run.
+                    ' the ice-load PcntRTS plus 0.001 or the bisection midpoint.
                     Dim highstartT As Double = mPcntRTS
                     Dim cntr1 As Int16 = 0
                     Do
@@ -928,6 +929,7 @@ Public Sub SetUpDTs()
                 Dim bm As New Bitmap(My.Resources.logo30mm600dpi)
                 Dim afileIco As String = System.IO.Path.GetTempFileName & ".png"
                 bm.Save(afileIco, System.Drawing.Imaging.ImageFormat.Png)
+                bm.Dispose()
                 Dim img2 As Shapes.Image = para.AddImage(afileIco)
                 img2.LockAspectRatio = True
             img2.Height = "12mm"
