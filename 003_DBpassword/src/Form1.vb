@@ -1,4 +1,4 @@
-Option Compare Text
+Option Compare Binary
 
 Public Class Form1
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
@@ -6,8 +6,8 @@ Public Class Form1
         Try
             If cl.ContainsKey("password") Then
                 cl.Remove("password")
-                cl.Add("password", TextBox1.Text)
             End If
+            cl.Add("password", TextBox1.Text)
             sw = New System.IO.StreamWriter(resfile, False)
             Dim str As String = ""
             Dim kvp As KeyValuePair(Of String, String)
@@ -25,7 +25,7 @@ Public Class Form1
     End Sub
 
     Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Dim sr As System.IO.StreamReader
+        Dim sr As System.IO.StreamReader = Nothing
         Try
             Dim content As String
             Dim resname As String = GetPnWOpt("misc", "database", "")
@@ -57,7 +57,9 @@ Public Class Form1
             sr = Nothing
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information, System.Reflection.MethodBase.GetCurrentMethod().Name)
+            If sr IsNot Nothing Then sr.Close()
             sr = Nothing
+            Me.Close()
         End Try
     End Sub
 End Class
