@@ -20,6 +20,7 @@ Public Class Form1
     Dim CondNames As New Collection
     Private aCond As PnWAPI.clsPnWAPI.CondParameters
     Dim RepCols() As Integer = {50, 50}
+    Dim SSAngle As Single
 
     ''' <summary>
     ''' The degree helpers take degrees. The radian helpers below take radians and are used with the
@@ -415,6 +416,7 @@ Public Class Form1
             ' GetTempFileName creates a unique empty .tmp file. The report is written to the same
             ' name with a .pdf extension, so the shell opens it in the PDF viewer.
             Dim strTemporaryFolder As String = Path.GetTempFileName()
+            File.Delete(strTemporaryFolder)
             strTemporaryFolder = strTemporaryFolder.Replace(".tmp", ".pdf")
 
             Dim sec1 = New PNWReports.Structures.Section("Stay report")
@@ -481,6 +483,7 @@ Public Class Form1
             Dim Doc As New PNWReports.Structures.PNWDocument(True, "")
 
             Dim strTemporaryFolder As String = Path.GetTempFileName()
+            File.Delete(strTemporaryFolder)
             strTemporaryFolder = strTemporaryFolder.Replace(".tmp", ".pdf")
 
             Dim sec1 = New PNWReports.Structures.Section("Stay report")
@@ -534,6 +537,7 @@ Public Class Form1
             Dim Doc As New PNWReports.Structures.PNWDocument(True, "")
 
             Dim strTemporaryFolder As String = Path.GetTempFileName()
+            File.Delete(strTemporaryFolder)
             strTemporaryFolder = strTemporaryFolder.Replace(".tmp", ".pdf")
 
             Dim sec1 = New PNWReports.Structures.Section("Stay report")
@@ -551,7 +555,7 @@ Public Class Form1
                 ' With no Ø entered, the angle was derived from hc and x, so those inputs are
                 ' listed as well.
                 If txtangless.Text = "" Then
-                    Table1.Add({"Ø (calculated)", txtangless.Text})
+                    Table1.Add({"Ø (calculated)", Math.Round(SSAngle * 180 / Math.PI, 2).ToString})
                     Table1.Add({"hc ", txthc.Text})
                     Table1.Add({"x", txtx.Text})
                 Else
@@ -794,6 +798,7 @@ Public Class Form1
                 ' pole diameter is entered in mm, hence the division by 1000. Example: D 3, x 0.5,
                 ' diameter 300 and hc 2 give atan(1.175), about 49.6°.
                 WrkAngle = Math.Atan((txtd.ToSingle - txtx.ToSingle - CSng(txtDiam.Text) / 1000 / 2) / txthc.ToSingle)
+                SSAngle = WrkAngle
             End If
             ' Tension = tipload × height / (D × cos Ø). Example: 5 kN, 10 m and D 3 give 16.67 at
             ' 0°, and about 25.7 at 49.6°.
