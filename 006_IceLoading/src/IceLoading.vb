@@ -33,7 +33,8 @@ Public Class IceLoading
 
         Catch Ex As Exception
 
-            ' On error the function returns 0.
+            ' On error the function returns the bare diameter.
+            Diameter = OrigDiam
             MsgBox("Error " & Ex.Message & vbCrLf & "in Ice Loading", vbCritical, "Ice DLL")
             Exit Try
         End Try
