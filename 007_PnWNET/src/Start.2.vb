@@ -241,8 +241,10 @@ Module Start
                             Select Case ShowMsg("An update to Poles 'n' Wires is available.", "Do you want to install the update now or next time you start Poles 'n' Wires?", ShowMsgButtons.YesNoCancel, 0, "Update available", "Now", "Next time", "Later", 0)
                                 Case ShowMsgReturn.YesButton
                                     DownLoadUpdate(sFile)
-                                    System.Diagnostics.Process.Start("loader.exe", "/u " & sFile)
-                                    Exit Sub
+                                    If File.Exists(Path.GetDirectoryName(PnWAPI.clsPnWAPI.Options("polesnwiresinipath")) & "\updates\" & sFile) Then
+                                        System.Diagnostics.Process.Start("loader.exe", "/u " & sFile)
+                                        Exit Sub
+                                    End If
                                 Case ShowMsgReturn.NoButton
                                     DownLoadUpdate(sFile)
                                 Case Else
@@ -378,11 +380,16 @@ Module Start
                 Return ""
             End Try
             Dim tmp As String = Path.GetTempFileName()
-            wc.DownloadFile("http://isylavia.com/downloads/updatev7.txt", tmp)
+            Dim sData As String
+            Try
+                wc.DownloadFile("http://isylavia.com/downloads/updatev7.txt", tmp)
 
-            Dim sr As New StreamReader(tmp)
-            Dim sData As String = sr.ReadToEnd()
-            sr.Close()
+                Dim sr As New StreamReader(tmp)
+                sData = sr.ReadToEnd()
+                sr.Close()
+            Finally
+                File.Delete(tmp)
+            End Try
             Dim Data() = sData.Split(";"c)
             If LaterThanAppRev(Data(0)) Then
                 If Not IsPlainFileName(Data(1)) Then
@@ -425,10 +432,16 @@ Module Start
             msg.Show()
             Application.DoEvents()
             Dim sPath As String = Path.GetDirectoryName(PnWAPI.clsPnWAPI.Options("polesnwiresinipath")) & "\updates\" & sFile
-            If Not File.Exists(sPath) Then
-                wc.DownloadFile("http://isylavia.com/downloads/files/" & sFile, sPath)
-            End If
-            msg.Close()
+            Try
+                If Not File.Exists(sPath) Then
+                    wc.DownloadFile("http://isylavia.com/downloads/files/" & sFile, sPath)
+                End If
+            Catch
+                If File.Exists(sPath) Then File.Delete(sPath)
+                Throw
+            Finally
+                msg.Close()
+            End Try
         Catch ex As Exception
 
         End Try
