@@ -323,7 +323,7 @@ Module Start
     Private Sub PutInfoIntoOptionsCollection()
         Try
             Dim cd = clspnwmodel.CommonInfo
-            If CBool(clspnwmodel.GetPnWOpt("misc", "pnwmodel.clspnwmodel.metric")) Then
+            If CBool(clspnwmodel.GetPnWOpt("misc", "metric")) Then
                 clspnwmodel.Metric = True
             Else
                 clspnwmodel.Metric = False
