@@ -60,6 +60,18 @@ Public Class frmCapacitance
     ''' </summary>
     Private CondNames As New Collection()
 
+    Private TempFiles As New System.Collections.Generic.List(Of String)
+
+    Private Sub DeleteFiles(ByVal files As System.Collections.Generic.List(Of String))
+        For Each f As String In files
+            Try
+                System.IO.File.Delete(f)
+            Catch
+            End Try
+        Next
+        files.Clear()
+    End Sub
+
     ''' <summary>
     ''' Returns the value of the first row whose label matches, or "" when none does. Option Compare
     ''' Text makes the match case-insensitive, so "number of Strands" finds the "Number of strands"
@@ -120,7 +132,7 @@ Public Class frmCapacitance
 
                 Case "ACSR", "ACSR2", "AACSR"
 
-                    Dim ans As Short = GetVal("number of outer Strands")
+                    Dim ans As Short = Val(GetVal("number of outer Strands"))
                     If ans = 3 Then
                         GMR = 0.464 * (d / 2)
                     ElseIf ans = 4 Then
@@ -143,7 +155,7 @@ Public Class frmCapacitance
                 Case Else
                     ' Other material names that contain ACSR share the outer-strand table above.
                     If type.Contains("ACSR") Then
-                        Dim ans As Short = GetVal("number of outer Strands")
+                        Dim ans As Short = Val(GetVal("number of outer Strands"))
                         If ans = 3 Then
                             GMR = 0.464 * (d / 2)
                         ElseIf ans = 4 Then
@@ -521,7 +533,9 @@ Public Class frmCapacitance
             Dim fSec As New Section
             ' GetTempFileName creates its own file. Appending ".pdf" gives a separate path, which
             ' Process.Start then opens in the default PDF viewer.
-            Dim strTempFile As String = System.IO.Path.GetTempFileName() & ".pdf"
+            Dim strTempBase As String = System.IO.Path.GetTempFileName()
+            TempFiles.Add(strTempBase)
+            Dim strTempFile As String = strTempBase & ".pdf"
             With doc.Info
                 .Author = "SylaVia"
                 .Title = "Line Reactance report"
@@ -542,6 +556,8 @@ Public Class frmCapacitance
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information, "Print report")
+        Finally
+            DeleteFiles(TempFiles)
         End Try
     End Sub
     Private Sub AddContent(ByVal asec As Section)
@@ -557,9 +573,12 @@ Public Class frmCapacitance
                 tblHeader.AddText(Now.ToShortDateString & " " & Now.ToShortTimeString)
                 tblHeader.AddTab() : tblHeader.AddTab()
                 tblHeader.AddText("Report by Poles 'n' Wires " & verr & " #" & PNWCommon.Util.LicColl("serial"))
-                Dim img As New System.Drawing.Bitmap(My.Resources.logo30mm600dpi)
-                Dim tempFile As String = System.IO.Path.GetTempFileName() & ".png"
-                img.Save(tempFile, System.Drawing.Imaging.ImageFormat.Png)
+                Dim tempBase As String = System.IO.Path.GetTempFileName()
+                Dim tempFile As String = tempBase & ".png"
+                TempFiles.Add(tempBase) : TempFiles.Add(tempFile)
+                Using res As System.Drawing.Bitmap = My.Resources.logo30mm600dpi, img As New System.Drawing.Bitmap(res)
+                    img.Save(tempFile, System.Drawing.Imaging.ImageFormat.Png)
+                End Using
                 ' MigraDoc loads images by path when rendering, so this PNG must still exist when
                 ' RenderDocument runs.
                 Dim pic As Shapes.Image = tblHeader.AddImage(tempFile)
