@@ -41,7 +41,7 @@ Public Class frmExportWorkingSet
                     .Filter = "v6 data file|*.pnw"
                     .DefaultExt = ".pnw"
                     .Title = "Save exported data file"
-                    .ShowDialog()
+                    If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then .FileName = ""
                 End With
 
                 Dim writefile As String = SaveFileDialog1.FileName
@@ -114,8 +114,8 @@ Public Class frmExportWorkingSet
                             Next
                         Case Else
                     End Select
+                    MsgBox(rows.Length.ToString & " records exported", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Export")
                 End If
-                MsgBox(rows.Length.ToString & " records exported", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Export")
             Else
                 MsgBox("There are no matching records to export", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Export")
             End If
