@@ -103,10 +103,10 @@ Partial Public Class frmFrontWindow
     End Sub
 
     ''' <summary>
-    ''' Starts as True. The DBLoaded guards in TiploadOpen_Click and btnProfiler_Click therefore
-    ''' pass even before InitialDBLoaded has been raised.
+    ''' Starts as False. The DBLoaded guards in TiploadOpen_Click and btnProfiler_Click therefore
+    ''' block until InitialDBLoaded has been raised.
     ''' </summary>
-    Private DBLoaded As Boolean = True
+    Private DBLoaded As Boolean = False
     Private Sub InitialDBsAreLoaded()
         Try
             ' The handler removes itself, so it runs at most once per subscription made in
@@ -524,11 +524,11 @@ Partial Public Class frmFrontWindow
                     For Each w As Window In Application.Current.Windows
                         w.WindowState = WindowState.Minimized
                     Next
-                ' Both Maximized and Normal on this window set every window, this one included, to
+                ' Both Maximized and Normal on this window set every other window to
                 ' Normal.
                 Case WindowState.Maximized, WindowState.Normal
                     For Each w As Window In Application.Current.Windows
-                        w.WindowState = WindowState.Normal
+                        If w IsNot Me Then w.WindowState = WindowState.Normal
                     Next
             End Select
         Catch ex As Exception
