@@ -11,6 +11,7 @@ Imports PdfSharp.Pdf
 
 Public Class frmPoleFoundations
     Private sVers As String
+    Private sImgFn As String = ""
 
     Private Sub frmPoleFoundations_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
@@ -144,10 +145,14 @@ Public Class frmPoleFoundations
 
     Sub Printout()
         Try
+            If dgvSoil.SelectedRows.Count = 0 Then
+                MsgBox("Select a row in grid", MsgBoxStyle.Information, "Pole foundations")
+                Exit Sub
+            End If
             Dim doc As New Document
             Dim sec As New Section
             ' The .pdf suffix lets Process.Start open the file in the PDF viewer.
-            Dim FN As String = System.IO.Path.GetTempFileName & ".pdf"
+            Dim FN As String = System.IO.Path.Combine(System.IO.Path.GetTempPath, System.IO.Path.GetRandomFileName & ".pdf")
             With doc.Info
                 .Author = "SylaVia"
                 .Title = "Pole foundations report"
@@ -166,6 +171,8 @@ Public Class frmPoleFoundations
             Process.Start(FN)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information, "Print report")
+        Finally
+            If Not String.IsNullOrEmpty(sImgFn) Then System.IO.File.Delete(sImgFn)
         End Try
     End Sub
 
@@ -185,9 +192,11 @@ Public Class frmPoleFoundations
                     .AddTab()
                     .AddText("Report by Poles 'n' Wires " & sVers & " #" & LicColl("serial"))
                 End With
-                Dim bm As New System.Drawing.Bitmap(My.Resources.logo30mm600dpi)
-                stempimgfn = System.IO.Path.GetTempFileName & ".png"
-                bm.Save(stempimgfn, System.Drawing.Imaging.ImageFormat.Png)
+                Using res As System.Drawing.Image = My.Resources.logo30mm600dpi, bm As New System.Drawing.Bitmap(res)
+                    stempimgfn = System.IO.Path.Combine(System.IO.Path.GetTempPath, System.IO.Path.GetRandomFileName & ".png")
+                    sImgFn = stempimgfn
+                    bm.Save(stempimgfn, System.Drawing.Imaging.ImageFormat.Png)
+                End Using
                 ' AddImage keeps only the path, so the PNG must stay on disk until RenderDocument
                 ' runs in Printout.
                 Dim img As MigraDoc.DocumentObjectModel.Shapes.Image = paragraph.AddImage(stempimgfn)
@@ -231,8 +240,8 @@ Public Class frmPoleFoundations
                 cell = row.Cells(0)
                 cell.AddParagraph("Soil type")
                 cell = row.Cells(1)
-                ' If no row is selected this throws. The catch below shows the message, and
-                ' Printout still renders the rows added so far.
+                ' If no row is selected this throws. Printout checks for a selected row before
+                ' calling here.
                 cell.AddParagraph(dgvSoil.SelectedRows(0).Cells("code").Value.ToString)
                 row = table.AddRow()
                 cell = row.Cells(0)
