@@ -95,7 +95,9 @@ Public Class frmRatings
     End Sub
 
     Dim ratingwind As String
+    Dim bLoadingFile As Boolean
     Private Sub LoadRatingOptions()
+        If bLoadingFile Then Exit Sub
         txtVel.Text = Api.GetPnWOpt("ratings", ratingwind)
         txtcondTemp.Text = Api.GetPnWOpt("ratings", ratingtemp)
 
@@ -105,6 +107,7 @@ Public Class frmRatings
     Dim ambtemp As String
 
     Private Sub LoadCatOptions()
+        If bLoadingFile Then Exit Sub
 
 
         txtSolarRad.Text = Api.GetPnWOpt("ratings", solrad)
@@ -359,6 +362,7 @@ Public Class frmRatings
             'Convection equation
             'Only need to change NusseltNoF FOR NusseltNoL AND NUSSELTNoN
             re = txtDens.ToSingle * V * d / 1000 / AirFilmVIsc
+            DCACConversion()
             ' Ratio of outer strand diameter to twice the remaining diameter. 3 mm strands on 28.1
             ' mm give 3 / 44.2 ≈ 0.068, above the 0.05 threshold.
             SurRough = ACSR0.OuterDiam / (2 * (d - 2 * ACSR0.OuterDiam))
@@ -385,7 +389,7 @@ Public Class frmRatings
             End If
 
             PrandtlNo = 0.715 - 0.00025 * (Tc + ta) / 2  'Prandtl No can vary from 1 to 0.6
-            GrashofNo = ((d / 1000) ^ 3) * 0.9801 * tr / (((Tc + ta) / 2 + 273) * (AirFilmVIsc ^ 2))
+            GrashofNo = ((d / 1000) ^ 3) * 9.81 * tr / (((Tc + ta) / 2 + 273) * (AirFilmVIsc ^ 2))
             ' Natural-convection constants switch at a Grashof × Prandtl product of 10^4.
             If PrandtlNo * GrashofNo < 10 ^ 4 Then
                 q = 0.85
@@ -469,7 +473,6 @@ Public Class frmRatings
             ' above Tc.
             If Isquared < 0 Then
                 If bCalcTemp Then
-                    MsgBox("Current is below threshhold", MsgBoxStyle.Critical, "Ratings")
                     Return -2
                 Else
                     MsgBox("No-Load Temperature already exceeds Rating temperature", MsgBoxStyle.Critical, "Ratings")
@@ -543,7 +546,8 @@ Public Class frmRatings
         Dim resistRatio, kproxRatio As Single
         Dim totalStrands As Short
 
-        ' ACSR0 is filled only for ACSR conductors with a positive diameter.
+        ' ACSR0 is filled only for ACSR conductors with a positive diameter; other conductors get an
+        ' empty one.
         If aCond.Diam > 0 And aCond.Material.Contains("ACSR") Then
             ACSR0 = ElectricalHelps.GetACSRStrands(aCond.Name2)
 
@@ -566,6 +570,7 @@ Public Class frmRatings
 
 
         Else
+            ACSR0 = New ElectricalHelps.ACSRCond
         End If
         Dim Ddiam As Single = aCond.Diam
         Dim freq As Single
@@ -600,6 +605,8 @@ Public Class frmRatings
     Private Sub CalcCondTemp()
         Try
             ClearResults()
+            bCalcTemp = True
+            loadVariables()
 
             Dim maxCurr, templo, temphi, CurrenRate, tempcal, tempold As Single
             tempcal = txtAmbTemp.ToSingle
@@ -612,6 +619,7 @@ Public Class frmRatings
             ' the target current. With 35 °C ambient the first trial is 517.5 °C. If that rating
             ' is too high, 517.5 becomes the upper bound and the next trial is 276.25 °C.
             Do : Tc = templo
+                tr = Tc - ta
                 intcount += 1
                 ' Caps the search at 1000 trials.
                 If intcount <= 1000 Then
@@ -671,9 +679,8 @@ Public Class frmRatings
             Dim mdoc As New Document
             Dim docSection As New Section
 
-            ' GetTempFileName creates an empty file. Appending ".pdf" gives a separate path for
-            ' the report.
-            Dim repfile As String = System.IO.Path.GetTempFileName() & ".pdf"
+            ' A random name in the temp folder, with ".pdf", is the path for the report.
+            Dim repfile As String = System.IO.Path.Combine(System.IO.Path.GetTempPath, System.IO.Path.GetRandomFileName & ".pdf")
 
             'Document info
             With mdoc.Info
@@ -718,7 +725,7 @@ Public Class frmRatings
 
             If Api.GetPnWOpt("misc", "printoptions") Then
                 Dim cdoc As New PNWReports.Structures.PNWDocument("")
-                Dim optionPath As String = System.IO.Path.GetTempFileName & ".pdf"
+                Dim optionPath As String = System.IO.Path.Combine(System.IO.Path.GetTempPath, System.IO.Path.GetRandomFileName & ".pdf")
                 cdoc.Add(OptionsWPF.API.Report(False))
                 cdoc.Render(optionPath)
 
@@ -766,10 +773,11 @@ Public Class frmRatings
                 intro.AddTab()
                 intro.AddText("Report by Poles 'n' Wires " & progvers & " #" & PNWCommon.Util.LicColl("serial"))
                 Dim OurImage As New Bitmap(My.Resources.logo30mm600dpi)
-                res = System.IO.Path.GetTempFileName & ".png"
+                res = System.IO.Path.Combine(System.IO.Path.GetTempPath, System.IO.Path.GetRandomFileName & ".png")
 
 
                 OurImage.Save(res, System.Drawing.Imaging.ImageFormat.Png)
+                OurImage.Dispose()
                 Dim imager = intro.AddImage(res)
                 imager.LockAspectRatio = True
                 imager.Height = "15mm"
@@ -965,7 +973,7 @@ Public Class frmRatings
                     ' Clears the designer's placeholder name so the dialog opens with an empty
                     ' name.
                     If .FileName = "OpenFileDialog1" Then .FileName = ""
-                    .ShowDialog()
+                    If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                     Dim afile As String = .FileName
 
                     itable.ReadXml(afile)
@@ -1000,8 +1008,8 @@ Public Class frmRatings
                 Next
 
                 ' Setting a radio button that was not already checked fires its handler. The
-                ' handler reloads the wind, design temperature, solar and ambient boxes from the
-                ' options.
+                ' handler sets the option keys but keeps the values loaded from the file.
+                bLoadingFile = True
                 For Each drow As DataRow In itable.Rows
                     If drow.Item("item") = "project" Then
                         txtProj.Text = drow.Item("value")
@@ -1028,9 +1036,11 @@ Public Class frmRatings
                         chkUseAlbedo.Checked = drow.Item("value")
                     End If
                 Next
+                bLoadingFile = False
                 ' Loaded values are shown without recalculating; old results are cleared.
                 ClearResults()
             Catch ex As Exception
+                bLoadingFile = False
                 MsgBox(ex.Message, MsgBoxStyle.Information + MsgBoxStyle.OkOnly, System.Reflection.MethodBase.GetCurrentMethod().Name)
             End Try
         Else
