@@ -5,6 +5,7 @@ Imports PNWCommon
 
 Public Class frmSagCalc
 	Public Res As Single
+	Private logoFile As String
 	Private Sub frmSagCalc_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 		Try
 			Icon = Api.FormIcon
@@ -34,7 +35,7 @@ Public Class frmSagCalc
 	End Sub
 	Private Sub WaveCalc()
 		Try
-			If txtNum.ValidSingle AndAlso txtTime.ValidSingle Then
+			If txtNum.ValidSingle AndAlso txtTime.ValidSingle AndAlso txtNum.ToSingle <> 0 Then
 				' Worked example: 3 waves in 6 sec gives (6 / 3)^2 = 4, and 0.3064578125 * 4 =
 				' 1.2258, shown rounded to 1.23.
 				Res = Math.Round(0.3064578125 * ((txtTime.ToSingle / txtNum.ToSingle) ^ 2), 2)
@@ -77,7 +78,7 @@ Public Class frmSagCalc
 			If ValidVals() Then
 				' A zero span would divide by zero, and a zero distance is at pole 1, where the
 				' denominator is zero.
-				If txtDist.ToSingle > 0 And txtinSpan.ToSingle > 0 And txtSpan.ToSingle > 0 Then
+				If txtDist.ToSingle > 0 And txtDist.ToSingle < txtSpan.ToSingle And txtinSpan.ToSingle > 0 And txtSpan.ToSingle > 0 Then
 					' A is the slope of the straight chord between the two attachments. The
 					' denominator 4 * F - 1 is zero at either pole and negative in between.
 					A = (txtAtt2.ToSingle - txtAtt1.ToSingle) / txtSpan.ToSingle
@@ -133,7 +134,7 @@ Public Class frmSagCalc
 			Dim doc As New MigraDoc.DocumentObjectModel.Document
 			Dim bvSec As New MigraDoc.DocumentObjectModel.Section
 			' The ".pdf" suffix gives the shell a file type to open with at Process.Start.
-			Dim temppath As String = IO.Path.GetTempFileName() & ".pdf"
+			Dim temppath As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName() & ".pdf")
 			With doc.Info
 				.Author = "SylaVia"
 				.Title = "Sag calculations"
@@ -154,6 +155,10 @@ Public Class frmSagCalc
 			Dim renderer As New MigraDoc.Rendering.PdfDocumentRenderer() With {.Document = doc}
 			renderer.RenderDocument()
 			renderer.PdfDocument.Save(temppath)
+			Try
+				If logoFile IsNot Nothing Then IO.File.Delete(logoFile)
+			Catch
+			End Try
 
 			Process.Start(temppath)
 
@@ -183,8 +188,12 @@ Public Class frmSagCalc
 				Dim buitje As MigraDoc.DocumentObjectModel.Shapes.Image
 
 				Dim bmp As New System.Drawing.Bitmap(My.Resources.logo30mm600dpi)
-				Dim bmpfile As String = System.IO.Path.GetTempFileName & ".png"
+				Dim bmpstub As String = System.IO.Path.GetTempFileName
+				Dim bmpfile As String = bmpstub & ".png"
 				bmp.Save(bmpfile, System.Drawing.Imaging.ImageFormat.Png)
+				bmp.Dispose()
+				System.IO.File.Delete(bmpstub)
+				logoFile = bmpfile
 				buitje = spar.AddImage(bmpfile)
 				buitje.LockAspectRatio = True
 				buitje.Height = "15mm"
