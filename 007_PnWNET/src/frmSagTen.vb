@@ -341,9 +341,13 @@ Public Class frmSagTen
         ' overwrite this box with a rounded value.
         RemoveHandler txtkN.TextChanged, AddressOf txtkN_TextChanged
         RemoveHandler txtTable.TextChanged, AddressOf txtTable_TextChanged
-        'calc tension
-        txtkN.Text = Math.Round(txtPerCBL.ToSingle / 100 * thisCond.CBL, 2).ToString
-        txtTable.Text = Api.kN2Table(txtkN.ToSingle, txtCode.Text)
+        Try
+            'calc tension
+            txtkN.Text = Math.Round(txtPerCBL.ToSingle / 100 * thisCond.CBL, 2).ToString
+            txtTable.Text = Api.kN2Table(txtkN.ToSingle, txtCode.Text)
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Information, "Sag calc")
+        End Try
         AddHandler txtkN.TextChanged, AddressOf txtkN_TextChanged
         AddHandler txtTable.TextChanged, AddressOf txtTable_TextChanged
     End Sub
@@ -398,6 +402,10 @@ Public Class frmSagTen
             AddHandler txtPerCBL.TextChanged, AddressOf txtPerCBL_TextChanged
             AddHandler txtTable.TextChanged, AddressOf txtTable_TextChanged
         Catch ex As Exception
+            RemoveHandler txtPerCBL.TextChanged, AddressOf txtPerCBL_TextChanged
+            RemoveHandler txtTable.TextChanged, AddressOf txtTable_TextChanged
+            AddHandler txtPerCBL.TextChanged, AddressOf txtPerCBL_TextChanged
+            AddHandler txtTable.TextChanged, AddressOf txtTable_TextChanged
             MsgBox(ex.Message, MsgBoxStyle.Information, "Sag calc")
         End Try
     End Sub
@@ -424,6 +432,10 @@ Public Class frmSagTen
             AddHandler txtPerCBL.TextChanged, AddressOf txtPerCBL_TextChanged
             AddHandler txtkN.TextChanged, AddressOf txtkN_TextChanged
         Catch ex As Exception
+            RemoveHandler txtPerCBL.TextChanged, AddressOf txtPerCBL_TextChanged
+            RemoveHandler txtkN.TextChanged, AddressOf txtkN_TextChanged
+            AddHandler txtPerCBL.TextChanged, AddressOf txtPerCBL_TextChanged
+            AddHandler txtkN.TextChanged, AddressOf txtkN_TextChanged
             MsgBox(ex.Message, MsgBoxStyle.Information, System.Reflection.MethodBase.GetCurrentMethod.Name)
         End Try
     End Sub
@@ -445,6 +457,7 @@ Public Class frmSagTen
             Dim fMESfromSag As New LoadMESform.frmMESfromSag
             fMESfromSag.ShowDialog()
             txtMES.Text = fMESfromSag.MES.ToString
+            fMESfromSag.Dispose()
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information, System.Reflection.MethodBase.GetCurrentMethod.Name)
         End Try
