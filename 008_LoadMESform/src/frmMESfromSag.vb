@@ -66,6 +66,11 @@ Public Class frmMESfromSag
             End If
         Next
         txttotallength.Text = Sumlen.ToString
+        If Sumlen = 0 Then
+            txtMES.Clear()
+            MES = 0
+            Exit Sub
+        End If
         ' Example: spans 100 and 200 give sqrt(9000000 / 300) = 173.205.
         txtMES.Text = Math.Round(Math.Sqrt(Sum3len / Sumlen), 3).ToString
         ' Taken from the rounded text, so the caller gets the 3-decimal value shown.
