@@ -24,6 +24,7 @@ Namespace Global.System.Data.OleDb
     End Class
 
     Friend Class OleDbConnection
+        Implements IDisposable
         Friend DataSource As String
         Friend Hdr As Boolean = True
         Friend Imex As Boolean
@@ -53,6 +54,10 @@ Namespace Global.System.Data.OleDb
 
         Public Sub Close()
             mOpen = False
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Close()
         End Sub
 
         Friend Sub CheckOpen()

@@ -79,7 +79,7 @@ Public Class GroundImport
             If extension = ".xls" OrElse extension = ".xlsx" Then
                 ' HDR=NO makes the provider treat every row as data and name the columns F1, F2
                 ' and so on, so columns are read by position throughout.
-                Dim excelConnection = New Data.OleDb.OleDbConnection("Provider=Microsoft.ace.OLEDB.12.0;Data Source=" & fName & ";Extended Properties='Excel 12.0;HDR=NO;'")
+                Using excelConnection As New Data.OleDb.OleDbConnection("Provider=Microsoft.ace.OLEDB.12.0;Data Source=" & fName & ";Extended Properties='Excel 12.0;HDR=NO;'")
                 excelConnection.Open()
                 Dim dAdapterGnd As New Data.OleDb.OleDbDataAdapter("select * from [groundline$]", excelConnection)
                 Dim ds_GndLine As New DataSet
@@ -119,7 +119,7 @@ Public Class GroundImport
                                     If Len(drow(4).ToString & "") > 0 Then StuctCode = drow(4)
                                 End If
                             End If
-                            If drow(7) IsNot DBNull.Value Then
+                            If cols > 7 AndAlso drow(7) IsNot DBNull.Value Then
                                 If Len(drow(7).ToString & "") > 0 Then Sunk = drow(7)
                             End If
 
@@ -131,19 +131,20 @@ Public Class GroundImport
                                 ' coordinates therefore attach to the last such pole. It must be
                                 ' assigned before PutinConstru runs for the same row.
                                 stuID = drow(3)
+                                Dim nPoles As Integer = dt_pole.Rows.Count
                                 PutinPole(dt_pole, distX, Easting, Northing, stuID, Sunk, StuctCode)
-                                pList.Add(stuID)
+                                If dt_pole.Rows.Count > nPoles Then pList.Add(stuID)
                             End If
 
                             ''2c. Populate poles' constructions
                             '      drow   0 Easting  1 Northing  2 elevation 3 pole id  4 structure code  5 general remarks  6 height  7 ground line code 8 constr name 9 constr ht 10 constr outreach 11 constr outward orientation
-                            If Not IsDBNull(drow(8)) Then PutinConstru(drow)
+                            If cols > 8 AndAlso Not IsDBNull(drow(8)) Then PutinConstru(drow)
                         End If
                     Else    '   probably a construction for a pole in the column D of a new coord row...
                         ' A row with no easting adds no ground point. A construction in column 8
                         ' is filed under the current stuID, i.e. the last pole read above this
                         ' row.
-                        If Not IsDBNull(drow(8)) Then PutinConstru(drow)
+                        If drow.Table.Columns.Count > 8 AndAlso Not IsDBNull(drow(8)) Then PutinConstru(drow)
                     End If
                 Next
 
@@ -261,6 +262,7 @@ NextSd:
 
                     End If
                 Next
+                End Using
             Else
                 MsgBox("That is not a valid import file", MsgBoxStyle.Information, "Import")
                 ' A wrong extension, including a cancelled dialog, returns Nothing. So does any
@@ -456,6 +458,10 @@ NextSd:
             Next
 
         Catch ex As Exception
+            Dim sect As String = "SS" + segCnt.ToString
+            For Each r As DataRow In dt_segs.Select("strainsect='" & sect & "'") : dt_segs.Rows.Remove(r) : Next
+            For Each r As DataRow In dt_seg_attpt.Select("strsection='" & sect & "'") : dt_seg_attpt.Rows.Remove(r) : Next
+            For Each r As DataRow In dt_seg_temps.Select("strsection='" & sect & "'") : dt_seg_temps.Rows.Remove(r) : Next
             MsgBox(ex.Message, MsgBoxStyle.Information, "Put in segment")
         End Try
     End Sub
