@@ -149,7 +149,11 @@ Partial Public Class frmMain
 
             Dim ds As DataSet
             ds = New DataSet
-            da.Fill(ds)
+            Try
+                da.Fill(ds)
+            Finally
+                cn.Close()
+            End Try
 
             Dim oT As DataTable
             oT = New DataTable
@@ -193,7 +197,7 @@ Partial Public Class frmMain
                     ' selects index 1. Any other value selects index 0.
                     If oDR(5) = "HARD" Then PoleDescriptionCombo.SelectedIndex = 1 Else PoleDescriptionCombo.SelectedIndex = 0
                     cmbPD_TextChanged(Nothing, Nothing)
-                    sRemarks = CStr(oDR(10))
+                    sRemarks = oDR(10).ToString
                     GndDiam = oDR(6)
 
                     Solid1 = CSng(oDR(7))
@@ -307,6 +311,7 @@ Partial Public Class frmMain
     ''' </summary>
     Public Sub BatchRun()
 
+        Dim cn As OleDb.OleDbConnection = Nothing
         Try
             ' process the poles
             BatchFinished = False
@@ -316,7 +321,7 @@ Partial Public Class frmMain
             ' that run failed.
             BatchFinished = True
 
-            Dim cn As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & v6DBfile & ";mode=share deny none")
+            cn = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & v6DBfile & ";mode=share deny none")
             cn.Open()
 
             Dim da As OleDb.OleDbDataAdapter
@@ -347,6 +352,7 @@ Partial Public Class frmMain
             Me.Close()
 
         Catch ex As Exception
+            If cn IsNot Nothing Then cn.Close()
             Me.Close()
         End Try
 
