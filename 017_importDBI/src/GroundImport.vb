@@ -30,6 +30,7 @@ Public Class GroundImport : Implements PnWAPI.Interfaces.GroundImport
     Function GndImp() As Collection Implements PnWAPI.Interfaces.GroundImport.GndImp
         Dim formDBI As New frmDBI
         Dim i As Integer
+        Dim excelconn As OleDb.OleDbConnection = Nothing
 
         Try   'maybe needed if user tries to retry after unfixing error
             ' Rebuilds the ground and pole tables, so rows from an earlier failed attempt are not
@@ -53,13 +54,14 @@ Public Class GroundImport : Implements PnWAPI.Interfaces.GroundImport
             ' progress bar 
             formDBI.ShowDialog()
             formDBI.Close()
+            formDBI.Dispose()
             'max number of columns that will be read from spreadsheet
             Dim lastCol As Short = 2  'default two columns
             ' With Option Compare Text this test ignores case, so ".XLSX" is accepted too.
             If IO.Path.GetExtension(strFileName) = ".xls" Or IO.Path.GetExtension(strFileName) = ".xlsx" Then
                 ' With HDR=NO the first sheet row arrives as data row 0, so the loop starts at 1
                 ' to skip the heading row.
-                Dim excelconn As New OleDb.OleDbConnection("Provider=Microsoft.ace.OLEDB.12.0;Data Source=" & strFileName & _
+                excelconn = New OleDb.OleDbConnection("Provider=Microsoft.ace.OLEDB.12.0;Data Source=" & strFileName & _
                 ";Extended Properties='Excel 12.0;HDR=NO;'") : excelconn.Open()
                 Dim adapter As New OleDb.OleDbDataAdapter("select * from [groundline$]", excelconn)
                 Dim ds As New DataSet
@@ -146,7 +148,7 @@ Public Class GroundImport : Implements PnWAPI.Interfaces.GroundImport
                         If PoleLength = 0 And plantAttachHt = 0 Then PoleLength = PoleHt
                         If numparams > 3 Then
                             If col(3) IsNot DBNull.Value Then
-                                If col(3) <> "" Then
+                                If col(3).ToString() <> "" Then
                                     Dim Pole As String = col(3)
                                     ' A pole is added only when it has an ID and a positive height
                                     ' above ground.
@@ -168,6 +170,8 @@ Public Class GroundImport : Implements PnWAPI.Interfaces.GroundImport
             MsgBox("Error loading groundline/profilepole data" & vbNewLine _
                    & "Error: " & ex.Message & vbNewLine _
                    & "Data being processed: row " & i.ToString, MsgBoxStyle.Critical, "Importing")
+        Finally
+            If excelconn IsNot Nothing Then excelconn.Close()
         End Try
     End Function
 
