@@ -29,8 +29,9 @@ Public Module API
             PNWVersion = GetDictOption(Options, "version", "")
 
             Dim ostream = Windows.Application.GetResourceStream(New Uri("OptionsWPF;component/options.json", UriKind.Relative))
-            Dim reader = New IO.StreamReader(ostream.Stream)
-            JSONOptions = New System.Web.Script.Serialization.JavaScriptSerializer().DeserializeObject(reader.ReadToEnd())
+            Using reader = New IO.StreamReader(ostream.Stream)
+                JSONOptions = New System.Web.Script.Serialization.JavaScriptSerializer().DeserializeObject(reader.ReadToEnd())
+            End Using
         Catch ex As Exception
             MsgBox("Error in Options.Initiate" & vbCrLf & ex.ToString, vbExclamation, "Options")
         End Try
@@ -167,6 +168,8 @@ Public Module API
         Try
             ' Writes pending changes without the saved-set prompt before a new set is chosen.
             Save(False)
+            ' Pending changes remain only when a write failed; Save has already shown the error.
+            If SaveData IsNot Nothing AndAlso SaveData.Count > 0 Then Exit Sub
             Dim saveoptions As New frmOptsSave
             saveoptions.ShowDialog()
         Catch eX As Exception
