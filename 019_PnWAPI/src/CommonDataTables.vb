@@ -53,9 +53,10 @@ Public Module CommonDataTables
             If mReader.ReadString("general", "type") = "settingsFile" Then
                 ' The whole database is loaded so the save below rewrites every table, not just
                 ' structures1.
-                Dim levelRec As XmlReader = XmlReader.Create(clsPnWAPI.PnWDB, New XmlReaderSettings())
-                ds0.ReadXml(levelRec)
-                levelRec.Close()
+                Using levelRec As XmlReader = XmlReader.Create(clsPnWAPI.PnWDB, New XmlReaderSettings())
+                    ds0.ReadXml(levelRec)
+                    levelRec.Close()
+                End Using
                 ' A missing or non-numeric count throws, and the outer Catch reports it before
                 ' anything is saved.
                 Dim structureCount As Int16 = CShort(mReader.ReadString("general", "structures"))
@@ -196,8 +197,11 @@ Public Module CommonDataTables
     Public Sub SaveTablestoXML(ds0 As DataSet, Optional USfilename As String = "")
         Try
             Dim filename As String
+            Dim tempName As String
             ' The current file is copied to a new temp path before it is overwritten.
-            filename = System.IO.Path.GetTempFileName() & ".xml"
+            tempName = System.IO.Path.GetTempFileName()
+            filename = tempName & ".xml"
+            IO.File.Delete(tempName)
             IO.File.Copy(clsPnWAPI.PnWDB, filename)
             Dim tInfo As New DataTable
             ' info is emptied and refilled, so it always holds a single row with the last save
@@ -220,10 +224,14 @@ Public Module CommonDataTables
             rowIn("lastsaved") = Now
             tInfo.Rows.Add(rowIn)
 
-            ' In this mode ds0 must contain wirefiles and USfilename must name an existing file.
+            ' In this mode, when USfilename is given, ds0 must contain wirefiles and USfilename
+            ' must name an existing file.
             ' The table is then removed from the caller's dataset and written to its own file.
-            If clsPnWAPI.StressStrain Then
-                filename = System.IO.Path.GetTempFileName() & ".xml"
+            If clsPnWAPI.StressStrain AndAlso USfilename <> "" Then
+                Dim dbBackup As String = filename
+                tempName = System.IO.Path.GetTempFileName()
+                filename = tempName & ".xml"
+                IO.File.Delete(tempName)
                 IO.File.Copy(USfilename, filename)
                 Dim tWireFiles As New DataTable
                 tWireFiles = ds0.Tables("wirefiles").Copy
@@ -232,8 +240,11 @@ Public Module CommonDataTables
                 ' The schema is written so column types survive the next ReadXml.
                 ds0.WriteXml(clsPnWAPI.PnWDB, XmlWriteMode.WriteSchema)
                 tWireFiles.WriteXml(USfilename, XmlWriteMode.WriteSchema)
+                IO.File.Delete(dbBackup)
+                IO.File.Delete(filename)
             Else
                 ds0.WriteXml(clsPnWAPI.PnWDB, XmlWriteMode.WriteSchema)
+                IO.File.Delete(filename)
             End If
 
         Catch ex As Exception
@@ -261,9 +272,10 @@ Public Module CommonDataTables
     Public Sub mAddCond2DB(ByVal cCond As Collection)
         Dim ds0 As New DataSet
         Try
-            Dim levelRec As XmlReader = XmlReader.Create(clsPnWAPI.PnWDB, New XmlReaderSettings())
-            ds0.ReadXml(levelRec)
-            levelRec.Close()
+            Using levelRec As XmlReader = XmlReader.Create(clsPnWAPI.PnWDB, New XmlReaderSettings())
+                ds0.ReadXml(levelRec)
+                levelRec.Close()
+            End Using
             Dim table As DataTable = ds0.Tables("conduct")
             Dim newrow As DataRow = table.NewRow()
             For i As Int16 = 1 To cCond.Count
@@ -291,9 +303,9 @@ Public Module CommonDataTables
     Public Function mAddPole2DB(ByVal aPole As Dictionary(Of String, String)) As Boolean
         Dim ds0 As New DataSet
         Try
-            Dim levelRec As XmlReader = XmlReader.Create(clsPnWAPI.PnWDB, New XmlReaderSettings())
-            ds0.ReadXml(levelRec)
-            levelRec.Close()
+            Using levelRec As XmlReader = XmlReader.Create(clsPnWAPI.PnWDB, New XmlReaderSettings())
+                ds0.ReadXml(levelRec)
+            End Using
             Dim table As DataTable = ds0.Tables("structures1")
             Dim newrow As DataRow = table.NewRow()
             For Each kvp As KeyValuePair(Of String, String) In aPole
@@ -326,9 +338,9 @@ Public Module CommonDataTables
             Dim newRow As DataRow
             Dim rtn As New List(Of String)
             Dim vSetName As String
-            Dim levelRec As XmlReader = XmlReader.Create(clsPnWAPI.PnWDB, New XmlReaderSettings())
-            ds0.ReadXml(levelRec)
-            levelRec.Close()
+            Using levelRec As XmlReader = XmlReader.Create(clsPnWAPI.PnWDB, New XmlReaderSettings())
+                ds0.ReadXml(levelRec)
+            End Using
             Dim dv As New DataView
             For Each tbl As DataTable In ds0.Tables
                 If tbl.Columns.Contains("setname") Then
