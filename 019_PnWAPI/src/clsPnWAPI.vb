@@ -453,7 +453,11 @@ Public Class clsPnWAPI
 
     Public Property Temp As Single
         Get
-            Temp = Conv_C2F(mTemp)
+            If GetPnWOpt("misc", "stressstrain", False) Then
+                Temp = mTemp
+            Else
+                Temp = Conv_C2F(mTemp)
+            End If
         End Get
         Set(value As Single)
             If GetPnWOpt("misc", "stressstrain", False) Then
@@ -1118,6 +1122,7 @@ Public Class clsPnWAPI
             MsgBox("error in IceList" + vbCrLf + ex.Message)
 
         End Try
+        Return result
 
 
     End Function
@@ -1231,6 +1236,10 @@ Public Class clsPnWAPI
 
             sw.Write(aData)
             sw.Close()
+            If cOptions.Contains(sect + "_" + key) Then
+                cOptions.Remove(sect + "_" + key)
+            End If
+            cOptions.Add(value, sect + "_" + key)
             SetPnWOpt = True
 
         Catch ex As Collections.Generic.KeyNotFoundException
