@@ -94,15 +94,14 @@ Public Class frmConstructions
 
     Private Sub DrawImage()
         Try
-            Dim p As Pen = New Pen(Brushes.Red, 2)
-            Dim w As Int16 = Me.Panel1.Width
-            With Me.Panel1
+            Using p As Pen = New Pen(Brushes.Red, 2), g As Graphics = Me.Panel1.CreateGraphics
+                Dim w As Int16 = Me.Panel1.Width
                 'Draw the bolt
-                .CreateGraphics.FillEllipse(Brushes.Azure, (w \ 2) - 20, (w \ 2) - 20, 40, 40)
+                g.FillEllipse(Brushes.Azure, (w \ 2) - 20, (w \ 2) - 20, 40, 40)
 
-                .CreateGraphics.DrawLine(p, 10, 20, 60, 111)
+                g.DrawLine(p, 10, 20, 60, 111)
 
-            End With
+            End Using
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information, "Draw image")
         End Try
