@@ -16,10 +16,12 @@ Public Class frmLibraryFilter
             sFilter = sFilter & " LIKE '*"
         End If
         If txtValue.Text = "" Then
+            If cmbLike.Text = "=" Then sFilter = cmbFields.Text & " LIKE '"
             sLike = "*"
         Else
             ' Doubling quotes keeps the value inside the quoted literal: O'Brien becomes O''Brien.
             sLike = txtValue.Text.Replace("'", "''")
+            If cmbLike.Text <> "=" Then sLike = EscapeLike(sLike)
         End If
         sFilter = sFilter & sLike
         If cmbLike.Text = "=" Then
@@ -35,6 +37,18 @@ Public Class frmLibraryFilter
         sFilter = "clear"
         Me.Close()
     End Sub
+
+    Private Shared Function EscapeLike(s As String) As String
+        Dim sb As New System.Text.StringBuilder()
+        For Each c As Char In s
+            If c = "*"c OrElse c = "%"c OrElse c = "["c OrElse c = "]"c Then
+                sb.Append("["c).Append(c).Append("]"c)
+            Else
+                sb.Append(c)
+            End If
+        Next
+        Return sb.ToString()
+    End Function
 
 
 End Class
