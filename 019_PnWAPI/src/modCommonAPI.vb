@@ -685,13 +685,15 @@ Friend Module modCommonAPI
             End Try
             OK = True
 
-            ' The reader is closed only on the path that reaches here.
+            ' The reader is closed here, and again in the Finally below for every other path.
             reader.Close()
             Return OK
         Catch ex As Exception
             OK = False
             MsgBox(ex.Message, MsgBoxStyle.Information, "Load databases")
             Return OK
+        Finally
+            If reader IsNot Nothing Then reader.Close()
         End Try
 
     End Function
