@@ -442,7 +442,7 @@ Module modTipLoad
                             ' The stay share is moved from tip height to stay attachment height by
                             ' the moment ratio, so a lower stay carries more.
                             StayPercent = MoveX * (aPole.HtAG + aPole.Flex) / (stayarray(1).AttHt + aPole.Flex)
-                            If 0 <= stayarray(1).AngletoGnd < 90 Then
+                            If 0 <= stayarray(1).AngletoGnd AndAlso stayarray(1).AngletoGnd < 90 Then
                                 ' Dividing the horizontal share by the cosine of the angle to
                                 ' ground gives the force along the stay. Its sine part is the
                                 ' downward thrust the stay puts on the pole.
@@ -576,6 +576,7 @@ Module modTipLoad
             End If
 
         Catch ex As Exception
+            If SW IsNot Nothing Then SW.Close()
             MsgBox(ex.Message, MsgBoxStyle.OkOnly, "CalcWorst")
         End Try
     End Function
