@@ -105,7 +105,8 @@ Partial Public Class frmPoles
 
     Private Sub btnOpenTip_Click(sender As Object, e As EventArgs) Handles btnOpenTip.Click
         Try
-            Dim fn = System.IO.Path.GetTempFileName & ".pnwx"
+            Dim tmpName = System.IO.Path.GetTempFileName
+            Dim fn = tmpName & ".pnwx"
             If chkExternalTipload.Checked Then
                 Dim fo As New StreamWriter(fn)
                 ' A checked box relies on an entry stored earlier under ID_polesummary.
@@ -131,6 +132,7 @@ Partial Public Class frmPoles
                 Dim sr As New System.IO.StreamReader(fn)
                 Dim txtOut As String = sr.ReadToEnd()
                 sr.Close()
+                System.IO.File.Delete(fn)
 
 
                 Dim xf As XMLfilecontents
@@ -145,6 +147,8 @@ Partial Public Class frmPoles
 
                 HtmlPanel1.Text = "<font style='font-size:x-small'>Tipload has been calculated externally.<br>" & frm.HTMLpanelText
             End If
+            System.IO.File.Delete(tmpName & ".pnwx")
+            System.IO.File.Delete(tmpName)
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information, System.Reflection.MethodBase.GetCurrentMethod.Name)
@@ -334,7 +338,7 @@ Class CCTDetails
                         cctlabelX = Xval
                         cctlabelY = RelY
                         'see whether there is a relative label position already from an import
-                        drwCCTLabels = dt_cctLabels.Select("lpole='" & Replace(LPole, "'", "''") & "' AND rpole='" & Replace(rPole, "'", "''") & "' AND segment='" & Replace(Segment, "'", "''") & "' AND temp=" & Temp)
+                        drwCCTLabels = dt_cctLabels.Select("lpole='" & Replace(LPole, "'", "''") & "' AND rpole='" & Replace(rPole, "'", "''") & "' AND segment='" & Replace(Segment, "'", "''") & "' AND temp=" & Temp.ToString(System.Globalization.CultureInfo.InvariantCulture))
                         ' A relative position stored from an import overrides the mid-span
                         ' position.
                         If drwCCTLabels.Count > 0 Then
