@@ -107,8 +107,9 @@ Public Class clsDXF
             Create = True
 
         Catch ex As Exception
-            ' On failure the message is shown and False returned; the writer may still be open, or
-            ' may never have been created.
+            ' On failure the message is shown, the writer is closed if it was created, and False
+            ' returned.
+            If OutF IsNot Nothing Then OutF.Close()
             MsgBox(ex.Message, MsgBoxStyle.Information, "DXF New")
             Create = False
         End Try
@@ -184,7 +185,7 @@ Public Class clsDXF
         OutF.WriteLine("TEXT")
         OutF.WriteLine(8)
         OutF.WriteLine(Layer)
-        If Val(Colour) >= 0 Then
+        If Val(Colour) >= 0 And Colour <> "" Then
             OutF.WriteLine(62)
             OutF.WriteLine(Colour)
         End If
@@ -276,16 +277,9 @@ Public Class clsDXF
 
         ' Alignments
         If hAlign <> 0 Then
-            OutF.WriteLine(72)
-            OutF.WriteLine(CStr(hAlign))
-            OutF.WriteLine(11)
-            OutF.WriteLine(X1)
-            OutF.WriteLine(21)
-            OutF.WriteLine(Y1)
-            OutF.WriteLine(31)
-            OutF.WriteLine(Z1)
-            OutF.WriteLine(73)
-            OutF.WriteLine(CStr(vAlign))
+            ' Group 71 is the attachment point: 1-3 top, 4-6 middle, 7-9 bottom, left to right.
+            OutF.WriteLine(71)
+            OutF.WriteLine(CStr(hAlign + 1 + If(vAlign = 3, 0, If(vAlign = 2, 3, 6))))
         End If
 
     End Sub
@@ -383,7 +377,7 @@ Public Class clsDXF
                     OutF.WriteLine(6)
                     OutF.WriteLine(Linetype)
                 End If
-                If Linetype <> "-1" Then
+                If Linetype <> "-1" And LnTypeScale <> "-1" Then
                     OutF.WriteLine(48)
                     OutF.WriteLine(LnTypeScale)
                 End If
