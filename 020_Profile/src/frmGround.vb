@@ -140,9 +140,8 @@ Public Class frmGround
 
     Private Sub dg1_UserDeletingRow(sender As Object, e As DataGridViewRowCancelEventArgs) Handles dg1.UserDeletingRow
         If gndType = GroundTypes.Case4 Or gndType = GroundTypes.Case3 Then
-            ' The first row anchors the cumulative chain, so deletion is refused while the current
-            ' cell is in row 0.
-            If dg1.CurrentCellAddress.Y = 0 Then
+            ' The first row anchors the cumulative chain, so deletion of row 0 is refused.
+            If e.Row.Index = 0 Then
                 e.Cancel = True
             End If
         End If
