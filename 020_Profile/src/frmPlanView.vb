@@ -65,11 +65,13 @@ Public Class frmPlanView
     End Sub
 
     Private Sub frmplanview_Leave(sender As Object, e As EventArgs) Handles Me.Leave
-        Lcad.DeleteDrawing(hLcDrw2)
-        Lcad.DeleteWindow(hLcWnd2)
-
         Lcad.OnEventMouseMove(EventMouseMove)
 
+    End Sub
+
+    Private Sub frmplanview_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        Lcad.DeleteDrawing(hLcDrw2)
+        Lcad.DeleteWindow(hLcWnd2)
     End Sub
     Dim hView As Integer
     Public Const PROP_WIDTH As Integer = 200
@@ -218,6 +220,7 @@ Public Class frmPlanView
                 MsgBox("DXF file created", MsgBoxStyle.Information, "DXF Export")
             End If
         Catch ex As Exception
+            If DoDXF Then DXFFile.Close()
             MsgBox(ex.Message, MsgBoxStyle.OkOnly, "Planview DrawPic")
         End Try
     End Sub
@@ -273,6 +276,8 @@ Public Class frmPlanView
             Dim hLcPl As Integer
             Dim srows() As DataRow
             Dim ls As Integer
+            Dim nv As Integer = 0
+            Dim pE As String = "", pN As String = ""
             If Not DXF Then Lcad.PropPutHandle(hLcDrw2, 511, lgnd2)
             If modProfile.dt_gnd.Rows.Count > 0 Then
                 If DXF = False Then hLcPl = Lcad.BlockAddPolyline(hBlock2, 0, 0, 0)
@@ -283,8 +288,13 @@ Public Class frmPlanView
                 For ls = 0 To srows.Count - 1
                     If srows(ls).Item("chainage").ToString.Length <> 0 Then
                         If Not DXF Then Lcad.PlineAddVer(hLcPl, 0, srows(ls).Item("easting"), srows(ls).Item("northing"))
+                        If DoDXF Then
+                            If nv = 0 Then DXFFile.DXFPoly(1, "0", "0", "0", "-1", "0", "-1", "-1") Else DXFFile.DXFPoly(2, pE, pN, "0", "-1", "0", "-1", "-1")
+                            pE = srows(ls).Item("easting").ToString : pN = srows(ls).Item("northing").ToString : nv += 1
+                        End If
                     End If
                 Next
+                If DoDXF AndAlso nv > 0 Then DXFFile.DXFPoly(3, pE, pN, "0", "-1", "0", "-1", "-1")
                 Lcad.PropPutHandle(hLcPl, 3014, ltDash)
 
             End If
@@ -337,7 +347,7 @@ Public Class frmPlanView
                         dictEnt.Add(ipole, str1)
 
                         PoleRows = dt_constr.Select("pole='" & pd.PoleID & "'")
-                        If PoleRows.Count > 0 Then
+                        If PoleRows.Count > 0 AndAlso modProfile.dt_profpoles.Rows.Count > 1 Then
                             ' The last pole has no next pole, so its arm is set square to the span
                             ' from the previous pole.
                             If nexr < modProfile.dt_profpoles.Rows.Count - 1 Then
