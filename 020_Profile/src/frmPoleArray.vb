@@ -13,7 +13,7 @@ Public Class frmPoleArray
         Try
 
             ' check values
-            If Me.txtNum.ToSingle > 0 And (Me.txtHt.ToSingle > 0 Or Me.cmbType.SelectedIndex > 0) Then
+            If Me.txtNum.ToSingle > 0 And If(Me.radType.Checked, Me.cmbType.SelectedIndex > 0, Me.txtHt.ToSingle > 0) Then
                 If ValidateValues() Then
                     Dim number As Short, startID As Integer
                     Dim startCH, spac, diam, ht, len, sunk As Single
