@@ -72,6 +72,7 @@ Partial Public Class frmPoles
     Private Sub dgPoles_CellDoubleClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgPoles.CellDoubleClick
         'setup dialog for double-click edit of dist column
         Try
+            If e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Exit Sub
             Dim CurrentRow As Short = e.RowIndex
             Dim col As String = dgPoles.Columns(e.ColumnIndex).HeaderText
             Select Case col
@@ -95,7 +96,7 @@ Partial Public Class frmPoles
     Private Sub dgpoles_CellEndEdit(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgPoles.CellEndEdit
         Try
             Dim CurrentRow As Short = e.RowIndex
-            Dim CurrentPoleID As String = dgPoles("id", CurrentRow).Value
+            Dim CurrentPoleID As String = dgPoles("id", CurrentRow).Value & ""
             Dim col As String = dgPoles.Columns(e.ColumnIndex).HeaderText
             Select Case col
                 Case "ht above ground"
@@ -254,7 +255,7 @@ Partial Public Class frmPoles
                 ' its data row, and again once it does.
                 If dgPoles.Rows(e.RowIndex).DataBoundItem IsNot Nothing Then dgPoles("pole type", e.RowIndex).Value = "User Defined"
             Else
-                IDOldValue = dgPoles("id", e.RowIndex).Value
+                IDOldValue = dgPoles("id", e.RowIndex).Value & ""
             End If
 
         Catch ex As Exception
