@@ -247,11 +247,14 @@ Partial Public Class frmPoles
             With Panel1
                 ' Drawing through CreateGraphics is not kept, so it is lost whenever the panel
                 ' repaints and DrawPolar has to run again.
-                .CreateGraphics.Clear(Panel1.BackColor)
-                .CreateGraphics.FillEllipse(Brushes.Red, CSng(vertHt / 2 - 5), CSng(vertHt / 2 - 5), 10, 10)
+                Using g As Graphics = .CreateGraphics
+                    g.Clear(Panel1.BackColor)
+                    g.FillEllipse(Brushes.Red, CSng(vertHt / 2 - 5), CSng(vertHt / 2 - 5), 10, 10)
+                End Using
             End With
 
             BPen.Width = 2 : BPen.Color = Color.Black
+            BPen.Dispose()
             ' The tip-load table is emptied on every redraw.
             tTipTable.Clear()
             Dim PolesSoFar As New Collection
@@ -266,7 +269,7 @@ Partial Public Class frmPoles
                     view.Table = dt_seg_attpt
                     ' This selects the included attachment points of the current pole, one per
                     ' strain section it belongs to.
-                    view.RowFilter = "id='" & poleID & "' AND include"
+                    view.RowFilter = "id='" & poleID.Replace("'", "''") & "' AND include"
                     view.Sort = "chain"
                     uniquePoles = view.ToTable
                     Dim strrows() As DataRow = uniquePoles.Select
@@ -312,14 +315,17 @@ Partial Public Class frmPoles
             BPen.Width = 2 : BPen.Color = Color.Black
             ' Both poles must exist in dt_profpoles. Otherwise r1(0) or r2(0) throws and the
             ' function returns 0.
-            Dim r1() As DataRow = dt_profpoles.Select("id='" & pole1 & "'")
-            Dim r2() As DataRow = dt_profpoles.Select("id='" & pole2 & "'")
+            Dim r1() As DataRow = dt_profpoles.Select("id='" & pole1.Replace("'", "''") & "'")
+            Dim r2() As DataRow = dt_profpoles.Select("id='" & pole2.Replace("'", "''") & "'")
             Dim az As Single = GetAngleEN(CSng(r1(0)("easting")), CSng(r1(0)("northing")), CSng(r2(0)("easting")), CSng(r2(0)("northing")))
             ' Conductor lines are half the panel width long, so they reach the panel edge. Screen
             ' y grows downward.
             x = vert / 2 + Sin(180 - az) * vert / 2
             y = vert / 2 + Cos(180 - az) * vert / 2
-            Panel1.CreateGraphics.DrawLine(BPen, CSng(vert / 2), CSng(vert / 2), x, y)
+            Using g As Graphics = Panel1.CreateGraphics
+                g.DrawLine(BPen, CSng(vert / 2), CSng(vert / 2), x, y)
+            End Using
+            BPen.Dispose()
             Return az
         Catch ex As Exception
             MsgBox(ex.Message, , "Drawcct")
@@ -335,8 +341,11 @@ Partial Public Class frmPoles
             ' a 4-pixel circle.
             x = vert / 2 + Sin(180 - StDir) * vert / 3
             y = vert / 2 + Cos(180 - StDir) * vert / 3
-            Panel1.CreateGraphics.DrawLine(RedPen, CSng(vert / 2), CSng(vert / 2), x, y)
-            Panel1.CreateGraphics.DrawEllipse(RedPen, x - 2, y - 2, 4, 4)
+            Using g As Graphics = Panel1.CreateGraphics
+                g.DrawLine(RedPen, CSng(vert / 2), CSng(vert / 2), x, y)
+                g.DrawEllipse(RedPen, x - 2, y - 2, 4, 4)
+            End Using
+            RedPen.Dispose()
         Catch ex As Exception
             MsgBox(ex.Message, , "Draw stay")
         End Try
