@@ -116,8 +116,8 @@ Partial Public Class frmPoles
             bJustloading = True
             With attRows
                 .Table = dt_seg_attpt
+                .RowFilter = "id='" & ID_polesummary.Replace("'", "''") & "'"
                 If .Count > 0 Then
-                    .RowFilter = "id='" & ID_polesummary.Replace("'", "''") & "'"
                     .Sort = "attht DESC"
                     With dgvSegs
                         .DataSource = attRows
@@ -246,7 +246,7 @@ Partial Public Class frmPoles
                 SaveElem(xmlRoot, "stay1_dir", rw("staydir"))
                 SaveElem(xmlRoot, "stay1_angle", rw("stayangle"))
                 SaveElem(xmlRoot, "stay1_att_ht", rw("stayht"))
-                SaveElem(xmlRoot, "stay1_checked", CStr(rw("stayed")))
+                SaveElem(xmlRoot, "stay1_checked", rw("stayed"))
 
                 ' The second stay is always written as zero and unchecked, so the file always
                 ' carries both stay slots.
@@ -425,7 +425,9 @@ Partial Public Class frmPoles
     Private Sub txtPhoto_TextChanged(sender As Object, e As EventArgs) Handles txtPhoto.TextChanged
         Try
             ' Clearing first means a missing or unsupported file leaves no stale picture.
+            Dim oldImage As Image = picPhoto.Image
             picPhoto.Image = Nothing
+            If oldImage IsNot Nothing Then oldImage.Dispose()
             If IO.File.Exists(txtPhoto.Text) Then
                 Dim ext As String = IO.Path.GetExtension(txtPhoto.Text)
                 ' Option Compare Text makes this match ignore case, so ".JPG" is previewed too.
