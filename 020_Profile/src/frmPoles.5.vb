@@ -143,6 +143,7 @@ Partial Public Class frmPoles
                 'case extent, medMin,Max, fOfs, Alt, HtCond, conddist, slack, span, temp, loT,medT,hiT, descr are read only
             End Select
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Information, "Edit position")
         End Try
     End Sub
 
@@ -255,9 +256,9 @@ Partial Public Class frmPoles
                 filename = .FileName
             End With
 
-            ' A cancelled dialog leaves an empty name and ends at "Invalid file". String.Contains
-            ' is case-sensitive, so ".XLS" also ends there. ".xlsx" matches "xls".
-            If Path.GetExtension(filename).Contains("xls") Then
+            ' A cancelled dialog leaves an empty name and ends at "Invalid file". The extension is
+            ' compared in lower case, so ".XLS" also matches. ".xlsx" matches "xls".
+            If Path.GetExtension(filename).ToLower().Contains("xls") Then
                 'the file is an excel one
 
                 'open connection to file
@@ -269,7 +270,11 @@ Partial Public Class frmPoles
                 Dim DA As New OleDbDataAdapter("select * from [A1:z10000]", file_excel)
 
                 Dim DS As New DataSet 'a temporary dataset
-                DA.Fill(DS)
+                Try
+                    DA.Fill(DS)
+                Finally
+                    file_excel.Dispose()
+                End Try
 
                 Dim curSpan As Single 'current span/distance
                 curSpan = 0
@@ -405,6 +410,7 @@ Partial Public Class frmPoles
                             & ";Extended Properties='Excel 8.0;HDR=YES;'")
 
             file_excel.Open() 'open connection
+            Try
 
             Dim ecmd As New OleDbCommand()
             ecmd.Connection = file_excel
@@ -448,7 +454,9 @@ Partial Public Class frmPoles
                 ecmd.ExecuteNonQuery()
             Next
 
-            file_excel.Close()
+            Finally
+                file_excel.Close()
+            End Try
             MsgBox("Exported OK", MsgBoxStyle.Information, "Export poles")
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information, "Export poles")
