@@ -208,7 +208,7 @@ Partial Public Class frmProfile
                     segrs = dt_seg_attpt.Select("strsection='" & dr.Item("strainsect") & "'", "chain")
                     strFr = segrs(0).Item("id")
                     strTo = segrs(segrs.Length - 1).Item("id")
-                    segrs = dt_profpoles.Select("distance>=" & GetPoleCh(strFr) & " and distance<=" & GetPoleCh(strTo), "distance")
+                    segrs = dt_profpoles.Select("distance>=" & GetPoleCh(strFr).ToString(System.Globalization.CultureInfo.InvariantCulture) & " and distance<=" & GetPoleCh(strTo).ToString(System.Globalization.CultureInfo.InvariantCulture), "distance")
                     For Each drPP In segrs
                         poletxt = drPP.Item("id")
                         ' Reassigning segrs here does not disturb the enclosing For Each, which
@@ -300,9 +300,11 @@ Partial Public Class frmProfile
                 Clear = True
                 ClearTheLot()
         End Select
-        ' These run on every path, including when the user keeps the profile.
-        modProfile.ProjTitle = ""
-        Me.Text = "Profile module"
+        ' These run only when the profile is cleared.
+        If Clear Then
+            modProfile.ProjTitle = ""
+            Me.Text = "Profile module"
+        End If
     End Function
 
 
@@ -364,7 +366,7 @@ Partial Public Class frmProfile
                         cctd = collCCTlabels.Item(hEnt.ToString)
                         ' A label moved for the first time has no row yet, so the else branch
                         ' creates one keyed by both poles, segment and temperature.
-                        rws = dt_cctLabels.Select("lpole='" & cctd.LPole & "' AND rpole='" & cctd.rPole & "' AND segment='" & cctd.Segment & "' AND temp=" & cctd.Temp)
+                        rws = dt_cctLabels.Select("lpole='" & cctd.LPole & "' AND rpole='" & cctd.rPole & "' AND segment='" & cctd.Segment & "' AND temp=" & cctd.Temp.ToString(System.Globalization.CultureInfo.InvariantCulture))
                         If rws.Count > 0 Then
                             rws(0).BeginEdit()
                             ' Offsets are kept relative to cctd.Lch and cctd.Latt, so a drop at x
@@ -405,8 +407,11 @@ Partial Public Class frmProfile
     Private Sub ImportExcelFileToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImportGndDataMenuItem.Click
         ''load GND points file then call DrawPic
         Me.Cursor = Cursors.WaitCursor
-        ' The result is not checked, so the import goes ahead after either answer.
-        Clear()
+        ' The import goes ahead only when the profile has been cleared.
+        If Not Clear() Then
+            Me.Cursor = Cursors.Default
+            Exit Sub
+        End If
 
         If LoadGnd() Then
             modProfile.ImportFlag = True
@@ -472,10 +477,12 @@ Partial Public Class frmProfile
                 ' by description, not position.
                 fProfPoles.ListBox1.Sorted = True
                 fProfPoles.ShowDialog()
-                If Not IsNothing(fProfPoles.Selectedgnd) Then
+                Dim selGnd As Object = fProfPoles.Selectedgnd
+                fProfPoles.Dispose()
+                If Not IsNothing(selGnd) Then
 
                     ''Import file 
-                    Dim GndImpFunct As String = gflist(fProfPoles.Selectedgnd)
+                    Dim GndImpFunct As String = gflist(selGnd)
                     ImportedCol = New Collection
 
                     dll = GndImpFunct
