@@ -165,11 +165,11 @@ Partial Public Class frmProfile
             If bObject Then
                 ' Rows at or below Ch are sorted descending and rows above ascending, so index 0
                 ' of each is the nearest on that side.
-                drs = dt_profobject.Select("distance<=" & Ch, "distance DESC")
-                drs2 = dt_profobject.Select("distance>" & Ch, "distance")
+                drs = dt_profobject.Select("distance<=" & Ch.ToString(System.Globalization.CultureInfo.InvariantCulture), "distance DESC")
+                drs2 = dt_profobject.Select("distance>" & Ch.ToString(System.Globalization.CultureInfo.InvariantCulture), "distance")
             Else
-                drs = dt_profpoles.Select("distance<=" & Ch, "distance DESC")
-                drs2 = dt_profpoles.Select("distance>" & Ch, "distance")
+                drs = dt_profpoles.Select("distance<=" & Ch.ToString(System.Globalization.CultureInfo.InvariantCulture), "distance DESC")
+                drs2 = dt_profpoles.Select("distance>" & Ch.ToString(System.Globalization.CultureInfo.InvariantCulture), "distance")
             End If
 
             ' When both lists are empty, drs2(0) throws and the catch returns Nothing.
@@ -227,9 +227,11 @@ Partial Public Class frmProfile
             SetPrintSpanDetails(False)
             Dim dx As DXFout = New DXFout
             dx.ShowDialog()
+            dx.Dispose()
             ' Nothing is written unless DXFFilename is non-empty after the dialog closes.
             If DXFFilename.Length > 0 Then
                 If DXFFile.Create(DXFFilename) Then
+                    Try
                     ' The grid is drawn first because the point it returns places the circuit
                     ' details written last.
                     Dim gridDet As Point = DrawGrid_DXF()
@@ -249,7 +251,9 @@ Partial Public Class frmProfile
                         DXFFile.DXFText(dr("x").ToString, (dr("y") * Vs_DXF).ToString, "0", "2", dr("text"), "-1", "", "0", 0, 0, "0")
                     Next
                     DrawCCTDetails_DXF(gridDet.X, gridDet.Y)
-                    DXFFile.Close()
+                    Finally
+                        DXFFile.Close()
+                    End Try
                     MsgBox("DXF file created", MsgBoxStyle.Information, "DXF Export")
                 Else
                     MsgBox("Error creating DXF file", MsgBoxStyle.Critical, "Export")
