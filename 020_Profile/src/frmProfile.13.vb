@@ -136,10 +136,8 @@ Partial Public Class frmProfile
                 For t = 0 To trows.Count - 1
                     atts = atts & trows(t)("label") & " (" & trows(t)("temp") & "); "
                 Next
-                ' Removes the final "; ". With no temperature rows atts is still the single space,
-                ' so Substring gets a negative length and throws into the Catch, which ends the
-                ' export partway.
-                atts = atts.Substring(0, atts.Length - 2)
+                ' Removes the final "; ". With no temperature rows atts stays the single space.
+                If trows.Count > 0 Then atts = atts.Substring(0, atts.Length - 2)
                 Common_Variables.DXFFile.DXFText((MinX + ArCond(4)).ToString, (MinY * Common_Variables.Vs_DXF - (rh + 7) - (j * 4)).ToString, "0", "2", atts, "-1", "", "0", 0, 0, "0")
 
                 'pole list col
@@ -148,9 +146,8 @@ Partial Public Class frmProfile
                 For Each rAtt In artt
                     chain = chain & rAtt("id") & ", "
                 Next
-                ' Removes the final ", ". With no attachment points chain is empty, so Substring
-                ' throws and the export stops here.
-                lastp = chain.Substring(0, chain.Length - 2)
+                ' Removes the final ", ". With no attachment points lastp stays empty.
+                If chain.Length > 0 Then lastp = chain.Substring(0, chain.Length - 2)
                 Common_Variables.DXFFile.DXFText((MinX + ArCond(5)).ToString, (MinY * Common_Variables.Vs_DXF - (rh + 7) - (j * 4)).ToString, "0", "2", lastp, "-1", "", "0", 0, 0, "0")
 
                 'next rows
@@ -230,6 +227,7 @@ Partial Public Class frmProfile
     Private Sub PlanViewToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PlanViewToolStripMenuItem.Click
         Dim f As New frmPlanView
         f.ShowDialog()
+        f.Dispose()
     End Sub
 
     Private Sub RealTimePanToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RealTimePanToolStripMenuItem.Click
@@ -311,10 +309,14 @@ Partial Public Class frmProfile
                 'strainsect,mestype,conductor,numconds,constrtype,noattpts,totlen
                 strSect = r("strainsect")
                 ' First and last poles come from chain order. A section with no attachment points
-                ' makes rFirst(0) throw, and nothing in this handler catches it.
+                ' shows both poles blank.
                 rFirst = dt_seg_attpt.Select("strsection='" & strSect & "'", "chain")
-                Firstp = rFirst(0)("id")
-                Lastp = rFirst(rFirst.Length - 1)("id")
+                If rFirst.Length > 0 Then
+                    Firstp = rFirst(0)("id")
+                    Lastp = rFirst(rFirst.Length - 1)("id")
+                Else
+                    Firstp = "" : Lastp = ""
+                End If
 
                 'MES
                 tmp = r("mestype")
@@ -441,6 +443,7 @@ Partial Public Class frmProfile
         If Not PA.bCancelled Then
             RefreshProfile("")
         End If
+        PA.Dispose()
     End Sub
 
 #End Region
