@@ -73,7 +73,7 @@ Partial Public Class frmProfile
 
                 ' Constructions on this pole, highest attachment first. The top one shares the
                 ' pole's row and the rest go on extra rows below it.
-                DataRows = dt_constr.Select("pole='" & dr("id") & "'", "attht DESC")
+                DataRows = dt_constr.Select("pole='" & dr("id").ToString.Replace("'", "''") & "'", "attht DESC")
                 If DataRows.Count > 0 Then
                     drow("construction") = DataRows(0)("code")
                     drow("attht") = DataRows(0)("attht")
@@ -106,7 +106,7 @@ Partial Public Class frmProfile
             Dim sqlstring As String
             Dim values() As Object
 
-            Dim con As OleDb.OleDbConnection = New OleDb.OleDbConnection(cnstring)
+            Using con As OleDb.OleDbConnection = New OleDb.OleDbConnection(cnstring)
             con.Open()
 
             Dim cmd As OleDb.OleDbCommand = New OleDb.OleDbCommand
@@ -170,6 +170,7 @@ Partial Public Class frmProfile
             cmd.Parameters.AddWithValue("?", "Created by Poles n Wires. " & Now() & ". Serial No. " & LicColl("serial"))
             cmd.ExecuteNonQuery()
             con.Close()
+            End Using
 
             MsgBox("Exported OK", MsgBoxStyle.Information, "Export poles")
 
@@ -225,7 +226,7 @@ Partial Public Class frmProfile
             Dim cnstring As String = "Provider=Microsoft.ace.OLEDB.12.0;" & "Data Source=" & fname & ";Extended Properties='Excel 8.0;HDR=YES;'"
             Dim sqlstring As String
 
-            Dim con As OleDb.OleDbConnection = New OleDb.OleDbConnection(cnstring)
+            Using con As OleDb.OleDbConnection = New OleDb.OleDbConnection(cnstring)
             con.Open()
 
             Dim cmd As OleDb.OleDbCommand = New OleDb.OleDbCommand
@@ -271,6 +272,7 @@ Partial Public Class frmProfile
             cmd.Parameters.AddWithValue("?", "Created by Poles n Wires. " & Now() & ". Serial No. " & LicColl("serial"))
             cmd.ExecuteNonQuery()
             con.Close()
+            End Using
 
             MsgBox("Exported OK", MsgBoxStyle.Information, "Export pole positions")
 
