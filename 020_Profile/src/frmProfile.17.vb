@@ -13,6 +13,7 @@ Partial Public Class frmProfile
 
 
     Private Sub Conds2Excel()
+        Dim objXlConnection As OleDbConnection = Nothing
         Try
 
             With SaveFileDialog1
@@ -69,7 +70,7 @@ Partial Public Class frmProfile
 
             ' Excel 8.0 writes the .xls format, and HDR=YES makes the first row the column names.
             ' The ACE OLE DB provider must be installed.
-            Dim objXlConnection As New OleDbConnection("Provider=Microsoft.ace.OLEDB.12.0;Data Source=" & sfileNm & ";Extended Properties='Excel 8.0;HDR=YES;'")
+            objXlConnection = New OleDbConnection("Provider=Microsoft.ace.OLEDB.12.0;Data Source=" & sfileNm & ";Extended Properties='Excel 8.0;HDR=YES;'")
             objXlConnection.Open()
             Dim sqlCommand As New OleDbCommand
             sqlCommand.Connection = objXlConnection
@@ -142,6 +143,8 @@ Partial Public Class frmProfile
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information, MethodInfo.GetCurrentMethod().Name)
             Exit Sub
+        Finally
+            If objXlConnection IsNot Nothing Then objXlConnection.Dispose()
         End Try
     End Sub
     ''' <summary>
@@ -242,6 +245,7 @@ Partial Public Class frmProfile
     Private Sub SelectLoadCasesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SelectLoadCasesToolStripMenuItem.Click
         Dim thTips As New frmTipLoadCases
         thTips.ShowDialog()
+        thTips.Dispose()
     End Sub
 
     Private Sub SetThirdClearanceLineToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SetThirdClearanceLineToolStripMenuItem.Click
@@ -302,14 +306,14 @@ Partial Public Class frmProfile
         Try
 
             Dim drs As DataRow()
-            drs = dt_profpoles.Select("id='" & sID & "'")
+            drs = dt_profpoles.Select("id='" & sID.Replace("'", "''") & "'")
             If bLeft Then
                 ' The ground points on the chosen side are sorted by chainage. Left takes the last
                 ' one below the pole, right takes the first one above it. With no ground point on
                 ' that side, indexing throws and the message box shows.
-                drs = dt_gnd.Select("chainage<" & drs(0)("distance").ToString, "chainage")
+                drs = dt_gnd.Select("chainage<" & Convert.ToString(drs(0)("distance"), System.Globalization.CultureInfo.InvariantCulture), "chainage")
             Else
-                drs = dt_gnd.Select("chainage>" & drs(0)("distance").ToString, "chainage")
+                drs = dt_gnd.Select("chainage>" & Convert.ToString(drs(0)("distance"), System.Globalization.CultureInfo.InvariantCulture), "chainage")
             End If
             Dim singleX As Single
             If bLeft Then
@@ -319,7 +323,7 @@ Partial Public Class frmProfile
             End If
             ' Moving is refused if another pole already sits at exactly that chainage. Because the
             ' comparisons are strict, the pole's own position is never found.
-            drs = dt_profpoles.Select("distance=" & singleX)
+            drs = dt_profpoles.Select("distance=" & singleX.ToString(System.Globalization.CultureInfo.InvariantCulture))
             If drs.Count > 0 Then
                 MsgBox("Pole cannot be moved to that position", MsgBoxStyle.Information, "Snap pole")
                 Exit Sub
