@@ -181,11 +181,12 @@ Partial Public Class frmProfile
                 Dim RuleFile As String
                 RuleFile = api.GetPnWOpt("profiler", "rulesfile", "")
                 If RuleFile.Length > 0 Then
+                    Dim myConnection As System.Data.OleDb.OleDbConnection = Nothing
                     Try
                         ' HDR=YES treats the first sheet row as headers. IMEX=1 reads mixed-type
                         ' columns as text. If the ACE provider is missing or the file fails to
                         ' open, a message is shown and startup continues with no rules.
-                        Dim myConnection As New System.Data.OleDb.OleDbConnection("Provider=Microsoft.ace.OLEDB.12.0;Data Source=" + RuleFile _
+                        myConnection = New System.Data.OleDb.OleDbConnection("Provider=Microsoft.ace.OLEDB.12.0;Data Source=" + RuleFile _
                                 + ";Extended Properties='Excel 12.0;IMEX=1;HDR=YES;'")
 
                         myConnection.Open()
@@ -215,6 +216,8 @@ Partial Public Class frmProfile
 
                     Catch ex As Exception
                         MsgBox(ex.Message, MsgBoxStyle.Information, "Load rules file")
+                    Finally
+                        If myConnection IsNot Nothing Then myConnection.Dispose()
                     End Try
                 End If
 
