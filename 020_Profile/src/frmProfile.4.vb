@@ -469,9 +469,9 @@ Partial Public Class frmProfile
         ' In the pattern, a positive number is a dash and a negative one a gap, so this is 5 on
         ' and 3 off.
         ltDash = Lcad.DrwAddLinetype(hLcDrw, "dashed", "5,-3")
-        ' Longer dashes, 15 on and 10 off. It is added under the same name as ltDash, and each is
+        ' Longer dashes, 15 on and 10 off. It is added under a name of its own, and each is
         ' kept only through its own handle field.
-        ltDash2 = Lcad.DrwAddLinetype(hLcDrw, "dashed", "15,-10")
+        ltDash2 = Lcad.DrwAddLinetype(hLcDrw, "dashed2", "15,-10")
 
         ' The option is read a second time here. Only "2" changes these three drawing colour
         ' properties. A value other than "1" or "2" gives blue notes but leaves the default
