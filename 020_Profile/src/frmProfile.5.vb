@@ -39,12 +39,14 @@ Partial Public Class frmProfile
                             frmDropper.ShowDialog()
                             DropPole = False
                             RefreshProfile(frmDropper.txtID.Text)
+                            frmDropper.Dispose()
                         End If
                         If DropRemark Then
 
                             Dim remark As New frmText1
                             remark.ShowDialog()
                             Dim txt As String = remark.theText
+                            remark.Dispose()
 
                             ' Empty text adds neither an entity nor a row. DropRemark is still
                             ' cleared below.
@@ -133,15 +135,13 @@ Partial Public Class frmProfile
                         Select Case enthandle
                             Case Lccts
 
-                                ' Any failure here is silently ignored, and LastSelected keeps its
+                                ' Any failure here is reported, and LastSelected keeps its
                                 ' previous contents.
                                 Try
                                     Dim strsel As New CCTDetails
                                     Dim i1 As Int16 = 0
-                                    ' Holds 11 matches (0 to 10). A twelfth raises an exception
-                                    ' that the empty Catch below swallows, so no selection is
-                                    ' saved.
-                                    Dim cct1(10) As CCTDetails
+                                    ' Holds one slot per wire segment, so every match fits.
+                                    Dim cct1(CCTsegs.Count) As CCTDetails
                                     strsel = CCTsegs(CStr(e))
                                     ' rows(0) needs at least one segment row for this strain
                                     ' section.
@@ -191,6 +191,7 @@ AndAlso cct2.Latt = strsel.Latt AndAlso cct2.Ratt = strsel.Ratt AndAlso cct2.LPo
                                             ' the cct1 index because rows were added in the same
                                             ' order.
                                             Dim sel As Int16 = datagrid.ReturnedValue
+                                            datagrid.Dispose()
                                             SaveSel("cct", X, cct1(sel))
 
                                         Else
@@ -203,7 +204,8 @@ AndAlso cct2.Latt = strsel.Latt AndAlso cct2.Ratt = strsel.Ratt AndAlso cct2.LPo
 
 
                                 Catch ex As Exception
-
+                                    MsgBox("Error in wire selection" & vbNewLine & ex.Message, vbInformation,
+                                           "Profile")
                                 End Try
 
 
@@ -256,6 +258,7 @@ AndAlso cct2.Latt = strsel.Latt AndAlso cct2.Ratt = strsel.Ratt AndAlso cct2.LPo
                         ' Written back even when empty, unlike a new remark where empty text is
                         ' discarded.
                         R.Item("text") = Remark.theText
+                        Remark.Dispose()
                         R.EndEdit()
                         ' A full redraw repaints the note from dt_remarks.
                         DrawPic(Nothing)
@@ -354,6 +357,7 @@ AndAlso cct2.Latt = strsel.Latt AndAlso cct2.Ratt = strsel.Ratt AndAlso cct2.LPo
         If Clear() Then
             Dim nP As New frmNewProf
             nP.ShowDialog()
+            nP.Dispose()
             DrawPic(Nothing)
             WndExeCommand(hLcWnd, 403, 0)
 
@@ -377,6 +381,7 @@ AndAlso cct2.Latt = strsel.Latt AndAlso cct2.Ratt = strsel.Ratt AndAlso cct2.LPo
             PropPutHandle(hLcDrw, 511, lNotes)
             For Each R As DataRow In dt_remarks.Rows
                 BlockAddMText(hBLock, CStr(R.Item("text")), CDbl(R.Item("x")), CDbl(R.Item("y") * Vs), 50, 6, 0#, 2.0#, 1.0#)
+                R.Item("id") = PropGetInt(BlockGetLastEnt(hBLock), 3001)
             Next
         Catch ex As Exception
         End Try
