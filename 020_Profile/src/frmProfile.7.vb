@@ -84,7 +84,7 @@ DrawRows:
                             ' When a row's clearance differs from the previous row's, an extra
                             ' vertex is added at the previous chainage with the new clearance,
                             ' which draws a vertical step instead of a slope.
-                            If index > 0 AndAlso clearance <> drGndn(index - 1).Item("clearance1") Then
+                            If index > 0 AndAlso clearance <> If(drGndn(index - 1).Item("clearance1").ToString = "", gndclr1, CSng(drGndn(index - 1).Item("clearance1"))) Then
                                 If Not noClr1 Then Lcad.PlineAddVer(clr1Ln, 0, drGndn(index - 1).Item("chainage"), (drGndn(index - 1).Item("level") + clearance) * Vs)
                             End If
                         End If
@@ -97,7 +97,7 @@ DrawRows:
                             clearance = gndclr2
                         Else
                             clearance = CSng(drGndn(index).Item("clearance2"))
-                            If index > 0 AndAlso clearance <> drGndn(index - 1).Item("clearance2") Then
+                            If index > 0 AndAlso clearance <> If(drGndn(index - 1).Item("clearance2").ToString = "", gndclr2, CSng(drGndn(index - 1).Item("clearance2"))) Then
                                 If Not noClr2 Then Lcad.PlineAddVer(clr2Ln, 0, drGndn(index - 1).Item("chainage"), (drGndn(index - 1).Item("level") + clearance) * Vs)
                             End If
                         End If
@@ -192,7 +192,7 @@ DrawRows:
         GndCollDone = False
         Try
             'load ground level points into collection up to chainage distance of poleHeight collection
-            Dim drGnd() As DataRow = dt_gnd.Select(Nothing, "distance")
+            Dim drGnd() As DataRow = dt_gnd.Select(Nothing, "chainage")
             collGLHt.Clear()
             ' Each pass handles the segment from row si to si + 1; fewer than two rows leave the
             ' collection empty.
