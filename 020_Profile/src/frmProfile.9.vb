@@ -291,7 +291,7 @@ Partial Public Class frmProfile
                 End Try
                 Try
                     Dim t As String = xroot.Attributes.GetNamedItem("title").Value
-                    If t.Length > 0 Then SetProjectTitle(sFile, ProjTitle)
+                    If t.Length > 0 Then SetProjectTitle(sFile, t)
                 Catch ex As Exception
 
                 End Try
