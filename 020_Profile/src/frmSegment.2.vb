@@ -232,7 +232,7 @@ Partial Public Class frmSegment
             cmbFns.Items.Add("Split segment")
             cmbFns.Items.Add("Combine segments")
             cmbFns.Text = "Select Function:"
-            If dt_segments.Rows.Count > 0 Then
+            If dt_segments.Rows.Count > 0 AndAlso dgPoles.Rows.Count > 0 Then
                 ' Only the first pole row decides this. The DBNull check must come before the
                 ' value is read as a Boolean.
                 If Not IsDBNull(dgPoles("useconstr", 0).Value) AndAlso dgPoles("useconstr", 0).Value Then
