@@ -91,7 +91,7 @@ Partial Public Class frmSegment
             pho = dt_profpoles.Select("id='" & cmbStartPole.Text.Substring(0, cmbStartPole.Text.IndexOf("{") - 1).Trim() & "'")
             ' Only poles strictly beyond the start pole's distance are offered as finish poles, so
             ' finish can never equal or precede start.
-            dtr = dt_profpoles.Select("distance>" & pho(0)("distance"), "distance")
+            dtr = dt_profpoles.Select("distance>" & Convert.ToString(pho(0)("distance"), System.Globalization.CultureInfo.InvariantCulture), "distance")
             cmbFinishPole.Items.Clear()
             For x0 = 0 To dtr.Count - 1
                 cmbFinishPole.Items.Add(CmbString(dtr(x0)("id"), dtr(x0)("distance")))
@@ -100,7 +100,7 @@ Partial Public Class frmSegment
             ' chain. For a new one, the caller picks the finish.
             If MakingNew = False Then
                 pho = dt_seg_attpt.Select("strsection='" & txtStrSect.Text & "'", "chain")
-                If dtr.Count > 0 Then cmbFinishPole.Text = CmbString(pho(pho.Count - 1)("id"), pho(pho.Count - 1)("chain"))
+                If pho.Count > 0 Then cmbFinishPole.Text = CmbString(pho(pho.Count - 1)("id"), pho(pho.Count - 1)("chain"))
             End If
         End If
         LoadInterm()
@@ -138,13 +138,13 @@ Partial Public Class frmSegment
                 dist1 = GetPoleCh(id1)
                 dist2 = GetPoleCh(id2)
 
-                dtr = dt_profpoles.Select("distance>=" & dist1 & " and distance <=" & dist2, "distance")
+                dtr = dt_profpoles.Select("distance>=" & dist1.ToString(System.Globalization.CultureInfo.InvariantCulture) & " and distance <=" & dist2.ToString(System.Globalization.CultureInfo.InvariantCulture), "distance")
                 ' While only navigating between records, the attachment rows are left alone.
                 ' Otherwise the section's rows are trimmed and filled to match the chosen start
                 ' and finish.
                 If Binds1justmoving = False Then 'remove all poles in attpts that are not within the section defined between the selected start/finish
                     dataview2.Table = dt_seg_attpt
-                    dataview2.RowFilter = "strsection='" & txtStrSect.Text & "' AND (chain<" & dist1 & " OR chain >" & dist2 & ")"
+                    dataview2.RowFilter = "strsection='" & txtStrSect.Text & "' AND (chain<" & dist1.ToString(System.Globalization.CultureInfo.InvariantCulture) & " OR chain >" & dist2.ToString(System.Globalization.CultureInfo.InvariantCulture) & ")"
                     ' Deleting shrinks the view, so walking backwards keeps the remaining indexes
                     ' valid.
                     For i = dataview2.Count - 1 To 0 Step -1
@@ -198,11 +198,11 @@ Partial Public Class frmSegment
                         ' When a voltage is chosen and the current construction is rated for
                         ' another voltage, the highest construction for that voltage is selected
                         ' instead.
-                        If Not (IsDBNull(aRow.Cells("constr").Value)) And (cmbVoltage.Text <> "All") Then
+                        If Not (IsDBNull(aRow.Cells("constr").Value)) And (cmbVoltage.Text <> "All") And (cmbVoltage.Text <> "") Then
                             selconstr = aRow.Cells("constr").Value
                             selconstr = selconstr.Substring(0, selconstr.LastIndexOf("(") - 1).Trim() 'get the newly selected construction
                             aConstr = clsPnWAPI.ConstrDB.Item(selconstr)
-                            If CSng(cmbVoltage.Text) <> aConstr.nomVoltLL Then aRow.Cells("construct").Value = dtr4(0)("descr")
+                            If CSng(cmbVoltage.Text) <> aConstr.nomVoltLL AndAlso dtr4.Count > 0 Then aRow.Cells("construct").Value = dtr4(0)("descr")
                         End If
                     Next
 
@@ -259,7 +259,8 @@ Partial Public Class frmSegment
                     x1 = 0
                     Do
                         x1 += 1
-                    Loop Until (i - x1) < 0 Or dgPoles.Rows(i - x1).Cells("include").Value
+                    Loop Until (i - x1) < 0 OrElse dgPoles.Rows(i - x1).Cells("include").Value
+                    If (i - x1) < 0 Then Continue For
                     id1 = dgPoles.Rows(i - x1).Cells("id").Value
                     dtr = dt_profpoles.Select("id='" & id0 & "'")
                     XY1.X = dtr(0)("easting") : XY1.Y = dtr(0)("northing")
@@ -438,8 +439,8 @@ Partial Public Class frmSegment
                     _optBelow_4.Checked = True
                 End If
                 If IsNothing(dvPoles) = False Then
-                    dvPoles.RowFilter = "strsection='" & txtStrSect.Text & "'"
-                    dvTemps.RowFilter = "strsection='" & txtStrSect.Text & "'"
+                    dvPoles.RowFilter = "strsection='" & txtStrSect.Text.Replace("'", "''") & "'"
+                    dvTemps.RowFilter = "strsection='" & txtStrSect.Text.Replace("'", "''") & "'"
                 End If
                 CurrentSeg = txtStrSect.Text
                 LoadPoles()
