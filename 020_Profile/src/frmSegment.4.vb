@@ -15,10 +15,10 @@ Partial Public Class frmSegment
         Dim TempStr As String = ""
         Count = 0
         dgTemps.EndEdit()
-        ' Rows 0 to 3 are read without a count check, so the grid must hold at least four rows.
+        ' Up to the first four rows are read, limited by the number of rows in the grid.
         ' Each selected row gives "label,temp,R;G;B", joined by commas. Two rows give, for
         ' example, "Max,75,255;0;0,Min,5,0;0;255".
-        For x As Short = 0 To 3
+        For x As Short = 0 To Math.Min(3, dgTemps.RowCount - 1)
             If dgTemps.Rows(x).Cells.Item("selected").Value Then
                 Count += 1
                 cRGB = dgTemps.Rows(x).Cells.Item("colour").Style.BackColor.R.ToString & ";" & dgTemps.Rows(x).Cells.Item("colour").Style.BackColor.G.ToString & ";" & dgTemps.Rows(x).Cells.Item("colour").Style.BackColor.B.ToString
@@ -42,10 +42,10 @@ Partial Public Class frmSegment
             Dim drow As DataRow
             x = 0
 
-            drows = dt_seg_temps.Select("strsection='" & txtStrSect.Text & "'", "temp")
+            drows = dt_seg_temps.Select("strsection='" & txtStrSect.Text.Replace("'", "''") & "'", "temp")
 
             If drows.Count > 0 Then
-                dvTemps.RowFilter = "strsection='" & txtStrSect.Text & "'"
+                dvTemps.RowFilter = "strsection='" & txtStrSect.Text.Replace("'", "''") & "'"
             Else
                 For U As Short = 1 To 4
                     If x < 7 Then
@@ -219,15 +219,15 @@ Partial Public Class frmSegment
                         ' before the view filters are reset, otherwise the views would show no
                         ' rows for the segment.
                         For Each dt In dTables
-                            drows = dt.Select("strsection='" & CurrentSeg & "'")
+                            drows = dt.Select("strsection='" & CurrentSeg.Replace("'", "''") & "'")
                             For Each drow In drows
                                 drow.BeginEdit()
                                 drow.Item("strsection") = txtStrSect.Text
                                 drow.EndEdit()
                             Next
                         Next
-                        dvPoles.RowFilter = "strsection='" & txtStrSect.Text & "'"
-                        dvTemps.RowFilter = "strsection='" & txtStrSect.Text & "'"
+                        dvPoles.RowFilter = "strsection='" & txtStrSect.Text.Replace("'", "''") & "'"
+                        dvTemps.RowFilter = "strsection='" & txtStrSect.Text.Replace("'", "''") & "'"
                     End If
 
                     BindS1.Current.row.Item("strainsect") = txtStrSect.Text
@@ -281,7 +281,7 @@ Partial Public Class frmSegment
     Private Sub dgTemps_CellDoubleClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgTemps.CellDoubleClick
         ' The table column ordinal is used as the grid column index, so grid columns must stay in
         ' table order.
-        If e.ColumnIndex = dt_seg_temps.Columns.Item("colour").Ordinal Then
+        If e.ColumnIndex = dt_seg_temps.Columns.Item("colour").Ordinal AndAlso e.RowIndex >= 0 Then
             Dim res As DialogResult = Color1.ShowDialog
             If Not res = Windows.Forms.DialogResult.Cancel Then
                 dgTemps.Rows(e.RowIndex).Cells.Item("colour").Style.BackColor = Color1.Color
@@ -312,10 +312,11 @@ Partial Public Class frmSegment
 
     Private Sub txtMEStype_TextChanged(sender As Object, e As EventArgs) Handles txtMEStype.TextChanged
         'Changed so can be used for AS NZS 3679 poles too, where 0 implies all loads calculated once at MEStype
-        If txtMEStype.Text.Length > 0 Then
+        Dim mesVal As Double
+        If txtMEStype.Text.Length > 0 AndAlso Double.TryParse(txtMEStype.Text, mesVal) Then
             ' -2 selects MES, -1 selects individual, and 0 or more is a specified value.
-            ' Non-numeric text throws. Values below -2 change no option.
-            Select Case CInt(txtMEStype.Text)
+            ' Non-numeric text changes no option. Values below -2 change no option.
+            Select Case CInt(mesVal)
                 Case -2
                     radMES.Checked = True
                 Case -1
@@ -358,15 +359,15 @@ Partial Public Class frmSegment
                         Dim drow As DataRow
                         Dim seg As String
 
-                        seg = txtStrSect.Text
+                        seg = CurrentSeg
                         ' Child rows are removed before the segment row itself. No and Cancel
                         ' leave everything unchanged.
-                        drows = dt_seg_attpt.Select("strsection='" & seg & "'")
+                        drows = dt_seg_attpt.Select("strsection='" & seg.Replace("'", "''") & "'")
                         For Each drow In drows
                             dt_seg_attpt.Rows.Remove(drow)
                         Next
 
-                        drows = dt_seg_temps.Select("strsection='" & seg & "'")
+                        drows = dt_seg_temps.Select("strsection='" & seg.Replace("'", "''") & "'")
                         For Each drow In drows
                             dt_seg_temps.Rows.Remove(drow)
                         Next
@@ -444,7 +445,7 @@ Partial Public Class frmSegment
             ' Candidate segments share the first or last attachment point of this one, matched on
             ' both pole id and attachment height, and must also have the same conductor and
             ' tension to be listed.
-            dr = dt_seg_attpt.Select("strsection<>'" & SName & "' AND ((attht=" & YPSgh & " AND id='" & YPId & "') OR (attht=" & YPFgh & " AND id='" & YPFn & "'))")
+            dr = dt_seg_attpt.Select("strsection<>'" & SName & "' AND ((attht=" & YPSgh.ToString(System.Globalization.CultureInfo.InvariantCulture) & " AND id='" & YPId & "') OR (attht=" & YPFgh.ToString(System.Globalization.CultureInfo.InvariantCulture) & " AND id='" & YPFn & "'))")
             Dim segs As New List(Of String)
             If dr.Count > 0 Then
                 For Each drw As DataRow In dr
@@ -460,6 +461,7 @@ Partial Public Class frmSegment
                 Next
             End If
             Dim frm0 As New PNWReports.frmGrid0
+            Try
             frm0.Text = "Select segment to combine"
             With frm0.DataGridView1
                 .RowHeadersVisible = False
@@ -477,7 +479,7 @@ Partial Public Class frmSegment
                 Dim xid As String
 
                 'If attpoles.strsection=seg (remove record) else set value to refer to
-                dr = dt_seg_attpt.Select("strsection='" & seg & "'", "chain")
+                dr = dt_seg_attpt.Select("strsection='" & seg.Replace("'", "''") & "'", "chain")
                 ' The shared end pole is kept once. The current segment drops its copy of the
                 ' chosen segment's first pole, or failing that its last pole, before the chosen
                 ' segment's rows are relabelled to SName.
@@ -502,7 +504,7 @@ Partial Public Class frmSegment
                 Next
                 ' Temperature cases of the absorbed segment are discarded, and the current
                 ' segment's cases apply to the combined one.
-                dr = dt_seg_temps.Select("strsection='" & seg & "'")
+                dr = dt_seg_temps.Select("strsection='" & seg.Replace("'", "''") & "'")
                 For Each row1 As DataRow In dr
                     dt_seg_temps.Rows.Remove(row1)
                 Next
@@ -512,7 +514,9 @@ Partial Public Class frmSegment
                 PopulateSegDropdown()
                 TheProfForm.DrawPic(Nothing, "")
             End If
-            frm0.Dispose()
+            Finally
+                frm0.Dispose()
+            End Try
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information, "Combine segments")
         End Try
