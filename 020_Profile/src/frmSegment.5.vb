@@ -295,6 +295,7 @@ Partial Public Class frmSegment
             End With
 
             f1.ShowDialog()
+            f1.Dispose()
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information, "Constr show")
         End Try
@@ -306,6 +307,7 @@ Partial Public Class frmSegment
             ' MES is read whatever way the dialog closed. Setting the text raises TextChanged,
             ' which updates sMES.
             txtSpecMES.Text = fml.MES.ToString
+            fml.Dispose()
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information, System.Reflection.MethodBase.GetCurrentMethod.Name)
         End Try
@@ -338,7 +340,9 @@ Partial Public Class frmSegment
             txtCondCode.Text = d1("condcode")
             lblDesc.Text = "Description: " & d1("descript")
             Dim i As Int16 = 0
-            dt_seg_temps.Rows.Clear()
+            For Each drOld As DataRow In dt_seg_temps.Select("strsection='" & Me.txtStrSect.Text.Replace("'", "''") & "'")
+                dt_seg_temps.Rows.Remove(drOld)
+            Next
             For Each kvp As System.Collections.Generic.KeyValuePair(Of String, Object) In d1
                 Select Case kvp.Key
                     ' These keys hold conductor data and are not tension rows.
@@ -388,9 +392,9 @@ Partial Public Class frmSegment
     Private Sub txtStrSect_Leave(sender As Object, e As EventArgs) Handles txtStrSect.Leave
         Try
             ErrorProvider1.Clear()
-            Dim fnd() As DataRow = dt_segments.Select("strainsect='" & Me.txtStrSect.Text & "'")
-            ' Any segment row that already has this ID raises the error.
-            If fnd.Count > 0 Then
+            Dim fnd() As DataRow = dt_segments.Select("strainsect='" & Me.txtStrSect.Text.Replace("'", "''") & "'")
+            ' Any other segment row that already has this ID raises the error.
+            If fnd.Count > 0 AndAlso Not (fnd.Count = 1 AndAlso BindS1.Current IsNot Nothing AndAlso fnd(0) Is BindS1.Current.row) Then
                 ErrorProvider1.SetError(txtStrSect, "ID already in use")
             End If
 
