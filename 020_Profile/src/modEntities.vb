@@ -110,7 +110,7 @@ Friend Class PoleDetails
                     ' A pole at chainage 0 gets no span label.
                     If Ch > 0 Then
                         ' find previous pole
-                        Dim rx() = dt_profpoles.Select("distance < " & Ch.ToString, "distance")
+                        Dim rx() = dt_profpoles.Select("distance < " & Ch.ToString(System.Globalization.CultureInfo.InvariantCulture), "distance")
                         If rx.Count > 0 Then
                             r0 = rx(rx.Length - 1)
                             dist = GetSpanLen(r0("id"), PoleID, False)
@@ -119,6 +119,7 @@ Friend Class PoleDetails
                             Dim gl = GLHeight(Ch - dist / 2)
                             i = BlockAddText2(hBLock, dist.ToString, Ch - dist / 2, gl * Vs - 4, 7, 3, 1, 0, 0)
                         Else
+                            dist = Ch
                             Dim gl = GLHeight(Ch / 2)
                             i = BlockAddText2(hBLock, Ch.ToString, Ch / 2, gl * Vs - 4, 7, 3, 1, 0, 0)
                         End If
@@ -177,7 +178,7 @@ Friend Class PoleDetails
         If api.GetPnWOpt("profiler", "show_dist", "true") Then
             If Ch > 0 Then
                 ' find previous pole
-                Dim rx() = dt_profpoles.Select("distance < " & Ch.ToString, "distance")
+                Dim rx() = dt_profpoles.Select("distance < " & Ch.ToString(System.Globalization.CultureInfo.InvariantCulture), "distance")
                 If rx.Count > 0 Then
                     Dim r0 = rx(rx.Length - 1)
                     Dim dist = GetSpanLen(r0("id"), PoleID, False)
