@@ -265,7 +265,8 @@ Public Module modProfile
     Public Function GetExternalTipload(aPoleID As String) As String
         Try
 
-            Dim tmp As String = Path.GetTempFileName & ".pnwx"
+            Dim tmpName As String = Path.GetTempFileName
+            Dim tmp As String = tmpName & ".pnwx"
 
             Dim sw As New StreamWriter(tmp)
 
@@ -278,10 +279,14 @@ Public Module modProfile
             frm.OpenTiploadFile(tmp, False)
             frm.Visible = False
 
-            Return frm.DotheTiploadCalc
+            Dim result As String = frm.DotheTiploadCalc
+            File.Delete(tmp)
+            File.Delete(tmpName)
+            Return result
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information, System.Reflection.MethodBase.GetCurrentMethod.Name)
+            Return ""
         End Try
     End Function
 
@@ -871,11 +876,11 @@ ByVal DistfromXL As Single, ByVal MaxSag As Single) As Single
         Try
             Ch = dChain
             If dt_gnd.Rows.Count > 0 Then
-                Drs = dt_gnd.Select("chainage>=" & Ch, "chainage")
+                Drs = dt_gnd.Select("chainage>=" & Ch.ToString(System.Globalization.CultureInfo.InvariantCulture), "chainage")
                 ' Past the last ground point, northing is held and easting grows by the extra
                 ' chainage.
                 If Drs.Count = 0 Then
-                    Drs = dt_gnd.Select("chainage<" & Ch, "chainage")
+                    Drs = dt_gnd.Select("chainage<" & Ch.ToString(System.Globalization.CultureInfo.InvariantCulture), "chainage")
                     de = Drs(Drs.Count - 1)("easting")
                     dn = Drs(Drs.Count - 1)("northing")
 
@@ -886,7 +891,7 @@ ByVal DistfromXL As Single, ByVal MaxSag As Single) As Single
                     deText = Drs(0)("easting")
                     dnText = Drs(0)("northing")
                     chText = Drs(0)("chainage")
-                    Drs = dt_gnd.Select("chainage<" & Ch, "chainage")
+                    Drs = dt_gnd.Select("chainage<" & Ch.ToString(System.Globalization.CultureInfo.InvariantCulture), "chainage")
                     If Drs.Count > 0 Then
                         de = Drs(Drs.Count - 1)("easting")
                         dn = Drs(Drs.Count - 1)("northing")
@@ -1166,6 +1171,7 @@ ByVal DistfromXL As Single, ByVal MaxSag As Single) As Single
                 Dim logoimage As New Bitmap(My.Resources.logo30mm600dpi)
                 Dim fil As String = System.IO.Path.GetTempFileName & ".png"
                 logoimage.Save(fil, System.Drawing.Imaging.ImageFormat.Png)
+                logoimage.Dispose()
                 Dim image As Shapes.Image = para.AddImage(fil)
                 image.LockAspectRatio = True
                 image.Height = "12mm"
@@ -1188,6 +1194,7 @@ ByVal DistfromXL As Single, ByVal MaxSag As Single) As Single
                         bit.RotateFlip(RotateFlipType.Rotate90FlipNone)
                         vertbit = System.IO.Path.GetTempFileName & ".png"
                         bit.Save(vertbit, System.Drawing.Imaging.ImageFormat.Png)
+                        bit.Dispose()
                     Else
                         vertbit = drawbit
                     End If
@@ -1198,7 +1205,7 @@ ByVal DistfromXL As Single, ByVal MaxSag As Single) As Single
 
                     ' Centres the image on the 21 cm A4 width. A rotated capture prints 22 × hh /
                     ' ww cm wide. Example: ww 1200 and hh 600 give 11 cm wide and a 5 cm offset.
-                    image2.Left = Unit.FromCentimeter(((21 - (22 * hh) / ww) / 2))
+                    image2.Left = Unit.FromCentimeter(((21 - (22 * Math.Min(hh, ww)) / Math.Max(hh, ww)) / 2))
 
                     .AddPageBreak()
                 End If
@@ -1260,7 +1267,7 @@ ByVal DistfromXL As Single, ByVal MaxSag As Single) As Single
                             End If
 
                             ' Drops the leading vbCrLf that starts every tipload block.
-                            tipdat = tipdat.Substring(2)
+                            If tipdat.Length >= 2 Then tipdat = tipdat.Substring(2)
 
                         End If
 
@@ -1341,7 +1348,7 @@ ByVal DistfromXL As Single, ByVal MaxSag As Single) As Single
                     For Each dr2 As DataRow In drstemp2
                         poleslist &= dr2("id") & ", "
                     Next
-                    poleslist = poleslist.Substring(0, poleslist.Length - 2)
+                    If poleslist.Length > 0 Then poleslist = poleslist.Substring(0, poleslist.Length - 2)
 
                     AddaRow(tableSegs, False, id, condt, sagt, tenst, templist, poleslist)
                 Next
@@ -1517,7 +1524,7 @@ ByVal DistfromXL As Single, ByVal MaxSag As Single) As Single
                     values(i) = drs(0)("mes").ToString
                     i += 1
                 End If
-                If DetailstoPrint.Contains("Tension") Then
+                If UseStress OrElse DetailstoPrint.Contains("Tension") Then
                     values(i) = drs(0)("tension").ToString
                     i += 1
                 End If
@@ -1525,7 +1532,7 @@ ByVal DistfromXL As Single, ByVal MaxSag As Single) As Single
                     values(i) = s
                     i += 1
                 Next
-                If DetailstoPrint.Contains("Act no wind tens") Then
+                If UseStress OrElse DetailstoPrint.Contains("Act no wind tens") Then
                     values(i) = cct.ActTens.ToString
                     i += 1
                 End If
