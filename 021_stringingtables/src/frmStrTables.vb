@@ -288,7 +288,8 @@ Public Class frmStrTables
                 ' The CSV is written to the temp name with ".csv" added, which is a separate path
                 ' from the file GetTempFileName creates. StreamWriter writes UTF-8 by default,
                 ' which keeps the degree signs in the units text.
-                Dim sTemp As String = Path.GetTempFileName & ".csv"
+                Dim sTempBase As String = Path.GetTempFileName
+                Dim sTemp As String = sTempBase & ".csv"
                 Dim sw As New StreamWriter(sTemp)
                 sw.WriteLine(row)
                 ' Close flushes and releases the file before Convert reads it.
@@ -297,6 +298,8 @@ Public Class frmStrTables
                 Dim c As New clsCSV2XLS(False, False)
 
                 c.Convert(sTemp, txtSave.Text)
+                File.Delete(sTemp)
+                File.Delete(sTempBase)
 
                 MsgBox("File saved", MsgBoxStyle.Information Or vbOKOnly, "Stringing tables")
             Else
@@ -352,12 +355,14 @@ Public Class frmStrTables
                 row += Ssep & "TEMPERATURES" & vbCrLf
 
                 tensionloc = cmbTens2.Text
-                ' There is no "table" case here, unlike DoCalc1, so that unit leaves Tens at 0.
+                ' The same units as DoCalc1 are handled here.
                 Select Case tensionloc
                     Case "%CBL"
                         Tens = cond.CBL * CSng(txtTens2.Text) / 100
                     Case "tension"
                         Tens = txtTens2.Text
+                    Case "table"
+                        Tens = api.TabletokN(txtTens2.Text, txtCode2.Text)
                 End Select
 
                 'set the ice for this run. the rest needs to be set back to none.
@@ -401,13 +406,16 @@ Public Class frmStrTables
                 row += vbCrLf & vbCrLf & lblUnits2.Text
 
 
-                Dim sTemp As String = Path.GetTempFileName & ".csv"
+                Dim sTempBase As String = Path.GetTempFileName
+                Dim sTemp As String = sTempBase & ".csv"
                 Dim sw As New StreamWriter(sTemp)
                 sw.WriteLine(row)
                 sw.Close()
 
                 Dim c As New clsCSV2XLS(False, False)
                 c.Convert(sTemp, txtSave2.Text)
+                File.Delete(sTemp)
+                File.Delete(sTempBase)
 
                 MsgBox("File saved", MsgBoxStyle.Information Or vbOKOnly, "Stringing tables")
             Else
@@ -457,6 +465,9 @@ Public Class frmStrTables
                     Return False
                 End If
             Next
+            If txtInc.ToSingle = 0 OrElse txtIncTemp.ToSingle = 0 Then
+                Return False
+            End If
             ' These are plain TextBoxes, so only their length is checked here.
             Dim t() As TextBox = _
                 {txtCode, txtTens, txtSave}
@@ -484,6 +495,9 @@ Public Class frmStrTables
                     Return False
                 End If
             Next
+            If txtTempInc2.ToSingle = 0 Then
+                Return False
+            End If
             Dim t() As TextBox = _
                 {txtCode2, txtTens2, txtSave2}
             For Each p As TextBox In t
@@ -505,6 +519,7 @@ Public Class frmStrTables
             f.ShowDialog()
             ' f.MES is copied however the dialog was closed.
             txtMES.Text = f.MES.ToString
+            f.Dispose()
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information Or vbOKOnly, System.Reflection.MethodBase.GetCurrentMethod.Name)
         End Try
@@ -516,6 +531,7 @@ Public Class frmStrTables
             Dim f As New frmMESfromSag
             f.ShowDialog()
             txtMES2.Text = f.MES.ToString
+            f.Dispose()
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information Or vbOKOnly, System.Reflection.MethodBase.GetCurrentMethod.Name)
