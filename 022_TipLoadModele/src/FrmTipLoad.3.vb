@@ -134,6 +134,7 @@ Partial Public Class frmTipLoad
 
         Dim i As Short, j As Short
         Dim k As Short
+        Dim bUnopenable As Boolean
 
         Try
             ' A passed name skips the dialog. Cancelling the dialog leaves the form untouched.
@@ -328,6 +329,7 @@ Partial Public Class frmTipLoad
                         Else
                             ' MsgBox the file is not a PNW 7 file
                             MsgBox("That is not a v7 tipload file", vbInformation, "Open tipload")
+                            bUnopenable = True
                         End If
                         doc = Nothing
 
@@ -517,15 +519,17 @@ Partial Public Class frmTipLoad
 
                             Else
                                 MsgBox("This file cannot be opened", vbInformation, "Tipload")
+                                bUnopenable = True
                             End If
 
                         Else
                             MsgBox("This file cannot be opened", vbInformation, "Tipload")
+                            bUnopenable = True
                         End If
 
                 End Select
                 ' Merged files are not recorded as recent files.
-                If Not Mergeonly Then m_MruList.Add(sFile)
+                If Not Mergeonly And Not bUnopenable Then m_MruList.Add(sFile)
                 ' Marks every loaded row as Unchanged, so freshly loaded data does not count as an
                 ' edit.
                 dt_Tip.AcceptChanges()
