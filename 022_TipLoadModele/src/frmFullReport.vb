@@ -119,6 +119,10 @@ Public Class frmFullReport
         Grid1.Height = Me.Height - Grid1.Top - 40
     End Sub
 
+    Private Sub frmFullReport_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        If fBold IsNot Nothing Then fBold.Dispose()
+    End Sub
+
     Private Sub Grid1_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles Grid1.CellFormatting
         Try
             If Grid1("dirn", e.RowIndex).Value = WorstDir(iSel) Then e.CellStyle.Font = fBold
