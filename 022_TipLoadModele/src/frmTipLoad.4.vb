@@ -324,6 +324,7 @@ Partial Public Class frmTipLoad
             checkboxHeader231.Location = rect.Location
 
             AddHandler checkboxHeader231.CheckedChanged, AddressOf checkboxHeader231_CheckedChanged
+            dgCcts.Controls.Add(checkboxHeader231)
             '------------------------------------------
             Icon = api.FormIcon()
             If Not TrialMode Then BackgroundImage = Nothing
@@ -356,7 +357,7 @@ Partial Public Class frmTipLoad
         For Each MyRow As DataGridViewRow In dgCcts.Rows
             ' Cells(0) must be the Include checkbox column, because every row's first cell is
             ' overwritten with the header state.
-            MyRow.Cells(0).Value = MyCheckBox.Checked
+            If Not MyRow.IsNewRow Then MyRow.Cells(0).Value = MyCheckBox.Checked
         Next
     End Sub
     Private Sub TextBox_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs)
