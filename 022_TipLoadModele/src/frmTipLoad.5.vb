@@ -115,6 +115,7 @@ Partial Public Class frmTipLoad
                     f2 = New LoadMESform.frmMESfromSag
                     f2.ShowDialog()
                     dgCcts(e.ColumnIndex, e.RowIndex).Value = f2.MES
+                    f2.Dispose()
                 Case Else
 
             End Select
@@ -154,6 +155,7 @@ Partial Public Class frmTipLoad
             x = HtmlPanel1.Text
         Catch ex As Exception
             x = ""
+            MsgBox("Error in tipload calculation" & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, "Tiploads")
         End Try
         Return x
     End Function
