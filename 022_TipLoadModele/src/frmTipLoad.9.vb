@@ -15,9 +15,11 @@ Partial Public Class frmTipLoad
     End Sub
 
     Private Sub SaveDataToProfileToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SaveDataToProfileToolStripMenuItem.Click
-        ' GetTempFileName creates an empty file, but the data goes to a separate path with ".pnwx"
-        ' appended.
-        Dim fName As String = IO.Path.GetTempFileName & ".pnwx"
+        ' GetTempFileName creates an empty file, which is deleted at once; the data goes to that
+        ' name with ".pnwx" appended.
+        Dim tmpName As String = IO.Path.GetTempFileName
+        IO.File.Delete(tmpName)
+        Dim fName As String = tmpName & ".pnwx"
         SavetoXML(fName)
         mSavedFileName = fName
         ' These are set before Close so they still hold their values once the form has closed.
@@ -33,7 +35,7 @@ Partial Public Class frmTipLoad
     Private Sub ImportFromExcel()
         Dim dr As DataRow, newRow As DataRow
         Dim dt As New DataTable
-        Dim conn As OleDbConnection
+        Dim conn As OleDbConnection = Nothing
         Dim da As OleDbDataAdapter
         Dim ds As DataSet
         Dim ht1 As Single, ht2 As Single, sag As Single
@@ -47,7 +49,7 @@ Partial Public Class frmTipLoad
             With OpenFileDialog1
                 .Filter = "Excel file|*.xls;*.xlsx"
                 .DefaultExt = "xls"
-                .ShowDialog()
+                If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                 ' An empty name means no file was chosen.
                 If .FileName = "" Then Exit Sub
                 fileName = .FileName
@@ -148,6 +150,8 @@ Partial Public Class frmTipLoad
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information, System.Reflection.MethodInfo.GetCurrentMethod.Name)
+        Finally
+            If conn IsNot Nothing Then conn.Close()
         End Try
     End Sub
 End Class
