@@ -89,6 +89,8 @@ Public Class frmWindDetails
     Private Sub CreateDwg()
 
         Try
+            If hLcDrw3 <> 0 Then Lcad.DeleteDrawing(hLcDrw3)
+            If hLcWnd3 <> 0 Then Lcad.DeleteWindow(hLcWnd3)
             hLcWnd3 = Lcad.CreateWindow(Me.Handle(), 3, 0, 0, 100, 100)
 
             Lcad.GetClientSize(Me.Handle(), Wfrm, Hfrm)
@@ -170,8 +172,8 @@ Public Class frmWindDetails
                 If val > MaxVal Then MaxVal = val
             Next
             ' Scales the largest magnitude to the outer ring, for example a maximum of 2.5 gives a
-            ' factor of 40. All-zero loads make MaxVal 0, so the factor is infinite.
-            MultFac = 100 / MaxVal
+            ' factor of 40. All-zero loads make MaxVal 0, so the factor is set to 0.
+            MultFac = If(MaxVal > 0, 100 / MaxVal, 0)
             For i = 0 To 359 Step sStep
                 val = Math.Sqrt(Math.Pow(aa(i).xMWL1, 2) + Math.Pow(aa(i).yMWL1, 2)) * MultFac
                 ' Sine on x and cosine on y put 0° at the top and run clockwise, matching the 90
