@@ -199,6 +199,7 @@ Module modMiscTipLd
             Dim logo As System.Drawing.Bitmap = New System.Drawing.Bitmap(My.Resources.logo30mm600dpi)
             logoPath = System.IO.Path.GetTempFileName() & ".png"
             logo.Save(logoPath, ImageFormat.Png)
+            logo.Dispose()
             ' Add the logo at the end of the first and last
             ' paragraphs of the header text.
             Dim logoShape As MigraDoc.DocumentObjectModel.Shapes.Image
@@ -280,7 +281,7 @@ Module modMiscTipLd
                     AddaRow(thisTable, "Direction", CStr(Stay1.Dir) & "°", " ", "Direction", theForm.txtPlantDir2.Text & "°")
                     If Not (IsNothing(Stay1.Wire)) AndAlso Stay1.Wire.Length > 0 Then AddaRow(thisTable, "Wire", Stay1.Wire)
 
-                Else
+                ElseIf bStayed Then
                     'Add the stay details.
                     AddaRow(thisTable, "")
                     AddaRow(thisTable, "Stay 1:")
@@ -288,6 +289,11 @@ Module modMiscTipLd
                     AddaRow(thisTable, "Angle to ground", CStr(Stay1.Gnd) & "°")
                     AddaRow(thisTable, "Direction", CStr(Stay1.Dir) & "°")
                     If Not (IsNothing(Stay1.Wire)) AndAlso Stay1.Wire.Length > 0 Then AddaRow(thisTable, "Wire", Stay1.Wire)
+                ElseIf theForm.chkPlant2.Checked And theForm.chkPlant.Checked Then
+                    AddaRow(thisTable, "")
+                    AddaRow(thisTable, " ", " ", " ", "Plant", theForm.cmbPlant2.Text)
+                    AddaRow(thisTable, " ", " ", " ", "Attachment Ht", theForm.txtPlantAttHt2.Text & strUnitLength)
+                    AddaRow(thisTable, " ", " ", " ", "Direction", theForm.txtPlantDir2.Text & "°")
                 End If
                 If api.NumStays = 2 Then
                     AddaRow(thisTable, "")
@@ -357,6 +363,7 @@ Module modMiscTipLd
                 ' label.
                 For i = 0 To dictResults.Count - 1
                     Try
+                        ColHeaders(i + 1) = ""
                         dResult = dictResults(dictResults.Keys(i))
                         ColHeaders(i + 1) = dResult(sColNames(j)).ToString
                         bCol = True
@@ -390,6 +397,7 @@ Module modMiscTipLd
                     ColHeaders(0) = sColHeadings(j)
                     For i = 0 To dictResults.Count - 1
                         Try
+                            ColHeaders(i + 1) = ""
                             dResult = dictResults(dictResults.Keys(i))
                             ColHeaders(i + 1) = dResult(sColNames(j)).ToString
                             bCol = True
@@ -553,7 +561,7 @@ Module modMiscTipLd
             Row = tabl.AddRow
             Row.Shading.Color = Colors.PaleGreen
             For i = 0 To things.Length - 1
-                If Not IsDBNull(things(i)) AndAlso things(i).Length > 0 Then
+                If Not String.IsNullOrEmpty(things(i)) Then
                     Cell = Row.Cells(i)
                     Cell.AddParagraph(things(i) & "")
                     Cell.Style = "norm-c"
