@@ -34,7 +34,7 @@ Namespace PNWCommon
             Using g = Graphics.FromImage(bmp)
                 g.CopyFromScreen(frm.PointToScreen(New Point(x, y)), Point.Empty, bmp.Size)
             End Using
-            Dim png = Path.GetTempFileName & ".png"
+            Dim png = Path.Combine(Path.GetTempPath, Path.GetRandomFileName & ".png")
             bmp.Save(png, Imaging.ImageFormat.Png)
             bmp.Dispose()
             Return png
