@@ -53,7 +53,7 @@ Public Class GroundImport
                     ' Requires the ACE OLE DB 12.0 provider. Ground points must be on a sheet
                     ' named groundline.
                     Dim strconnection As String = "Provider=Microsoft.ace.OLEDB.12.0;Data Source=" & sPath & ";Extended Properties='Excel 12.0;HDR=NO;'"
-                    Dim Conn As New OleDb.OleDbConnection(strconnection)
+                    Using Conn As New OleDb.OleDbConnection(strconnection)
                     Dim olecmd As System.Data.OleDb.OleDbDataAdapter
                     Dim olecmd_segs As System.Data.OleDb.OleDbDataAdapter
                     Dim dsn As String
@@ -258,6 +258,7 @@ nextseg:
                             End If
                         End If
                     Next
+                    End Using
 
 
 
@@ -578,7 +579,7 @@ nextseg:
             row("mes") = api.CalcMES(spans) ' maybe not a compulsory field to populate from ENE
 
             ' The segment row is committed before its attachment and temperature rows. An error
-            ' after this point leaves the segment with only part of its child rows.
+            ' after this point is undone by the handler below, which removes the segment's rows.
             dt_segs.Rows.Add(row)
             'and now the attachment points
             aArr = attachHtString.split(",")
@@ -613,6 +614,10 @@ nextseg:
                 dt_seg_temps.Rows.Add(row)
             Next
         Catch ex As Exception
+            Dim sect As String = "SS" + segCnt.ToString
+            For Each r As DataRow In dt_segs.Select("strainsect='" & sect & "'") : dt_segs.Rows.Remove(r) : Next
+            For Each r As DataRow In dt_seg_attpt.Select("strsection='" & sect & "'") : dt_seg_attpt.Rows.Remove(r) : Next
+            For Each r As DataRow In dt_seg_temps.Select("strsection='" & sect & "'") : dt_seg_temps.Rows.Remove(r) : Next
             MsgBox(ex.Message, MsgBoxStyle.Information, "Put in segment")
         End Try
 
