@@ -29,8 +29,9 @@ Public Class frmCondLibrary
     Private Sub frmCondLibrary_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim t As DataTable
         Try
-            Dim reader As XmlReader = XmlReader.Create(clsPnWAPI.PnWDB, New XmlReaderSettings)
-            ds.ReadXml(reader)
+            Using reader As XmlReader = XmlReader.Create(clsPnWAPI.PnWDB, New XmlReaderSettings)
+                ds.ReadXml(reader)
+            End Using
 
             ToolStripComboBox1.Items.Add("Choose Table to display...")
             For i As Integer = 0 To tables_actual.Length - 1
@@ -41,7 +42,6 @@ Public Class frmCondLibrary
             For Each t In ds.Tables
                 If tables_actual.Contains(t.TableName) Then ToolStripComboBox1.Items.Add(Tbls(t.TableName))
             Next
-            reader.Close()
             Icon = mFormIcon()
             SetFonts(Me)
             If bUseStress Then
@@ -441,7 +441,7 @@ Public Class frmCondLibrary
                     myprops = New DBpassword.Props
                     myprops.DBpath = clsPnWAPI.Options("dbpath")
                     'if password is wrong then console will remain locked
-                    If Not msg = myprops.CurrentPassword Then
+                    If Not String.Equals(msg, myprops.CurrentPassword) Then
                         MsgBox("Invalid password. Database will remain in read only mode",
                                vbInformation, "Database")
                         myprops = Nothing
