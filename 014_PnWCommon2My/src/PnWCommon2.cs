@@ -307,10 +307,11 @@ namespace PnWCommon2
         {
             bool Convert = default;
             string Fileds = default;
+            System.Data.OleDb.OleDbConnection conn = null;
             try
             {
                 // Create the connection and open it
-                var conn = new System.Data.OleDb.OleDbConnection("Provider=Microsoft.ace.OLEDB.12.0;Data Source=" + xlsout + ";Extended Properties='Excel 8.0;HDR=YES;'");
+                conn = new System.Data.OleDb.OleDbConnection("Provider=Microsoft.ace.OLEDB.12.0;Data Source=" + xlsout + ";Extended Properties='Excel 8.0;HDR=YES;'");
                 conn.Open();
                 var cmd = new System.Data.OleDb.OleDbCommand();
                 cmd.Connection = conn;
@@ -390,6 +391,7 @@ namespace PnWCommon2
             }
             catch (Exception ex10)
             {
+                if (conn != null) conn.Close();
                 // Errors are shown in a message box titled with the method name, so this path
                 // needs an interactive session.
                 Interaction.MsgBox(ex10.Message, MsgBoxStyle.Information, System.Reflection.MethodBase.GetCurrentMethod().Name);
