@@ -290,6 +290,7 @@ Public Class frmCondSep
                 ' RenderDocument in Printout has run.
                 FileName = System.IO.Path.GetTempFileName + ".png"
                 bm.Save(FileName, System.Drawing.Imaging.ImageFormat.Png)
+                bm.Dispose()
                 Dim logo As Shapes.Image = p.AddImage(FileName)
                 logo.LockAspectRatio = True
                 logo.Height = "15mm"
