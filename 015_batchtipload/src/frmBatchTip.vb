@@ -362,6 +362,7 @@ Public Class frmBatchTip
                 ' first.
                 Dim tempLogo30mm As String = System.IO.Path.GetTempFileName + ".png"
                 bMap30mm.Save(tempLogo30mm, System.Drawing.Imaging.ImageFormat.Png)
+                bMap30mm.Dispose()
 
                 Dim img30mm As Shapes.Image = o.AddImage(tempLogo30mm)
                 img30mm.LockAspectRatio = True
