@@ -112,6 +112,7 @@ Module PoleReport
                 tmpfnm = System.IO.Path.GetTempFileName & ".png"
 
                 img.Save(tmpfnm, System.Drawing.Imaging.ImageFormat.Png)
+                img.Dispose()
                 image = para.AddImage(tmpfnm)
                 image.LockAspectRatio = True
                 image.Height = "15mm"
@@ -239,6 +240,7 @@ Module PoleReport
                 End If
 
                 img.Save(tmpfnm, System.Drawing.Imaging.ImageFormat.Png)
+                img.Dispose()
 
                 ' Widths total 4+2+2+2+4+4 = 18 cm, the full text width. Column 3 is a blank gap.
                 table = .AddTable
