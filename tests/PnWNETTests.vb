@@ -244,6 +244,10 @@ Public Class PnWNETTests
         frm.txtNum.Text = "3" : frm.txtTime.Text = "6"
         frm.Button4.PerformClick()
         Assert.Equal("Mid-span sag: 1.23", frm.lblRes2.Text)
+        ' no return waves counted gives no sag
+        frm.txtNum.Text = "0"
+        frm.Button4.PerformClick()
+        Assert.DoesNotContain("Infinity", frm.lblRes2.Text)
 
         ' a conductor above the chord gives a negative sag: refused
         frm.TabControl1.SelectedIndex = 0
@@ -343,6 +347,10 @@ Public Class PnWNETTests
         frm.txtCurrent.Text = i.ToString
         Assert.Empty(Told(Sub() frm.Button2.PerformClick()))
         Assert.InRange(Num(frm.HtmlPanel1.Text.Replace("Conductor temperature: ", "")), 74, 76)
+        ' a small current is met below the design temperature, with no message on the way
+        frm.txtCurrent.Text = "5"
+        Assert.Empty(Told(Sub() frm.Button2.PerformClick()))
+        Assert.InRange(Num(frm.HtmlPanel1.Text.Replace("Conductor temperature: ", "")), 35, 74)
 
         ' a design temperature not above ambient is refused
         frm.txtcondTemp.Text = "30"

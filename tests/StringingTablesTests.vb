@@ -85,6 +85,13 @@ Public Class StringingTablesTests
         Assert.Equal(sags, rows.First(Function(r) r(0) = "Sag").Skip(1).Take(3))
         Dim api As New clsPnWAPI
         Assert.Equal(sags.Select(Function(s) api.Sag2Time(CSng(s), 3).ToString), rows.First(Function(r) r(0) = "Time (sec)").Skip(1).Take(3))
+
+        ' a tension given in table units is converted to kN before the run
+        frm.txtTens2.Text = "66" : frm.cmbTens2.Text = "table"
+        File.Delete(xls)
+        Assert.Equal({"Stringing tables|File saved"}, Generate(frm.cmdCalc2, False))
+        Dim pc = api.TabletokN("66", "BANANA") * 100 / api.GetCondParams("BANANA").CBL
+        Assert.Equal({0, 20, 40}.Select(Function(t) ApiSag("BANANA", pc, 80, 80, t)), ReadXls(xls).First(Function(r) r(0) = "Sag").Skip(1).Take(3))
         frm.Close()
     End Sub
 
