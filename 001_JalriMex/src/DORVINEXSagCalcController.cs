@@ -889,347 +889,365 @@ namespace JalriMex
             LoggerWriter = new StreamWriter(LogFileOutFullPath, true);
             try
             {
-            mySagCalculation = new CalcHaHbH(LoggerWriter);
+                mySagCalculation = new CalcHaHbH(LoggerWriter);
 
-            // conductor data is read from the xml data file
-            if (condtrDataRow == null || String.Compare(Convert.ToString(condtrDataRow["ConcantenatedConductorName"]), myModel.Conductor.Name, StringComparison.CurrentCultureIgnoreCase) != 0)
-            {
-                ConnecttoDB();
-            }
-            mySagCalculation.theConductor.Name = myModel.Conductor.Name;
-            if (myModel.Conductor.ConductorProperty == null)
-            {
-                myModel.Conductor.ConductorProperty = new ConductorProperty();
-            }
-            mySagCalculation.theConductor.AConductorArea = Convert.ToDouble(condtrDataRow["TotalArea_in2"]);
-            // For IsTW the table area, rated strength and unit weight are each doubled, and the
-            // diameter is scaled by 1.64. All later sag, tension and percentage-of-RTS figures use
-            // these scaled values.
-            if (myModel.Conductor.ConductorProperty.IsTW == true)
-            {
-                mySagCalculation.theConductor.AConductorArea = mySagCalculation.theConductor.AConductorArea *2;
-            }
-            myModel.Conductor.ConductorProperty.AConductorArea = mySagCalculation.theConductor.AConductorArea;
-            mySagCalculation.theConductor.OutsideDiameter = Convert.ToDouble(condtrDataRow["NominalOd_in"]);
-
-            
-            if (myModel.Conductor.ConductorProperty.IsTW == true)
-            {
-                mySagCalculation.theConductor.OutsideDiameter = mySagCalculation.theConductor.OutsideDiameter *1.64;
-            }
-
-            myModel.Conductor.ConductorProperty.OutsieDiameter = mySagCalculation.theConductor.OutsideDiameter;
-            myModel.Conductor.ConductorProperty.Name = mySagCalculation.theConductor.Name;
-
-            mySagCalculation.theConductor.RTSUltimateTension = Convert.ToDouble(condtrDataRow["TotalRTS_lbf"]);
-
-            if (myModel.Conductor.ConductorProperty.IsTW == true)
-            {
-                mySagCalculation.theConductor.RTSUltimateTension = mySagCalculation.theConductor.RTSUltimateTension*2;
-            }
-            myModel.Conductor.ConductorProperty.RTSUltimateTension = mySagCalculation.theConductor.RTSUltimateTension;
-
-            // One degree is subtracted from the table maximum operating temperature. A table value
-            // of 1 or less would give 0 or less, and that falls back to 60.
-            myModel.Conductor.ConductorProperty.MaxOperTempr = Convert.ToDouble(condtrDataRow["MaxOpTemp_C"]) - 1;
-            if (myModel.Conductor.ConductorProperty.MaxOperTempr <= 0)
-                myModel.Conductor.ConductorProperty.MaxOperTempr = 60;
-
-            mySagCalculation.theConductor.Sspan = myModel.InstallCondition.Sspan;
-            mySagCalculation.theConductor.Sinclination = myModel.InstallCondition.Sincline;
-
-            mySagCalculation.theConductor.TR_RefT = Convert.ToDouble(condtrDataRow["WireFileRefTemp_C"]);
-            myModel.Conductor.ConductorProperty.TR_RefT = mySagCalculation.theConductor.TR_RefT;
-            myModel.Conductor.TR_RefT = mySagCalculation.theConductor.TR_RefT;
-
-            // The table weight is in lb per thousand feet; dividing by 1000 gives lb/ft. For
-            // example, 1000 lb/kft becomes 1.0 lb/ft.
-            mySagCalculation.theConductor.wUnitWeight = Convert.ToDouble(condtrDataRow["TotalNominalWeight_lbpkft"]) / 1000.0;
-            
-            if (myModel.Conductor.ConductorProperty.IsTW == true)
-            {
-                mySagCalculation.theConductor.wUnitWeight = mySagCalculation.theConductor.wUnitWeight *2;
-            }
-            
-            myModel.Conductor.ConductorProperty.wUnitWeight = mySagCalculation.theConductor.wUnitWeight;
-
-            mySagCalculation.theConductor.outerStrand.a0 = Convert.ToDouble(condtrDataRow["A0_PSI"]);
-            if (myModel.Conductor.ConductorProperty.OuterStrand == null)
-            {
-                myModel.Conductor.ConductorProperty.OuterStrand = new ConductorPropertyOuterStrand();
-                myModel.Conductor.ConductorProperty.OuterStrand.StreeStrainPolyNomial = new ConductorPropertyOuterStrandStreeStrainPolyNomial();
-            }
-            myModel.Conductor.ConductorProperty.OuterStrand.StreeStrainPolyNomial.a0 = mySagCalculation.theConductor.outerStrand.a0;
-            mySagCalculation.theConductor.outerStrand.a1 = Convert.ToDouble(condtrDataRow["A1_PSI"]);
-            myModel.Conductor.ConductorProperty.OuterStrand.StreeStrainPolyNomial.a1 = mySagCalculation.theConductor.outerStrand.a1;
-            mySagCalculation.theConductor.outerStrand.a2 = Convert.ToDouble(condtrDataRow["A2_PSI"]);
-            myModel.Conductor.ConductorProperty.OuterStrand.StreeStrainPolyNomial.a2 = mySagCalculation.theConductor.outerStrand.a2;
-            mySagCalculation.theConductor.outerStrand.a3 = Convert.ToDouble(condtrDataRow["A3_PSI"]);
-            myModel.Conductor.ConductorProperty.OuterStrand.StreeStrainPolyNomial.a3 = mySagCalculation.theConductor.outerStrand.a3;
-            mySagCalculation.theConductor.outerStrand.a4 = Convert.ToDouble(condtrDataRow["A4_PSI"]);
-            myModel.Conductor.ConductorProperty.OuterStrand.StreeStrainPolyNomial.a4 = mySagCalculation.theConductor.outerStrand.a4;
-            // a5 and a6, like b5 and b6 below, are not read from the row. The model receives
-            // whatever the solver's strand object already holds.
-            myModel.Conductor.ConductorProperty.OuterStrand.StreeStrainPolyNomial.a5 = mySagCalculation.theConductor.outerStrand.a5;
-            myModel.Conductor.ConductorProperty.OuterStrand.StreeStrainPolyNomial.a6 = mySagCalculation.theConductor.outerStrand.a6;
-            mySagCalculation.theConductor.outerStrand.EfinalModulusElasticity = Convert.ToDouble(condtrDataRow["FinalElasticityAL_psiNet"]);
-            myModel.Conductor.ConductorProperty.OuterStrand.EfinalModulusElasticity = mySagCalculation.theConductor.outerStrand.EfinalModulusElasticity;
-            myModel.Conductor.ConductorProperty.OuterStrand.CTE = Convert.ToDouble(condtrDataRow["ThermalExpansionAL_F"]);
-            // The thermal coefficient per degree F is converted to per degree C (times 9/5) and
-            // scaled by 100. For example, 1.0e-5 /F becomes 1.8e-3.
-            mySagCalculation.theConductor.outerStrand.CTE = 100.0 * (myModel.Conductor.ConductorProperty.OuterStrand.CTE * 9 / 5);
-            myModel.Conductor.ConductorProperty.OuterStrand.CTEC = mySagCalculation.theConductor.outerStrand.CTE;
-            myModel.Conductor.ConductorProperty.OuterStrand.OuterStrandArea = Convert.ToDouble(condtrDataRow["AreaAL_in2"]);
-            mySagCalculation.theConductor.outerStrand.c0 = Convert.ToDouble(condtrDataRow["C0_PSI"]);
-            myModel.Conductor.ConductorProperty.OuterStrand.StreeStrainPolyNomial.c0 = mySagCalculation.theConductor.outerStrand.c0;
-            mySagCalculation.theConductor.outerStrand.c1 = Convert.ToDouble(condtrDataRow["C1_PSI"]);
-            myModel.Conductor.ConductorProperty.OuterStrand.StreeStrainPolyNomial.c1 = mySagCalculation.theConductor.outerStrand.c1;
-            mySagCalculation.theConductor.outerStrand.c2 = Convert.ToDouble(condtrDataRow["C2_PSI"]);
-            myModel.Conductor.ConductorProperty.OuterStrand.StreeStrainPolyNomial.c2 = mySagCalculation.theConductor.outerStrand.c2;
-            mySagCalculation.theConductor.outerStrand.c3 = Convert.ToDouble(condtrDataRow["C3_PSI"]);
-            myModel.Conductor.ConductorProperty.OuterStrand.StreeStrainPolyNomial.c3 = mySagCalculation.theConductor.outerStrand.c3;
-            mySagCalculation.theConductor.outerStrand.c4 = Convert.ToDouble(condtrDataRow["C4_PSI"]);
-            myModel.Conductor.ConductorProperty.OuterStrand.StreeStrainPolyNomial.c4 = mySagCalculation.theConductor.outerStrand.c4;
+                // conductor data is read from the xml data file
+                if (condtrDataRow == null || String.Compare(Convert.ToString(condtrDataRow["ConcantenatedConductorName"]), myModel.Conductor.Name, StringComparison.CurrentCultureIgnoreCase) != 0)
+                {
+                    ConnecttoDB();
+                }
+                mySagCalculation.theConductor.Name = myModel.Conductor.Name;
+                if (myModel.Conductor.ConductorProperty == null)
+                {
+                    myModel.Conductor.ConductorProperty = new ConductorProperty();
+                }
+                mySagCalculation.theConductor.AConductorArea = Convert.ToDouble(condtrDataRow["TotalArea_in2"]);
+                // For IsTW the table area, rated strength and unit weight are each doubled, and the
+                // diameter is scaled by 1.64. All later sag, tension and percentage-of-RTS figures use
+                // these scaled values.
+                if (myModel.Conductor.ConductorProperty.IsTW == true)
+                {
+                    mySagCalculation.theConductor.AConductorArea = mySagCalculation.theConductor.AConductorArea *2;
+                }
+                myModel.Conductor.ConductorProperty.AConductorArea = mySagCalculation.theConductor.AConductorArea;
+                mySagCalculation.theConductor.OutsideDiameter = Convert.ToDouble(condtrDataRow["NominalOd_in"]);
 
             
-            if (myModel.Conductor.ConductorProperty.CoreStrand == null)
-            {
-                myModel.Conductor.ConductorProperty.CoreStrand = new ConductorPropertyCoreStrand();
-                myModel.Conductor.ConductorProperty.CoreStrand.StreeStrainPolyNomial = new ConductorPropertyCoreStrandStreeStrainPolyNomial();
-            }
-            mySagCalculation.theConductor.coreStrand.b0 = Convert.ToDouble(condtrDataRow["B0_PSI"]);
-            myModel.Conductor.ConductorProperty.CoreStrand.StreeStrainPolyNomial.b0 = mySagCalculation.theConductor.coreStrand.b0;
-            mySagCalculation.theConductor.coreStrand.b1 = Convert.ToDouble(condtrDataRow["B1_PSI"]);
-            myModel.Conductor.ConductorProperty.CoreStrand.StreeStrainPolyNomial.b1 = mySagCalculation.theConductor.coreStrand.b1;
-            mySagCalculation.theConductor.coreStrand.b2 = Convert.ToDouble(condtrDataRow["B2_PSI"]);
-            myModel.Conductor.ConductorProperty.CoreStrand.StreeStrainPolyNomial.b2 = mySagCalculation.theConductor.coreStrand.b2;
-            mySagCalculation.theConductor.coreStrand.b3 = Convert.ToDouble(condtrDataRow["B3_PSI"]);
-            myModel.Conductor.ConductorProperty.CoreStrand.StreeStrainPolyNomial.b3 = mySagCalculation.theConductor.coreStrand.b3;
-            mySagCalculation.theConductor.coreStrand.b4 = Convert.ToDouble(condtrDataRow["B4_PSI"]);
-            myModel.Conductor.ConductorProperty.CoreStrand.StreeStrainPolyNomial.b4 = mySagCalculation.theConductor.coreStrand.b4;
-            myModel.Conductor.ConductorProperty.CoreStrand.StreeStrainPolyNomial.b5 = mySagCalculation.theConductor.coreStrand.b5;
-            myModel.Conductor.ConductorProperty.CoreStrand.StreeStrainPolyNomial.b6 = mySagCalculation.theConductor.coreStrand.b6;
-            mySagCalculation.theConductor.coreStrand.EfinalModulusElasticity = Convert.ToDouble(condtrDataRow["FinalElasticityCore_psiNet"]);
-            myModel.Conductor.ConductorProperty.CoreStrand.EfinalModulusElasticity = mySagCalculation.theConductor.coreStrand.EfinalModulusElasticity;
-            myModel.Conductor.ConductorProperty.CoreStrand.CTE = Convert.ToDouble(condtrDataRow["ThermalExpansionCore_F"]);
-            mySagCalculation.theConductor.coreStrand.CTE = 100.0 * (myModel.Conductor.ConductorProperty.CoreStrand.CTE * 9 / 5);
-            myModel.Conductor.ConductorProperty.CoreStrand.CTEC = mySagCalculation.theConductor.coreStrand.CTE;
-            myModel.Conductor.ConductorProperty.CoreStrand.CoreStrandArea = Convert.ToDouble(condtrDataRow["AreaCore_in2"]);
-            mySagCalculation.theConductor.coreStrand.d0 = Convert.ToDouble(condtrDataRow["D0_PSI"]);
-            myModel.Conductor.ConductorProperty.CoreStrand.StreeStrainPolyNomial.d0 = mySagCalculation.theConductor.coreStrand.d0;
-            mySagCalculation.theConductor.coreStrand.d1 = Convert.ToDouble(condtrDataRow["D1_PSI"]);
-            myModel.Conductor.ConductorProperty.CoreStrand.StreeStrainPolyNomial.d1 = mySagCalculation.theConductor.coreStrand.d1;
-            mySagCalculation.theConductor.coreStrand.d2 = Convert.ToDouble(condtrDataRow["D2_PSI"]);
-            myModel.Conductor.ConductorProperty.CoreStrand.StreeStrainPolyNomial.d2 = mySagCalculation.theConductor.coreStrand.d2;
-            mySagCalculation.theConductor.coreStrand.d3 = Convert.ToDouble(condtrDataRow["D3_PSI"]);
-            myModel.Conductor.ConductorProperty.CoreStrand.StreeStrainPolyNomial.d3 = mySagCalculation.theConductor.coreStrand.d3;
-            mySagCalculation.theConductor.coreStrand.d4 = Convert.ToDouble(condtrDataRow["D4_PSI"]);
-            myModel.Conductor.ConductorProperty.CoreStrand.StreeStrainPolyNomial.d4 = mySagCalculation.theConductor.coreStrand.d4;
+                if (myModel.Conductor.ConductorProperty.IsTW == true)
+                {
+                    mySagCalculation.theConductor.OutsideDiameter = mySagCalculation.theConductor.OutsideDiameter *1.64;
+                }
 
-            // The list holds all five criteria so the largest eR can be found among them. The
-            // order they are added does not affect that maximum.
-            var autoSagCrVec = new List<CalcHaHbH.AutoSagginCriteria>();
-            // installation condition
-            mySagCalculation.theInitialInstallCalc.MaxIteration = (int)myModel.Conductor.OneCaseOfInstallation.InitialInstallation.Iteration;
-            mySagCalculation.theSagAtGivenTCalc.MaxIteration = (int)myModel.Conductor.OneCaseOfInstallation.InitialInstallation.Iteration;
-            var InstallWethcaseLocal = new CalcHaHbH.WeatherCase();
-            installAutoSagCr = new CalcHaHbH.AutoSagginCriteria();
-            autoSagCrVec.Add(installAutoSagCr);
-            installAutoSagCr.theWeatherCase = InstallWethcaseLocal;
-            copyModelWeatherToCalc(myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.Installation.theWeatherCase, InstallWethcaseLocal);
-            installAutoSagCr.PcntRTS = myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.Installation.PcntRTS;
-            mySagCalculation.theInitialInstallCalc.TC = installAutoSagCr.theWeatherCase.WireTempT;
-            mySagCalculation.theInitialInstallCalc.effectiveWeightForCalc = installAutoSagCr.theWeatherCase.calculateEffectiveWindAndIceLoad(mySagCalculation.theConductor.OutsideDiameter, mySagCalculation.theConductor.wUnitWeight);
-            // H for the installation case comes from its percentage of RTS under its own weather
-            // loading. The result is stored in the model before DoCalcInitialInstallationEa can
-            // change the solver state.
-            mySagCalculation.theInitialInstallCalc.H = convertTtlTesnToHrzn(installAutoSagCr.PcntRTS, mySagCalculation.theInitialInstallCalc.effectiveWeightForCalc);
-            myModel.Conductor.OneCaseOfInstallation.InitialInstallation.H.Value = mySagCalculation.theInitialInstallCalc.H;
-            mySagCalculation.theInitialInstallCalc.DoCalcInitialInstallationEa();
-            installAutoSagCr.eR = mySagCalculation.theInitialInstallCalc.er;
-            myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.Installation.CalcResult = new AllCalculationType();
-            copycalcToModel(myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.Installation.CalcResult, mySagCalculation.theInitialInstallCalc, false);
+                myModel.Conductor.ConductorProperty.OutsieDiameter = mySagCalculation.theConductor.OutsideDiameter;
+                myModel.Conductor.ConductorProperty.Name = mySagCalculation.theConductor.Name;
 
-            var IceWethcaseLocal = new CalcHaHbH.WeatherCase();
-            IceAutoSagCr = new CalcHaHbH.AutoSagginCriteria();
-            autoSagCrVec.Add(IceAutoSagCr);
-            IceAutoSagCr.theWeatherCase = IceWethcaseLocal;
-            copyModelWeatherToCalc(myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.IceLoad.theWeatherCase, IceWethcaseLocal);
-            IceAutoSagCr.PcntRTS = myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.IceLoad.PcntRTS;
+                mySagCalculation.theConductor.RTSUltimateTension = Convert.ToDouble(condtrDataRow["TotalRTS_lbf"]);
 
-            var LowTempWethcaseLocal = new CalcHaHbH.WeatherCase();
-            LowTempAutoSagCr = new CalcHaHbH.AutoSagginCriteria();
-            autoSagCrVec.Add(LowTempAutoSagCr);
-            LowTempAutoSagCr.theWeatherCase = LowTempWethcaseLocal;
-            copyModelWeatherToCalc(myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.LowTemperature.theWeatherCase, LowTempWethcaseLocal);
-            LowTempAutoSagCr.PcntRTS = myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.LowTemperature.PcntRTS;
+                if (myModel.Conductor.ConductorProperty.IsTW == true)
+                {
+                    mySagCalculation.theConductor.RTSUltimateTension = mySagCalculation.theConductor.RTSUltimateTension*2;
+                }
+                myModel.Conductor.ConductorProperty.RTSUltimateTension = mySagCalculation.theConductor.RTSUltimateTension;
 
+                // One degree is subtracted from the table maximum operating temperature. A table value
+                // of 1 or less would give 0 or less, and that falls back to 60.
+                myModel.Conductor.ConductorProperty.MaxOperTempr = Convert.ToDouble(condtrDataRow["MaxOpTemp_C"]) - 1;
+                if (myModel.Conductor.ConductorProperty.MaxOperTempr <= 0)
+                    myModel.Conductor.ConductorProperty.MaxOperTempr = 60;
 
-            var HighTempWethcaseLocal = new CalcHaHbH.WeatherCase();
-            HighTempAutoSagCr = new CalcHaHbH.AutoSagginCriteria();
-            autoSagCrVec.Add(HighTempAutoSagCr);
-            HighTempAutoSagCr.theWeatherCase = HighTempWethcaseLocal;
-            copyModelWeatherToCalc(myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.HighTemperature.theWeatherCase, HighTempWethcaseLocal);
-            HighTempAutoSagCr.PcntRTS = myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.HighTemperature.PcntRTS;
+                mySagCalculation.theConductor.Sspan = myModel.InstallCondition.Sspan;
+                mySagCalculation.theConductor.Sinclination = myModel.InstallCondition.Sincline;
 
-            var GustWethcaseLocal = new CalcHaHbH.WeatherCase();
-            GustAutoSagCr = new CalcHaHbH.AutoSagginCriteria();
-            autoSagCrVec.Add(GustAutoSagCr);
-            GustAutoSagCr.theWeatherCase = GustWethcaseLocal;
-            copyModelWeatherToCalc(myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.GustLoad.theWeatherCase, GustWethcaseLocal);
-            GustAutoSagCr.PcntRTS = myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.GustLoad.PcntRTS;
+                mySagCalculation.theConductor.TR_RefT = Convert.ToDouble(condtrDataRow["WireFileRefTemp_C"]);
+                myModel.Conductor.ConductorProperty.TR_RefT = mySagCalculation.theConductor.TR_RefT;
+                myModel.Conductor.TR_RefT = mySagCalculation.theConductor.TR_RefT;
 
-            // Auto sagging runs when the flag text contains "Yes" anywhere, and the match is
-            // case-sensitive. Each criterion is solved as though it were the installation
-            // condition, and its eR is kept for the comparison.
-            if (myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.UseAutoSagging.Contains("Yes"))
-            {
-                //Create a cal object for Low Temp auto sag cri;
-                mySagCalculation.theInitialInstallCalc.TC = LowTempAutoSagCr.theWeatherCase.WireTempT;
-                mySagCalculation.theInitialInstallCalc.effectiveWeightForCalc = LowTempAutoSagCr.theWeatherCase.calculateEffectiveWindAndIceLoad(mySagCalculation.theConductor.OutsideDiameter, mySagCalculation.theConductor.wUnitWeight);
-                mySagCalculation.theInitialInstallCalc.H = convertTtlTesnToHrzn(LowTempAutoSagCr.PcntRTS, mySagCalculation.theInitialInstallCalc.effectiveWeightForCalc);
-                mySagCalculation.theInitialInstallCalc.DoCalcInitialInstallationEa();
-                LowTempAutoSagCr.eR = mySagCalculation.theInitialInstallCalc.er;
-                myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.LowTemperature.CalcResult = new AllCalculationType();
-                copycalcToModel(myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.LowTemperature.CalcResult, mySagCalculation.theInitialInstallCalc, false);
+                // The table weight is in lb per thousand feet; dividing by 1000 gives lb/ft. For
+                // example, 1000 lb/kft becomes 1.0 lb/ft.
+                mySagCalculation.theConductor.wUnitWeight = Convert.ToDouble(condtrDataRow["TotalNominalWeight_lbpkft"]) / 1000.0;
+            
+                if (myModel.Conductor.ConductorProperty.IsTW == true)
+                {
+                    mySagCalculation.theConductor.wUnitWeight = mySagCalculation.theConductor.wUnitWeight *2;
+                }
+            
+                myModel.Conductor.ConductorProperty.wUnitWeight = mySagCalculation.theConductor.wUnitWeight;
 
-                //Create a cal object for High Temp auto sag cri;
-                mySagCalculation.theInitialInstallCalc.TC = HighTempAutoSagCr.theWeatherCase.WireTempT;
-                mySagCalculation.theInitialInstallCalc.effectiveWeightForCalc = HighTempAutoSagCr.theWeatherCase.calculateEffectiveWindAndIceLoad(mySagCalculation.theConductor.OutsideDiameter, mySagCalculation.theConductor.wUnitWeight);
-                mySagCalculation.theInitialInstallCalc.H = convertTtlTesnToHrzn(HighTempAutoSagCr.PcntRTS, mySagCalculation.theInitialInstallCalc.effectiveWeightForCalc);
-                mySagCalculation.theInitialInstallCalc.DoCalcInitialInstallationEa();
-                HighTempAutoSagCr.eR = mySagCalculation.theInitialInstallCalc.er;
-                myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.HighTemperature.CalcResult = new AllCalculationType();
-                copycalcToModel(myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.HighTemperature.CalcResult, mySagCalculation.theInitialInstallCalc, false);
+                mySagCalculation.theConductor.outerStrand.a0 = Convert.ToDouble(condtrDataRow["A0_PSI"]);
+                if (myModel.Conductor.ConductorProperty.OuterStrand == null)
+                {
+                    myModel.Conductor.ConductorProperty.OuterStrand = new ConductorPropertyOuterStrand();
+                    myModel.Conductor.ConductorProperty.OuterStrand.StreeStrainPolyNomial = new ConductorPropertyOuterStrandStreeStrainPolyNomial();
+                }
+                myModel.Conductor.ConductorProperty.OuterStrand.StreeStrainPolyNomial.a0 = mySagCalculation.theConductor.outerStrand.a0;
+                mySagCalculation.theConductor.outerStrand.a1 = Convert.ToDouble(condtrDataRow["A1_PSI"]);
+                myModel.Conductor.ConductorProperty.OuterStrand.StreeStrainPolyNomial.a1 = mySagCalculation.theConductor.outerStrand.a1;
+                mySagCalculation.theConductor.outerStrand.a2 = Convert.ToDouble(condtrDataRow["A2_PSI"]);
+                myModel.Conductor.ConductorProperty.OuterStrand.StreeStrainPolyNomial.a2 = mySagCalculation.theConductor.outerStrand.a2;
+                mySagCalculation.theConductor.outerStrand.a3 = Convert.ToDouble(condtrDataRow["A3_PSI"]);
+                myModel.Conductor.ConductorProperty.OuterStrand.StreeStrainPolyNomial.a3 = mySagCalculation.theConductor.outerStrand.a3;
+                mySagCalculation.theConductor.outerStrand.a4 = Convert.ToDouble(condtrDataRow["A4_PSI"]);
+                myModel.Conductor.ConductorProperty.OuterStrand.StreeStrainPolyNomial.a4 = mySagCalculation.theConductor.outerStrand.a4;
+                // a5 and a6, like b5 and b6 below, are not read from the row. The model receives
+                // whatever the solver's strand object already holds.
+                myModel.Conductor.ConductorProperty.OuterStrand.StreeStrainPolyNomial.a5 = mySagCalculation.theConductor.outerStrand.a5;
+                myModel.Conductor.ConductorProperty.OuterStrand.StreeStrainPolyNomial.a6 = mySagCalculation.theConductor.outerStrand.a6;
+                mySagCalculation.theConductor.outerStrand.EfinalModulusElasticity = Convert.ToDouble(condtrDataRow["FinalElasticityAL_psiNet"]);
+                myModel.Conductor.ConductorProperty.OuterStrand.EfinalModulusElasticity = mySagCalculation.theConductor.outerStrand.EfinalModulusElasticity;
+                myModel.Conductor.ConductorProperty.OuterStrand.CTE = Convert.ToDouble(condtrDataRow["ThermalExpansionAL_F"]);
+                // The thermal coefficient per degree F is converted to per degree C (times 9/5) and
+                // scaled by 100. For example, 1.0e-5 /F becomes 1.8e-3.
+                mySagCalculation.theConductor.outerStrand.CTE = 100.0 * (myModel.Conductor.ConductorProperty.OuterStrand.CTE * 9 / 5);
+                myModel.Conductor.ConductorProperty.OuterStrand.CTEC = mySagCalculation.theConductor.outerStrand.CTE;
+                myModel.Conductor.ConductorProperty.OuterStrand.OuterStrandArea = Convert.ToDouble(condtrDataRow["AreaAL_in2"]);
+                mySagCalculation.theConductor.outerStrand.c0 = Convert.ToDouble(condtrDataRow["C0_PSI"]);
+                myModel.Conductor.ConductorProperty.OuterStrand.StreeStrainPolyNomial.c0 = mySagCalculation.theConductor.outerStrand.c0;
+                mySagCalculation.theConductor.outerStrand.c1 = Convert.ToDouble(condtrDataRow["C1_PSI"]);
+                myModel.Conductor.ConductorProperty.OuterStrand.StreeStrainPolyNomial.c1 = mySagCalculation.theConductor.outerStrand.c1;
+                mySagCalculation.theConductor.outerStrand.c2 = Convert.ToDouble(condtrDataRow["C2_PSI"]);
+                myModel.Conductor.ConductorProperty.OuterStrand.StreeStrainPolyNomial.c2 = mySagCalculation.theConductor.outerStrand.c2;
+                mySagCalculation.theConductor.outerStrand.c3 = Convert.ToDouble(condtrDataRow["C3_PSI"]);
+                myModel.Conductor.ConductorProperty.OuterStrand.StreeStrainPolyNomial.c3 = mySagCalculation.theConductor.outerStrand.c3;
+                mySagCalculation.theConductor.outerStrand.c4 = Convert.ToDouble(condtrDataRow["C4_PSI"]);
+                myModel.Conductor.ConductorProperty.OuterStrand.StreeStrainPolyNomial.c4 = mySagCalculation.theConductor.outerStrand.c4;
 
-                //Create a cal object for Gust auto sag cri;
-                mySagCalculation.theInitialInstallCalc.TC = GustAutoSagCr.theWeatherCase.WireTempT;
-                mySagCalculation.theInitialInstallCalc.effectiveWeightForCalc = GustAutoSagCr.theWeatherCase.calculateEffectiveWindAndIceLoad(mySagCalculation.theConductor.OutsideDiameter, mySagCalculation.theConductor.wUnitWeight);
-                mySagCalculation.theInitialInstallCalc.H = convertTtlTesnToHrzn(GustAutoSagCr.PcntRTS, mySagCalculation.theInitialInstallCalc.effectiveWeightForCalc);
-                mySagCalculation.theInitialInstallCalc.DoCalcInitialInstallationEa();
-                GustAutoSagCr.eR = mySagCalculation.theInitialInstallCalc.er;
-                myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.GustLoad.CalcResult = new AllCalculationType();
-                copycalcToModel(myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.GustLoad.CalcResult, mySagCalculation.theInitialInstallCalc, false);
+            
+                if (myModel.Conductor.ConductorProperty.CoreStrand == null)
+                {
+                    myModel.Conductor.ConductorProperty.CoreStrand = new ConductorPropertyCoreStrand();
+                    myModel.Conductor.ConductorProperty.CoreStrand.StreeStrainPolyNomial = new ConductorPropertyCoreStrandStreeStrainPolyNomial();
+                }
+                mySagCalculation.theConductor.coreStrand.b0 = Convert.ToDouble(condtrDataRow["B0_PSI"]);
+                myModel.Conductor.ConductorProperty.CoreStrand.StreeStrainPolyNomial.b0 = mySagCalculation.theConductor.coreStrand.b0;
+                mySagCalculation.theConductor.coreStrand.b1 = Convert.ToDouble(condtrDataRow["B1_PSI"]);
+                myModel.Conductor.ConductorProperty.CoreStrand.StreeStrainPolyNomial.b1 = mySagCalculation.theConductor.coreStrand.b1;
+                mySagCalculation.theConductor.coreStrand.b2 = Convert.ToDouble(condtrDataRow["B2_PSI"]);
+                myModel.Conductor.ConductorProperty.CoreStrand.StreeStrainPolyNomial.b2 = mySagCalculation.theConductor.coreStrand.b2;
+                mySagCalculation.theConductor.coreStrand.b3 = Convert.ToDouble(condtrDataRow["B3_PSI"]);
+                myModel.Conductor.ConductorProperty.CoreStrand.StreeStrainPolyNomial.b3 = mySagCalculation.theConductor.coreStrand.b3;
+                mySagCalculation.theConductor.coreStrand.b4 = Convert.ToDouble(condtrDataRow["B4_PSI"]);
+                myModel.Conductor.ConductorProperty.CoreStrand.StreeStrainPolyNomial.b4 = mySagCalculation.theConductor.coreStrand.b4;
+                myModel.Conductor.ConductorProperty.CoreStrand.StreeStrainPolyNomial.b5 = mySagCalculation.theConductor.coreStrand.b5;
+                myModel.Conductor.ConductorProperty.CoreStrand.StreeStrainPolyNomial.b6 = mySagCalculation.theConductor.coreStrand.b6;
+                mySagCalculation.theConductor.coreStrand.EfinalModulusElasticity = Convert.ToDouble(condtrDataRow["FinalElasticityCore_psiNet"]);
+                myModel.Conductor.ConductorProperty.CoreStrand.EfinalModulusElasticity = mySagCalculation.theConductor.coreStrand.EfinalModulusElasticity;
+                myModel.Conductor.ConductorProperty.CoreStrand.CTE = Convert.ToDouble(condtrDataRow["ThermalExpansionCore_F"]);
+                mySagCalculation.theConductor.coreStrand.CTE = 100.0 * (myModel.Conductor.ConductorProperty.CoreStrand.CTE * 9 / 5);
+                myModel.Conductor.ConductorProperty.CoreStrand.CTEC = mySagCalculation.theConductor.coreStrand.CTE;
+                myModel.Conductor.ConductorProperty.CoreStrand.CoreStrandArea = Convert.ToDouble(condtrDataRow["AreaCore_in2"]);
+                mySagCalculation.theConductor.coreStrand.d0 = Convert.ToDouble(condtrDataRow["D0_PSI"]);
+                myModel.Conductor.ConductorProperty.CoreStrand.StreeStrainPolyNomial.d0 = mySagCalculation.theConductor.coreStrand.d0;
+                mySagCalculation.theConductor.coreStrand.d1 = Convert.ToDouble(condtrDataRow["D1_PSI"]);
+                myModel.Conductor.ConductorProperty.CoreStrand.StreeStrainPolyNomial.d1 = mySagCalculation.theConductor.coreStrand.d1;
+                mySagCalculation.theConductor.coreStrand.d2 = Convert.ToDouble(condtrDataRow["D2_PSI"]);
+                myModel.Conductor.ConductorProperty.CoreStrand.StreeStrainPolyNomial.d2 = mySagCalculation.theConductor.coreStrand.d2;
+                mySagCalculation.theConductor.coreStrand.d3 = Convert.ToDouble(condtrDataRow["D3_PSI"]);
+                myModel.Conductor.ConductorProperty.CoreStrand.StreeStrainPolyNomial.d3 = mySagCalculation.theConductor.coreStrand.d3;
+                mySagCalculation.theConductor.coreStrand.d4 = Convert.ToDouble(condtrDataRow["D4_PSI"]);
+                myModel.Conductor.ConductorProperty.CoreStrand.StreeStrainPolyNomial.d4 = mySagCalculation.theConductor.coreStrand.d4;
 
-                //Create a cal object for WI auto sag cri;
-                mySagCalculation.theInitialInstallCalc.TC = IceAutoSagCr.theWeatherCase.WireTempT;
-                mySagCalculation.theInitialInstallCalc.effectiveWeightForCalc = IceAutoSagCr.theWeatherCase.calculateEffectiveWindAndIceLoad(mySagCalculation.theConductor.OutsideDiameter, mySagCalculation.theConductor.wUnitWeight);
-                mySagCalculation.theInitialInstallCalc.H = convertTtlTesnToHrzn(IceAutoSagCr.PcntRTS, mySagCalculation.theInitialInstallCalc.effectiveWeightForCalc);
-                mySagCalculation.theInitialInstallCalc.DoCalcInitialInstallationEa();
-                IceAutoSagCr.eR = mySagCalculation.theInitialInstallCalc.er;
-                myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.IceLoad.CalcResult = new AllCalculationType();
-                copycalcToModel(myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.IceLoad.CalcResult, mySagCalculation.theInitialInstallCalc, false);
-
-                // The bare conductor weight and the installation wire temperature are restored
-                // here, because the loop above left the ice-case values in the shared solver.
-                mySagCalculation.theInitialInstallCalc.effectiveWeightForCalc = mySagCalculation.theConductor.wUnitWeight;
+                // The list holds all five criteria so the largest eR can be found among them. The
+                // order they are added does not affect that maximum.
+                var autoSagCrVec = new List<CalcHaHbH.AutoSagginCriteria>();
+                // installation condition
+                mySagCalculation.theInitialInstallCalc.MaxIteration = (int)myModel.Conductor.OneCaseOfInstallation.InitialInstallation.Iteration;
+                mySagCalculation.theSagAtGivenTCalc.MaxIteration = (int)myModel.Conductor.OneCaseOfInstallation.InitialInstallation.Iteration;
+                var InstallWethcaseLocal = new CalcHaHbH.WeatherCase();
+                installAutoSagCr = new CalcHaHbH.AutoSagginCriteria();
+                autoSagCrVec.Add(installAutoSagCr);
+                installAutoSagCr.theWeatherCase = InstallWethcaseLocal;
+                copyModelWeatherToCalc(myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.Installation.theWeatherCase, InstallWethcaseLocal);
+                installAutoSagCr.PcntRTS = myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.Installation.PcntRTS;
                 mySagCalculation.theInitialInstallCalc.TC = installAutoSagCr.theWeatherCase.WireTempT;
-                // A criterion passes when its back-computed tension matches the requested fraction
-                // of RTS within 0.00005. For example, a request of 0.2000 accepts results from
-                // 0.19995 to 0.20005.
-                double toleranceValue = 0.00005;
-                bool checkpcnt1 = false;
-                bool checkpcnt2 = false;
-                bool checkpcnt3 = false;
-                bool checkpcnt4 = false;
-                bool checkpcnt5 = false;
-                if (Math.Abs(myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.Installation.CalcResult.currentPcentRTS - myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.Installation.PcntRTS) <= toleranceValue)
-                {
-                    checkpcnt1 = true;
-                }
-                if (Math.Abs(myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.LowTemperature.CalcResult.currentPcentRTS - myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.LowTemperature.PcntRTS) <= toleranceValue)
-                {
-                    checkpcnt2 = true;
-                }
-                if (Math.Abs(myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.HighTemperature.CalcResult.currentPcentRTS - myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.HighTemperature.PcntRTS) <= toleranceValue)
-                {
-                    checkpcnt3 = true;
-                }
-                if (Math.Abs(myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.IceLoad.CalcResult.currentPcentRTS - myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.IceLoad.PcntRTS) <= toleranceValue)
-                {
-                    checkpcnt4 = true;
-                }
-                if (Math.Abs(myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.GustLoad.CalcResult.currentPcentRTS - myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.GustLoad.PcntRTS) <= toleranceValue)
-                {
-                    checkpcnt5 = true;
-                }
-                //To find the greated convergence limit among all the auto sagging criteria
+                mySagCalculation.theInitialInstallCalc.effectiveWeightForCalc = installAutoSagCr.theWeatherCase.calculateEffectiveWindAndIceLoad(mySagCalculation.theConductor.OutsideDiameter, mySagCalculation.theConductor.wUnitWeight);
+                // H for the installation case comes from its percentage of RTS under its own weather
+                // loading. The result is stored in the model before DoCalcInitialInstallationEa can
+                // change the solver state.
+                mySagCalculation.theInitialInstallCalc.H = convertTtlTesnToHrzn(installAutoSagCr.PcntRTS, mySagCalculation.theInitialInstallCalc.effectiveWeightForCalc);
+                myModel.Conductor.OneCaseOfInstallation.InitialInstallation.H.Value = mySagCalculation.theInitialInstallCalc.H;
+                mySagCalculation.theInitialInstallCalc.DoCalcInitialInstallationEa();
+                installAutoSagCr.eR = mySagCalculation.theInitialInstallCalc.er;
+                myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.Installation.CalcResult = new AllCalculationType();
+                copycalcToModel(myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.Installation.CalcResult, mySagCalculation.theInitialInstallCalc, false);
 
-                if (checkpcnt1 && checkpcnt2 && checkpcnt4 && checkpcnt5 && checkpcnt3)
+                var IceWethcaseLocal = new CalcHaHbH.WeatherCase();
+                IceAutoSagCr = new CalcHaHbH.AutoSagginCriteria();
+                autoSagCrVec.Add(IceAutoSagCr);
+                IceAutoSagCr.theWeatherCase = IceWethcaseLocal;
+                copyModelWeatherToCalc(myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.IceLoad.theWeatherCase, IceWethcaseLocal);
+                IceAutoSagCr.PcntRTS = myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.IceLoad.PcntRTS;
+
+                var LowTempWethcaseLocal = new CalcHaHbH.WeatherCase();
+                LowTempAutoSagCr = new CalcHaHbH.AutoSagginCriteria();
+                autoSagCrVec.Add(LowTempAutoSagCr);
+                LowTempAutoSagCr.theWeatherCase = LowTempWethcaseLocal;
+                copyModelWeatherToCalc(myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.LowTemperature.theWeatherCase, LowTempWethcaseLocal);
+                LowTempAutoSagCr.PcntRTS = myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.LowTemperature.PcntRTS;
+
+
+                var HighTempWethcaseLocal = new CalcHaHbH.WeatherCase();
+                HighTempAutoSagCr = new CalcHaHbH.AutoSagginCriteria();
+                autoSagCrVec.Add(HighTempAutoSagCr);
+                HighTempAutoSagCr.theWeatherCase = HighTempWethcaseLocal;
+                copyModelWeatherToCalc(myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.HighTemperature.theWeatherCase, HighTempWethcaseLocal);
+                HighTempAutoSagCr.PcntRTS = myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.HighTemperature.PcntRTS;
+
+                var GustWethcaseLocal = new CalcHaHbH.WeatherCase();
+                GustAutoSagCr = new CalcHaHbH.AutoSagginCriteria();
+                autoSagCrVec.Add(GustAutoSagCr);
+                GustAutoSagCr.theWeatherCase = GustWethcaseLocal;
+                copyModelWeatherToCalc(myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.GustLoad.theWeatherCase, GustWethcaseLocal);
+                GustAutoSagCr.PcntRTS = myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.GustLoad.PcntRTS;
+
+                // Auto sagging runs when the flag text contains "Yes" anywhere, and the match is
+                // case-sensitive. Each criterion is solved as though it were the installation
+                // condition, and its eR is kept for the comparison.
+                if (myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.UseAutoSagging.Contains("Yes"))
                 {
-                    double maxConvErNum = autoSagCrVec.Max(autosagcri => autosagcri.eR);
-                    if (installAutoSagCr.eR >= maxConvErNum)
+                    //Create a cal object for Low Temp auto sag cri;
+                    mySagCalculation.theInitialInstallCalc.TC = LowTempAutoSagCr.theWeatherCase.WireTempT;
+                    mySagCalculation.theInitialInstallCalc.effectiveWeightForCalc = LowTempAutoSagCr.theWeatherCase.calculateEffectiveWindAndIceLoad(mySagCalculation.theConductor.OutsideDiameter, mySagCalculation.theConductor.wUnitWeight);
+                    mySagCalculation.theInitialInstallCalc.H = convertTtlTesnToHrzn(LowTempAutoSagCr.PcntRTS, mySagCalculation.theInitialInstallCalc.effectiveWeightForCalc);
+                    mySagCalculation.theInitialInstallCalc.DoCalcInitialInstallationEa();
+                    LowTempAutoSagCr.eR = mySagCalculation.theInitialInstallCalc.er;
+                    myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.LowTemperature.CalcResult = new AllCalculationType();
+                    copycalcToModel(myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.LowTemperature.CalcResult, mySagCalculation.theInitialInstallCalc, false);
+
+                    //Create a cal object for High Temp auto sag cri;
+                    mySagCalculation.theInitialInstallCalc.TC = HighTempAutoSagCr.theWeatherCase.WireTempT;
+                    mySagCalculation.theInitialInstallCalc.effectiveWeightForCalc = HighTempAutoSagCr.theWeatherCase.calculateEffectiveWindAndIceLoad(mySagCalculation.theConductor.OutsideDiameter, mySagCalculation.theConductor.wUnitWeight);
+                    mySagCalculation.theInitialInstallCalc.H = convertTtlTesnToHrzn(HighTempAutoSagCr.PcntRTS, mySagCalculation.theInitialInstallCalc.effectiveWeightForCalc);
+                    mySagCalculation.theInitialInstallCalc.DoCalcInitialInstallationEa();
+                    HighTempAutoSagCr.eR = mySagCalculation.theInitialInstallCalc.er;
+                    myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.HighTemperature.CalcResult = new AllCalculationType();
+                    copycalcToModel(myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.HighTemperature.CalcResult, mySagCalculation.theInitialInstallCalc, false);
+
+                    //Create a cal object for Gust auto sag cri;
+                    mySagCalculation.theInitialInstallCalc.TC = GustAutoSagCr.theWeatherCase.WireTempT;
+                    mySagCalculation.theInitialInstallCalc.effectiveWeightForCalc = GustAutoSagCr.theWeatherCase.calculateEffectiveWindAndIceLoad(mySagCalculation.theConductor.OutsideDiameter, mySagCalculation.theConductor.wUnitWeight);
+                    mySagCalculation.theInitialInstallCalc.H = convertTtlTesnToHrzn(GustAutoSagCr.PcntRTS, mySagCalculation.theInitialInstallCalc.effectiveWeightForCalc);
+                    mySagCalculation.theInitialInstallCalc.DoCalcInitialInstallationEa();
+                    GustAutoSagCr.eR = mySagCalculation.theInitialInstallCalc.er;
+                    myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.GustLoad.CalcResult = new AllCalculationType();
+                    copycalcToModel(myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.GustLoad.CalcResult, mySagCalculation.theInitialInstallCalc, false);
+
+                    //Create a cal object for WI auto sag cri;
+                    mySagCalculation.theInitialInstallCalc.TC = IceAutoSagCr.theWeatherCase.WireTempT;
+                    mySagCalculation.theInitialInstallCalc.effectiveWeightForCalc = IceAutoSagCr.theWeatherCase.calculateEffectiveWindAndIceLoad(mySagCalculation.theConductor.OutsideDiameter, mySagCalculation.theConductor.wUnitWeight);
+                    mySagCalculation.theInitialInstallCalc.H = convertTtlTesnToHrzn(IceAutoSagCr.PcntRTS, mySagCalculation.theInitialInstallCalc.effectiveWeightForCalc);
+                    mySagCalculation.theInitialInstallCalc.DoCalcInitialInstallationEa();
+                    IceAutoSagCr.eR = mySagCalculation.theInitialInstallCalc.er;
+                    myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.IceLoad.CalcResult = new AllCalculationType();
+                    copycalcToModel(myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.IceLoad.CalcResult, mySagCalculation.theInitialInstallCalc, false);
+
+                    // The bare conductor weight and the installation wire temperature are restored
+                    // here, because the loop above left the ice-case values in the shared solver.
+                    mySagCalculation.theInitialInstallCalc.effectiveWeightForCalc = mySagCalculation.theConductor.wUnitWeight;
+                    mySagCalculation.theInitialInstallCalc.TC = installAutoSagCr.theWeatherCase.WireTempT;
+                    // A criterion passes when its back-computed tension matches the requested fraction
+                    // of RTS within 0.00005. For example, a request of 0.2000 accepts results from
+                    // 0.19995 to 0.20005.
+                    double toleranceValue = 0.00005;
+                    bool checkpcnt1 = false;
+                    bool checkpcnt2 = false;
+                    bool checkpcnt3 = false;
+                    bool checkpcnt4 = false;
+                    bool checkpcnt5 = false;
+                    if (Math.Abs(myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.Installation.CalcResult.currentPcentRTS - myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.Installation.PcntRTS) <= toleranceValue)
                     {
-                        mySagCalculation.theInitialInstallCalc.dominatedWeatherCase = InstallWethcaseLocal;
-                        CalcHaHbH.StrainLoadingValue strainAndLoad_using_installweathdcase = new CalcHaHbH.StrainLoadingValue();
-                        strainAndLoad_using_installweathdcase.eam = 0.0;
-                        strainAndLoad_using_installweathdcase.eap = 0.0;
-                        strainAndLoad_using_installweathdcase.ebm = 0.0;
-                        strainAndLoad_using_installweathdcase.ebp = 0.0;
-                        mySagCalculation.theInitialInstallCalc.er = installAutoSagCr.eR;
-                        mySagCalculation.theSagAtGivenTCalc.er = installAutoSagCr.eR;
-                        // Zero before-loading strain means the conductor is treated as new and
-                        // unstretched when the controlling eR is applied at the installation
-                        // temperature.
-                        mySagCalculation.theSagAtGivenTCalc.InitBeforeLoadCondition(strainAndLoad_using_installweathdcase);
-                        mySagCalculation.theSagAtGivenTCalc.effectiveWeightForCalc = myModel.Conductor.ConductorProperty.wUnitWeight;
-                        mySagCalculation.theSagAtGivenTCalc.TC = mySagCalculation.theInitialInstallCalc.TC;
-                        mySagCalculation.theSagAtGivenTCalc.DoCalcSagAtGivenT();
-                        myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.Installation.IsControlling = 1;
+                        checkpcnt1 = true;
                     }
-                    else if (LowTempAutoSagCr.eR >= maxConvErNum)
+                    if (Math.Abs(myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.LowTemperature.CalcResult.currentPcentRTS - myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.LowTemperature.PcntRTS) <= toleranceValue)
                     {
-                        mySagCalculation.theInitialInstallCalc.dominatedWeatherCase = LowTempWethcaseLocal;
-                        CalcHaHbH.StrainLoadingValue strainAndLoad_using_installweathdcase = new CalcHaHbH.StrainLoadingValue();
-
-                        strainAndLoad_using_installweathdcase.eam = 0.0;
-                        strainAndLoad_using_installweathdcase.eap = 0.0;
-                        strainAndLoad_using_installweathdcase.ebm = 0.0;
-                        strainAndLoad_using_installweathdcase.ebp = 0.0;
-                        mySagCalculation.theInitialInstallCalc.er = LowTempAutoSagCr.eR;
-                        mySagCalculation.theSagAtGivenTCalc.er = LowTempAutoSagCr.eR;
-                        mySagCalculation.theSagAtGivenTCalc.InitBeforeLoadCondition(strainAndLoad_using_installweathdcase);
-                        mySagCalculation.theSagAtGivenTCalc.effectiveWeightForCalc = myModel.Conductor.ConductorProperty.wUnitWeight;
-                        mySagCalculation.theSagAtGivenTCalc.TC = mySagCalculation.theInitialInstallCalc.TC;
-                        mySagCalculation.theSagAtGivenTCalc.DoCalcSagAtGivenT();
-                        myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.LowTemperature.IsControlling = 1;
+                        checkpcnt2 = true;
                     }
-                    else if (HighTempAutoSagCr.eR >= maxConvErNum)
+                    if (Math.Abs(myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.HighTemperature.CalcResult.currentPcentRTS - myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.HighTemperature.PcntRTS) <= toleranceValue)
                     {
-                        mySagCalculation.theInitialInstallCalc.dominatedWeatherCase = HighTempWethcaseLocal;
-                        CalcHaHbH.StrainLoadingValue strainAndLoad_using_installweathdcase = new CalcHaHbH.StrainLoadingValue();
-
-                        strainAndLoad_using_installweathdcase.eam = 0.0;
-                        strainAndLoad_using_installweathdcase.eap = 0.0;
-                        strainAndLoad_using_installweathdcase.ebm = 0.0;
-                        strainAndLoad_using_installweathdcase.ebp = 0.0;
-                        mySagCalculation.theInitialInstallCalc.er = HighTempAutoSagCr.eR;
-                        mySagCalculation.theSagAtGivenTCalc.er = HighTempAutoSagCr.eR;
-                        mySagCalculation.theSagAtGivenTCalc.InitBeforeLoadCondition(strainAndLoad_using_installweathdcase);
-                        mySagCalculation.theSagAtGivenTCalc.effectiveWeightForCalc = myModel.Conductor.ConductorProperty.wUnitWeight;
-                        mySagCalculation.theSagAtGivenTCalc.TC = mySagCalculation.theInitialInstallCalc.TC;
-                        mySagCalculation.theSagAtGivenTCalc.DoCalcSagAtGivenT();
-                        myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.HighTemperature.IsControlling = 1;
+                        checkpcnt3 = true;
                     }
-                    else if (GustAutoSagCr.eR >= maxConvErNum)
+                    if (Math.Abs(myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.IceLoad.CalcResult.currentPcentRTS - myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.IceLoad.PcntRTS) <= toleranceValue)
                     {
-                        mySagCalculation.theInitialInstallCalc.dominatedWeatherCase = GustWethcaseLocal;
-                        CalcHaHbH.StrainLoadingValue strainAndLoad_using_installweathdcase = new CalcHaHbH.StrainLoadingValue();
-
-                        strainAndLoad_using_installweathdcase.eam = 0.0;
-                        strainAndLoad_using_installweathdcase.eap = 0.0;
-                        strainAndLoad_using_installweathdcase.ebm = 0.0;
-                        strainAndLoad_using_installweathdcase.ebp = 0.0;
-                        mySagCalculation.theInitialInstallCalc.er = GustAutoSagCr.eR;
-                        mySagCalculation.theSagAtGivenTCalc.er = GustAutoSagCr.eR;
-                        mySagCalculation.theSagAtGivenTCalc.InitBeforeLoadCondition(strainAndLoad_using_installweathdcase);
-                        mySagCalculation.theSagAtGivenTCalc.effectiveWeightForCalc = myModel.Conductor.ConductorProperty.wUnitWeight;
-                        mySagCalculation.theSagAtGivenTCalc.TC = mySagCalculation.theInitialInstallCalc.TC;
-                        mySagCalculation.theSagAtGivenTCalc.DoCalcSagAtGivenT();
-                        myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.GustLoad.IsControlling = 1;
-
+                        checkpcnt4 = true;
                     }
-                    else if (IceAutoSagCr.eR >= maxConvErNum)
+                    if (Math.Abs(myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.GustLoad.CalcResult.currentPcentRTS - myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.GustLoad.PcntRTS) <= toleranceValue)
+                    {
+                        checkpcnt5 = true;
+                    }
+                    //To find the greated convergence limit among all the auto sagging criteria
+
+                    if (checkpcnt1 && checkpcnt2 && checkpcnt4 && checkpcnt5 && checkpcnt3)
+                    {
+                        double maxConvErNum = autoSagCrVec.Max(autosagcri => autosagcri.eR);
+                        if (installAutoSagCr.eR >= maxConvErNum)
+                        {
+                            mySagCalculation.theInitialInstallCalc.dominatedWeatherCase = InstallWethcaseLocal;
+                            CalcHaHbH.StrainLoadingValue strainAndLoad_using_installweathdcase = new CalcHaHbH.StrainLoadingValue();
+                            strainAndLoad_using_installweathdcase.eam = 0.0;
+                            strainAndLoad_using_installweathdcase.eap = 0.0;
+                            strainAndLoad_using_installweathdcase.ebm = 0.0;
+                            strainAndLoad_using_installweathdcase.ebp = 0.0;
+                            mySagCalculation.theInitialInstallCalc.er = installAutoSagCr.eR;
+                            mySagCalculation.theSagAtGivenTCalc.er = installAutoSagCr.eR;
+                            // Zero before-loading strain means the conductor is treated as new and
+                            // unstretched when the controlling eR is applied at the installation
+                            // temperature.
+                            mySagCalculation.theSagAtGivenTCalc.InitBeforeLoadCondition(strainAndLoad_using_installweathdcase);
+                            mySagCalculation.theSagAtGivenTCalc.effectiveWeightForCalc = myModel.Conductor.ConductorProperty.wUnitWeight;
+                            mySagCalculation.theSagAtGivenTCalc.TC = mySagCalculation.theInitialInstallCalc.TC;
+                            mySagCalculation.theSagAtGivenTCalc.DoCalcSagAtGivenT();
+                            myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.Installation.IsControlling = 1;
+                        }
+                        else if (LowTempAutoSagCr.eR >= maxConvErNum)
+                        {
+                            mySagCalculation.theInitialInstallCalc.dominatedWeatherCase = LowTempWethcaseLocal;
+                            CalcHaHbH.StrainLoadingValue strainAndLoad_using_installweathdcase = new CalcHaHbH.StrainLoadingValue();
+
+                            strainAndLoad_using_installweathdcase.eam = 0.0;
+                            strainAndLoad_using_installweathdcase.eap = 0.0;
+                            strainAndLoad_using_installweathdcase.ebm = 0.0;
+                            strainAndLoad_using_installweathdcase.ebp = 0.0;
+                            mySagCalculation.theInitialInstallCalc.er = LowTempAutoSagCr.eR;
+                            mySagCalculation.theSagAtGivenTCalc.er = LowTempAutoSagCr.eR;
+                            mySagCalculation.theSagAtGivenTCalc.InitBeforeLoadCondition(strainAndLoad_using_installweathdcase);
+                            mySagCalculation.theSagAtGivenTCalc.effectiveWeightForCalc = myModel.Conductor.ConductorProperty.wUnitWeight;
+                            mySagCalculation.theSagAtGivenTCalc.TC = mySagCalculation.theInitialInstallCalc.TC;
+                            mySagCalculation.theSagAtGivenTCalc.DoCalcSagAtGivenT();
+                            myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.LowTemperature.IsControlling = 1;
+                        }
+                        else if (HighTempAutoSagCr.eR >= maxConvErNum)
+                        {
+                            mySagCalculation.theInitialInstallCalc.dominatedWeatherCase = HighTempWethcaseLocal;
+                            CalcHaHbH.StrainLoadingValue strainAndLoad_using_installweathdcase = new CalcHaHbH.StrainLoadingValue();
+
+                            strainAndLoad_using_installweathdcase.eam = 0.0;
+                            strainAndLoad_using_installweathdcase.eap = 0.0;
+                            strainAndLoad_using_installweathdcase.ebm = 0.0;
+                            strainAndLoad_using_installweathdcase.ebp = 0.0;
+                            mySagCalculation.theInitialInstallCalc.er = HighTempAutoSagCr.eR;
+                            mySagCalculation.theSagAtGivenTCalc.er = HighTempAutoSagCr.eR;
+                            mySagCalculation.theSagAtGivenTCalc.InitBeforeLoadCondition(strainAndLoad_using_installweathdcase);
+                            mySagCalculation.theSagAtGivenTCalc.effectiveWeightForCalc = myModel.Conductor.ConductorProperty.wUnitWeight;
+                            mySagCalculation.theSagAtGivenTCalc.TC = mySagCalculation.theInitialInstallCalc.TC;
+                            mySagCalculation.theSagAtGivenTCalc.DoCalcSagAtGivenT();
+                            myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.HighTemperature.IsControlling = 1;
+                        }
+                        else if (GustAutoSagCr.eR >= maxConvErNum)
+                        {
+                            mySagCalculation.theInitialInstallCalc.dominatedWeatherCase = GustWethcaseLocal;
+                            CalcHaHbH.StrainLoadingValue strainAndLoad_using_installweathdcase = new CalcHaHbH.StrainLoadingValue();
+
+                            strainAndLoad_using_installweathdcase.eam = 0.0;
+                            strainAndLoad_using_installweathdcase.eap = 0.0;
+                            strainAndLoad_using_installweathdcase.ebm = 0.0;
+                            strainAndLoad_using_installweathdcase.ebp = 0.0;
+                            mySagCalculation.theInitialInstallCalc.er = GustAutoSagCr.eR;
+                            mySagCalculation.theSagAtGivenTCalc.er = GustAutoSagCr.eR;
+                            mySagCalculation.theSagAtGivenTCalc.InitBeforeLoadCondition(strainAndLoad_using_installweathdcase);
+                            mySagCalculation.theSagAtGivenTCalc.effectiveWeightForCalc = myModel.Conductor.ConductorProperty.wUnitWeight;
+                            mySagCalculation.theSagAtGivenTCalc.TC = mySagCalculation.theInitialInstallCalc.TC;
+                            mySagCalculation.theSagAtGivenTCalc.DoCalcSagAtGivenT();
+                            myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.GustLoad.IsControlling = 1;
+
+                        }
+                        else if (IceAutoSagCr.eR >= maxConvErNum)
+                        {
+                            mySagCalculation.theInitialInstallCalc.dominatedWeatherCase = IceWethcaseLocal;
+                            CalcHaHbH.StrainLoadingValue strainAndLoad_using_installweathdcase = new CalcHaHbH.StrainLoadingValue();
+
+                            strainAndLoad_using_installweathdcase.eam = 0.0;
+                            strainAndLoad_using_installweathdcase.eap = 0.0;
+                            strainAndLoad_using_installweathdcase.ebm = 0.0;
+                            strainAndLoad_using_installweathdcase.ebp = 0.0;
+                            mySagCalculation.theInitialInstallCalc.er = IceAutoSagCr.eR;
+                            mySagCalculation.theSagAtGivenTCalc.er = IceAutoSagCr.eR;
+                            mySagCalculation.theSagAtGivenTCalc.InitBeforeLoadCondition(strainAndLoad_using_installweathdcase);
+                            mySagCalculation.theSagAtGivenTCalc.effectiveWeightForCalc = myModel.Conductor.ConductorProperty.wUnitWeight;
+                            mySagCalculation.theSagAtGivenTCalc.TC = mySagCalculation.theInitialInstallCalc.TC;
+                            mySagCalculation.theSagAtGivenTCalc.DoCalcSagAtGivenT();
+                            myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.IceLoad.IsControlling = 1;
+                        }
+                    }
+                    else
                     {
                         mySagCalculation.theInitialInstallCalc.dominatedWeatherCase = IceWethcaseLocal;
                         CalcHaHbH.StrainLoadingValue strainAndLoad_using_installweathdcase = new CalcHaHbH.StrainLoadingValue();
@@ -1245,133 +1263,115 @@ namespace JalriMex
                         mySagCalculation.theSagAtGivenTCalc.TC = mySagCalculation.theInitialInstallCalc.TC;
                         mySagCalculation.theSagAtGivenTCalc.DoCalcSagAtGivenT();
                         myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.IceLoad.IsControlling = 1;
+                        myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.IceLoad.theWeatherCase.Description = "Wind Ice Defaulted";
+                    }
+                    //Preparing output for installation calc
+                    mySagCalculation.theInitialInstallCalc.ea = mySagCalculation.theSagAtGivenTCalc.ea;
+                    mySagCalculation.theInitialInstallCalc.eaT = mySagCalculation.theSagAtGivenTCalc.eaT;
+                    mySagCalculation.theInitialInstallCalc.eb = mySagCalculation.theSagAtGivenTCalc.eb;
+                    mySagCalculation.theInitialInstallCalc.ebT = mySagCalculation.theSagAtGivenTCalc.ebT;
+                    mySagCalculation.theInitialInstallCalc.eS = mySagCalculation.theSagAtGivenTCalc.eS;
+
+                    mySagCalculation.theInitialInstallCalc.H = mySagCalculation.theSagAtGivenTCalc.H;
+                    //Added to enable Knee-point Calcs
+                    mySagCalculation.theInitialInstallCalc.Ha0 = mySagCalculation.theSagAtGivenTCalc.Ha0;
+                    mySagCalculation.theInitialInstallCalc.Ha5 = mySagCalculation.theSagAtGivenTCalc.Ha5;
+                    mySagCalculation.theInitialInstallCalc.Hae = mySagCalculation.theSagAtGivenTCalc.Hae;
+                    mySagCalculation.theInitialInstallCalc.Halb = mySagCalculation.theSagAtGivenTCalc.Halb;
+                    mySagCalculation.theInitialInstallCalc.Hap = mySagCalculation.theSagAtGivenTCalc.Hap;
+                    mySagCalculation.theInitialInstallCalc.Hb0 = mySagCalculation.theSagAtGivenTCalc.Hb0;
+                    mySagCalculation.theInitialInstallCalc.Hb5 = mySagCalculation.theSagAtGivenTCalc.Hb5;
+                    mySagCalculation.theInitialInstallCalc.Hbe = mySagCalculation.theSagAtGivenTCalc.Hbe;
+                    mySagCalculation.theInitialInstallCalc.Hblb = mySagCalculation.theSagAtGivenTCalc.Hblb;
+                    mySagCalculation.theInitialInstallCalc.Hbp = mySagCalculation.theSagAtGivenTCalc.Hbp;
+
+                    mySagCalculation.theInitialInstallCalc.MaxIteration = mySagCalculation.theSagAtGivenTCalc.MaxIteration;
+                    mySagCalculation.theInitialInstallCalc.Sag = mySagCalculation.theSagAtGivenTCalc.Sag;
+                    mySagCalculation.theInitialInstallCalc.TargetConvergence = mySagCalculation.theSagAtGivenTCalc.TargetConvergence;
+                    mySagCalculation.theInitialInstallCalc.TotalTension = mySagCalculation.theSagAtGivenTCalc.TotalTension;
+
+                    mySagCalculation.theInitialInstallCalc.valBfLoading.eam = 0;
+                    mySagCalculation.theInitialInstallCalc.valBfLoading.eap = 0;
+                    mySagCalculation.theInitialInstallCalc.valBfLoading.ebm = 0;
+                    mySagCalculation.theInitialInstallCalc.valBfLoading.ebp = 0;
+                    mySagCalculation.theInitialInstallCalc.valAftLoading.eam = mySagCalculation.theSagAtGivenTCalc.valAftLoading.eam;
+                    mySagCalculation.theInitialInstallCalc.valAftLoading.eap = mySagCalculation.theSagAtGivenTCalc.valAftLoading.eap;
+                    mySagCalculation.theInitialInstallCalc.valAftLoading.ebm = mySagCalculation.theSagAtGivenTCalc.valAftLoading.ebm;
+                    mySagCalculation.theInitialInstallCalc.valAftLoading.ebp = mySagCalculation.theSagAtGivenTCalc.valAftLoading.ebp;
+
+                    // Inclined-span geometry is copied only for a positive inclination, which matches
+                    // the check in copycalcToModel.
+                    if (mySagCalculation.theConductor.Sinclination > 0)
+                    {
+                        mySagCalculation.theInitialInstallCalc.XL = mySagCalculation.theSagAtGivenTCalc.XL;
+                        mySagCalculation.theInitialInstallCalc.XR = mySagCalculation.theSagAtGivenTCalc.XR;
+                        mySagCalculation.theInitialInstallCalc.DL = mySagCalculation.theSagAtGivenTCalc.DL;
+                        mySagCalculation.theInitialInstallCalc.DR = mySagCalculation.theSagAtGivenTCalc.DR;
+                        mySagCalculation.theInitialInstallCalc.TL = mySagCalculation.theSagAtGivenTCalc.TL;
+                        mySagCalculation.theInitialInstallCalc.TR = mySagCalculation.theSagAtGivenTCalc.TR;
                     }
                 }
-                else
+                myModel.Conductor.OneCaseOfInstallation.InitialInstallation.effectiveWeight.Value = mySagCalculation.theInitialInstallCalc.effectiveWeightForCalc;
+                copycalcToModel(myModel.Conductor.OneCaseOfInstallation.InitialInstallation, mySagCalculation.theInitialInstallCalc, true);
+                // stringing chart calcs
+                performStringChartCalc();
+                performAfterLoadCalc(myModel.Conductor.OneCaseOfInstallation.AfterLoadCalc, mySagCalculation.theInitialInstallCalc.valAftLoading);
+                performKneePointAftInstallConditionCalc();
+                performWindIceCalc(IceWethcaseLocal);
+                if (myModel.Conductor.OneCaseOfInstallation.AfterWindIceLoadCalc != null)
                 {
-                    mySagCalculation.theInitialInstallCalc.dominatedWeatherCase = IceWethcaseLocal;
-                    CalcHaHbH.StrainLoadingValue strainAndLoad_using_installweathdcase = new CalcHaHbH.StrainLoadingValue();
-
-                    strainAndLoad_using_installweathdcase.eam = 0.0;
-                    strainAndLoad_using_installweathdcase.eap = 0.0;
-                    strainAndLoad_using_installweathdcase.ebm = 0.0;
-                    strainAndLoad_using_installweathdcase.ebp = 0.0;
-                    mySagCalculation.theInitialInstallCalc.er = IceAutoSagCr.eR;
-                    mySagCalculation.theSagAtGivenTCalc.er = IceAutoSagCr.eR;
-                    mySagCalculation.theSagAtGivenTCalc.InitBeforeLoadCondition(strainAndLoad_using_installweathdcase);
-                    mySagCalculation.theSagAtGivenTCalc.effectiveWeightForCalc = myModel.Conductor.ConductorProperty.wUnitWeight;
-                    mySagCalculation.theSagAtGivenTCalc.TC = mySagCalculation.theInitialInstallCalc.TC;
+                    if (myModel.Conductor.OneCaseOfInstallation.AfterWindIceLoadCalc.AfterLoadCalcInput.Iteration > 0)
+                    {
+                        performAfterLoadCalc(myModel.Conductor.OneCaseOfInstallation.AfterWindIceLoadCalc, mySagCalculation.theWindandIceLoadSagCalc.valAftLoading);
+                    }
+                }
+                performTempAtMaxSagCalc();
+                if (myModel.Conductor.OneCaseOfInstallation.SagAtPeakOperatingAmps != null && myModel.Conductor.OneCaseOfInstallation.SagAtPeakOperatingAmps.Iteration > 0)
+                {
+                    mySagCalculation.theSagAtGivenTCalc.er = mySagCalculation.theInitialInstallCalc.er;
+                    mySagCalculation.theSagAtGivenTCalc.effectiveWeightForCalc = mySagCalculation.theConductor.wUnitWeight;
+                    mySagCalculation.theSagAtGivenTCalc.TC = myModel.Conductor.OneCaseOfInstallation.SagAtPeakOperatingAmps.TC;
+                    mySagCalculation.theSagAtGivenTCalc.H = mySagCalculation.theInitialInstallCalc.H;
+                    mySagCalculation.theSagAtGivenTCalc.MaxIteration = (int)myModel.Conductor.OneCaseOfInstallation.SagAtPeakOperatingAmps.Iteration;
+                    mySagCalculation.theSagAtGivenTCalc.InitBeforeLoadCondition(mySagCalculation.theInitialInstallCalc.valAftLoading);
                     mySagCalculation.theSagAtGivenTCalc.DoCalcSagAtGivenT();
-                    myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.IceLoad.IsControlling = 1;
-                    myModel.Conductor.OneCaseOfInstallation.AutoSaggingCriteria.IceLoad.theWeatherCase.Description = "Wind Ice Defaulted";
+                    myModel.Conductor.OneCaseOfInstallation.SagAtPeakOperatingAmps.effectiveWeight.Value = mySagCalculation.theSagAtGivenTCalc.effectiveWeightForCalc;
+                    copycalcToModel(myModel.Conductor.OneCaseOfInstallation.SagAtPeakOperatingAmps, mySagCalculation.theSagAtGivenTCalc, false);
                 }
-                //Preparing output for installation calc
-                mySagCalculation.theInitialInstallCalc.ea = mySagCalculation.theSagAtGivenTCalc.ea;
-                mySagCalculation.theInitialInstallCalc.eaT = mySagCalculation.theSagAtGivenTCalc.eaT;
-                mySagCalculation.theInitialInstallCalc.eb = mySagCalculation.theSagAtGivenTCalc.eb;
-                mySagCalculation.theInitialInstallCalc.ebT = mySagCalculation.theSagAtGivenTCalc.ebT;
-                mySagCalculation.theInitialInstallCalc.eS = mySagCalculation.theSagAtGivenTCalc.eS;
-
-                mySagCalculation.theInitialInstallCalc.H = mySagCalculation.theSagAtGivenTCalc.H;
-                //Added to enable Knee-point Calcs
-                mySagCalculation.theInitialInstallCalc.Ha0 = mySagCalculation.theSagAtGivenTCalc.Ha0;
-                mySagCalculation.theInitialInstallCalc.Ha5 = mySagCalculation.theSagAtGivenTCalc.Ha5;
-                mySagCalculation.theInitialInstallCalc.Hae = mySagCalculation.theSagAtGivenTCalc.Hae;
-                mySagCalculation.theInitialInstallCalc.Halb = mySagCalculation.theSagAtGivenTCalc.Halb;
-                mySagCalculation.theInitialInstallCalc.Hap = mySagCalculation.theSagAtGivenTCalc.Hap;
-                mySagCalculation.theInitialInstallCalc.Hb0 = mySagCalculation.theSagAtGivenTCalc.Hb0;
-                mySagCalculation.theInitialInstallCalc.Hb5 = mySagCalculation.theSagAtGivenTCalc.Hb5;
-                mySagCalculation.theInitialInstallCalc.Hbe = mySagCalculation.theSagAtGivenTCalc.Hbe;
-                mySagCalculation.theInitialInstallCalc.Hblb = mySagCalculation.theSagAtGivenTCalc.Hblb;
-                mySagCalculation.theInitialInstallCalc.Hbp = mySagCalculation.theSagAtGivenTCalc.Hbp;
-
-                mySagCalculation.theInitialInstallCalc.MaxIteration = mySagCalculation.theSagAtGivenTCalc.MaxIteration;
-                mySagCalculation.theInitialInstallCalc.Sag = mySagCalculation.theSagAtGivenTCalc.Sag;
-                mySagCalculation.theInitialInstallCalc.TargetConvergence = mySagCalculation.theSagAtGivenTCalc.TargetConvergence;
-                mySagCalculation.theInitialInstallCalc.TotalTension = mySagCalculation.theSagAtGivenTCalc.TotalTension;
-
-                mySagCalculation.theInitialInstallCalc.valBfLoading.eam = 0;
-                mySagCalculation.theInitialInstallCalc.valBfLoading.eap = 0;
-                mySagCalculation.theInitialInstallCalc.valBfLoading.ebm = 0;
-                mySagCalculation.theInitialInstallCalc.valBfLoading.ebp = 0;
-                mySagCalculation.theInitialInstallCalc.valAftLoading.eam = mySagCalculation.theSagAtGivenTCalc.valAftLoading.eam;
-                mySagCalculation.theInitialInstallCalc.valAftLoading.eap = mySagCalculation.theSagAtGivenTCalc.valAftLoading.eap;
-                mySagCalculation.theInitialInstallCalc.valAftLoading.ebm = mySagCalculation.theSagAtGivenTCalc.valAftLoading.ebm;
-                mySagCalculation.theInitialInstallCalc.valAftLoading.ebp = mySagCalculation.theSagAtGivenTCalc.valAftLoading.ebp;
-
-                // Inclined-span geometry is copied only for a positive inclination, which matches
-                // the check in copycalcToModel.
-                if (mySagCalculation.theConductor.Sinclination > 0)
+                if (myModel.Conductor.OneCaseOfInstallation.SagAtRatedOperatingTemperature != null && myModel.Conductor.OneCaseOfInstallation.SagAtRatedOperatingTemperature.Iteration > 0)
                 {
-                    mySagCalculation.theInitialInstallCalc.XL = mySagCalculation.theSagAtGivenTCalc.XL;
-                    mySagCalculation.theInitialInstallCalc.XR = mySagCalculation.theSagAtGivenTCalc.XR;
-                    mySagCalculation.theInitialInstallCalc.DL = mySagCalculation.theSagAtGivenTCalc.DL;
-                    mySagCalculation.theInitialInstallCalc.DR = mySagCalculation.theSagAtGivenTCalc.DR;
-                    mySagCalculation.theInitialInstallCalc.TL = mySagCalculation.theSagAtGivenTCalc.TL;
-                    mySagCalculation.theInitialInstallCalc.TR = mySagCalculation.theSagAtGivenTCalc.TR;
+                    // The rated operating temperature also has one degree subtracted, matching the
+                    // maximum operating temperature handling.
+                    mySagCalculation.theSagAtGivenTCalc.TC = Convert.ToDouble(condtrDataRow["Rated Op Temp (C)"]) - 1;
+                    myModel.Conductor.OneCaseOfInstallation.SagAtRatedOperatingTemperature.TC = mySagCalculation.theSagAtGivenTCalc.TC;
+                    mySagCalculation.theSagAtGivenTCalc.H = mySagCalculation.theInitialInstallCalc.H;
+                    mySagCalculation.theSagAtGivenTCalc.MaxIteration = (int)myModel.Conductor.OneCaseOfInstallation.SagAtRatedOperatingTemperature.Iteration;
+                    mySagCalculation.theSagAtGivenTCalc.InitBeforeLoadCondition(mySagCalculation.theInitialInstallCalc.valAftLoading);
+                    mySagCalculation.theSagAtGivenTCalc.er = mySagCalculation.theInitialInstallCalc.er;
+                    mySagCalculation.theSagAtGivenTCalc.DoCalcSagAtGivenT();
+
+                    myModel.Conductor.OneCaseOfInstallation.SagAtRatedOperatingTemperature.effectiveWeight.Value = mySagCalculation.theSagAtGivenTCalc.effectiveWeightForCalc;
+                    copycalcToModel(myModel.Conductor.OneCaseOfInstallation.SagAtRatedOperatingTemperature, mySagCalculation.theSagAtGivenTCalc, false);
                 }
-            }
-            myModel.Conductor.OneCaseOfInstallation.InitialInstallation.effectiveWeight.Value = mySagCalculation.theInitialInstallCalc.effectiveWeightForCalc;
-            copycalcToModel(myModel.Conductor.OneCaseOfInstallation.InitialInstallation, mySagCalculation.theInitialInstallCalc, true);
-            // stringing chart calcs
-            performStringChartCalc();
-            performAfterLoadCalc(myModel.Conductor.OneCaseOfInstallation.AfterLoadCalc, mySagCalculation.theInitialInstallCalc.valAftLoading);
-            performKneePointAftInstallConditionCalc();
-            performWindIceCalc(IceWethcaseLocal);
-            if (myModel.Conductor.OneCaseOfInstallation.AfterWindIceLoadCalc != null)
-            {
-                if (myModel.Conductor.OneCaseOfInstallation.AfterWindIceLoadCalc.AfterLoadCalcInput.Iteration > 0)
+                if (myModel.Conductor.OneCaseOfInstallation.SagAtMaxOperatingTemperature != null && myModel.Conductor.OneCaseOfInstallation.SagAtMaxOperatingTemperature.Iteration > 0)
                 {
-                    performAfterLoadCalc(myModel.Conductor.OneCaseOfInstallation.AfterWindIceLoadCalc, mySagCalculation.theWindandIceLoadSagCalc.valAftLoading);
+                    mySagCalculation.theSagAtGivenTCalc.TC = myModel.Conductor.ConductorProperty.MaxOperTempr;
+                    myModel.Conductor.OneCaseOfInstallation.SagAtMaxOperatingTemperature.TC = mySagCalculation.theSagAtGivenTCalc.TC;
+                    mySagCalculation.theSagAtGivenTCalc.H = mySagCalculation.theInitialInstallCalc.H;
+                    mySagCalculation.theSagAtGivenTCalc.MaxIteration = (int)myModel.Conductor.OneCaseOfInstallation.SagAtMaxOperatingTemperature.Iteration;
+                    mySagCalculation.theSagAtGivenTCalc.InitBeforeLoadCondition(mySagCalculation.theInitialInstallCalc.valAftLoading);
+                    mySagCalculation.theSagAtGivenTCalc.DoCalcSagAtGivenT();
+                    myModel.Conductor.OneCaseOfInstallation.SagAtMaxOperatingTemperature.effectiveWeight.Value = mySagCalculation.theSagAtGivenTCalc.effectiveWeightForCalc;
+                    copycalcToModel(myModel.Conductor.OneCaseOfInstallation.SagAtMaxOperatingTemperature, mySagCalculation.theSagAtGivenTCalc, false);
                 }
-            }
-            performTempAtMaxSagCalc();
-            if (myModel.Conductor.OneCaseOfInstallation.SagAtPeakOperatingAmps != null && myModel.Conductor.OneCaseOfInstallation.SagAtPeakOperatingAmps.Iteration > 0)
-            {
-                mySagCalculation.theSagAtGivenTCalc.er = mySagCalculation.theInitialInstallCalc.er;
-                mySagCalculation.theSagAtGivenTCalc.effectiveWeightForCalc = mySagCalculation.theConductor.wUnitWeight;
-                mySagCalculation.theSagAtGivenTCalc.TC = myModel.Conductor.OneCaseOfInstallation.SagAtPeakOperatingAmps.TC;
-                mySagCalculation.theSagAtGivenTCalc.H = mySagCalculation.theInitialInstallCalc.H;
-                mySagCalculation.theSagAtGivenTCalc.MaxIteration = (int)myModel.Conductor.OneCaseOfInstallation.SagAtPeakOperatingAmps.Iteration;
-                mySagCalculation.theSagAtGivenTCalc.InitBeforeLoadCondition(mySagCalculation.theInitialInstallCalc.valAftLoading);
-                mySagCalculation.theSagAtGivenTCalc.DoCalcSagAtGivenT();
-                myModel.Conductor.OneCaseOfInstallation.SagAtPeakOperatingAmps.effectiveWeight.Value = mySagCalculation.theSagAtGivenTCalc.effectiveWeightForCalc;
-                copycalcToModel(myModel.Conductor.OneCaseOfInstallation.SagAtPeakOperatingAmps, mySagCalculation.theSagAtGivenTCalc, false);
-            }
-            if (myModel.Conductor.OneCaseOfInstallation.SagAtRatedOperatingTemperature != null && myModel.Conductor.OneCaseOfInstallation.SagAtRatedOperatingTemperature.Iteration > 0)
-            {
-                // The rated operating temperature also has one degree subtracted, matching the
-                // maximum operating temperature handling.
-                mySagCalculation.theSagAtGivenTCalc.TC = Convert.ToDouble(condtrDataRow["Rated Op Temp (C)"]) - 1;
-                myModel.Conductor.OneCaseOfInstallation.SagAtRatedOperatingTemperature.TC = mySagCalculation.theSagAtGivenTCalc.TC;
-                mySagCalculation.theSagAtGivenTCalc.H = mySagCalculation.theInitialInstallCalc.H;
-                mySagCalculation.theSagAtGivenTCalc.MaxIteration = (int)myModel.Conductor.OneCaseOfInstallation.SagAtRatedOperatingTemperature.Iteration;
-                mySagCalculation.theSagAtGivenTCalc.InitBeforeLoadCondition(mySagCalculation.theInitialInstallCalc.valAftLoading);
-                mySagCalculation.theSagAtGivenTCalc.er = mySagCalculation.theInitialInstallCalc.er;
-                mySagCalculation.theSagAtGivenTCalc.DoCalcSagAtGivenT();
+                performCreep();
 
-                myModel.Conductor.OneCaseOfInstallation.SagAtRatedOperatingTemperature.effectiveWeight.Value = mySagCalculation.theSagAtGivenTCalc.effectiveWeightForCalc;
-                copycalcToModel(myModel.Conductor.OneCaseOfInstallation.SagAtRatedOperatingTemperature, mySagCalculation.theSagAtGivenTCalc, false);
-            }
-            if (myModel.Conductor.OneCaseOfInstallation.SagAtMaxOperatingTemperature != null && myModel.Conductor.OneCaseOfInstallation.SagAtMaxOperatingTemperature.Iteration > 0)
-            {
-                mySagCalculation.theSagAtGivenTCalc.TC = myModel.Conductor.ConductorProperty.MaxOperTempr;
-                myModel.Conductor.OneCaseOfInstallation.SagAtMaxOperatingTemperature.TC = mySagCalculation.theSagAtGivenTCalc.TC;
-                mySagCalculation.theSagAtGivenTCalc.H = mySagCalculation.theInitialInstallCalc.H;
-                mySagCalculation.theSagAtGivenTCalc.MaxIteration = (int)myModel.Conductor.OneCaseOfInstallation.SagAtMaxOperatingTemperature.Iteration;
-                mySagCalculation.theSagAtGivenTCalc.InitBeforeLoadCondition(mySagCalculation.theInitialInstallCalc.valAftLoading);
-                mySagCalculation.theSagAtGivenTCalc.DoCalcSagAtGivenT();
-                myModel.Conductor.OneCaseOfInstallation.SagAtMaxOperatingTemperature.effectiveWeight.Value = mySagCalculation.theSagAtGivenTCalc.effectiveWeightForCalc;
-                copycalcToModel(myModel.Conductor.OneCaseOfInstallation.SagAtMaxOperatingTemperature, mySagCalculation.theSagAtGivenTCalc, false);
-            }
-            performCreep();
-
-            // The log writer is closed at the end of every run, and the next run opens a new one.
+                // The log writer is closed at the end of every run, and the next run opens a new one.
             }
             finally
             {
-            LoggerWriter.Flush();
-            LoggerWriter.Close();
+                LoggerWriter.Flush();
+                LoggerWriter.Close();
             }
             return myModel;
         }
