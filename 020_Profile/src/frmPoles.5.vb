@@ -412,47 +412,47 @@ Partial Public Class frmPoles
             file_excel.Open() 'open connection
             Try
 
-            Dim ecmd As New OleDbCommand()
-            ecmd.Connection = file_excel
-            'clears the used table, deleting and creating it again
-            Try
-                ecmd.CommandText = "DROP TABLE Poles;"
-                ecmd.ExecuteNonQuery()
-            Catch ex As Exception
+                Dim ecmd As New OleDbCommand()
+                ecmd.Connection = file_excel
+                'clears the used table, deleting and creating it again
+                Try
+                    ecmd.CommandText = "DROP TABLE Poles;"
+                    ecmd.ExecuteNonQuery()
+                Catch ex As Exception
 
-            End Try
-            Try
-                ecmd.CommandText =
-                    "CREATE TABLE Poles (ID VARCHAR(50) ,Height single, Length single, Sunk single, Span single);"
-                ecmd.ExecuteNonQuery()
-            Catch ex As Exception 'exist already, clear root
-                ecmd.CommandText = "DELETE FROM  Poles;"
-                ecmd.ExecuteNonQuery()
-            End Try
+                End Try
+                Try
+                    ecmd.CommandText =
+                        "CREATE TABLE Poles (ID VARCHAR(50) ,Height single, Length single, Sunk single, Span single);"
+                    ecmd.ExecuteNonQuery()
+                Catch ex As Exception 'exist already, clear root
+                    ecmd.CommandText = "DELETE FROM  Poles;"
+                    ecmd.ExecuteNonQuery()
+                End Try
 
-            Dim nR As DataRow
-            Dim tStr As String
-            For iRow = 0 To DT.Rows.Count - 1
+                Dim nR As DataRow
+                Dim tStr As String
+                For iRow = 0 To DT.Rows.Count - 1
 
-                nR = DT.Rows(iRow)
-                ecmd.Parameters.Clear()
-                ' OleDb binds the ? placeholders by position and ignores these names, so the order
-                ' of the values must match the column list.
-                ecmd.Parameters.AddWithValue("@id", nR.Item("id"))
-                ecmd.Parameters.AddWithValue("@ht", nR.Item("ht"))
-                ecmd.Parameters.AddWithValue("@len", nR.Item("len"))
-                ecmd.Parameters.AddWithValue("@sunk", nR.Item("sunk"))
-                ' The last pole has no span, so its insert leaves out that column and the cell
-                ' stays blank.
-                If iRow < DT.Rows.Count - 1 Then
-                    tStr = "INSERT INTO  Poles (ID ,Height , Length , Sunk , Span ) VALUES (?, ?, ?, ?, ?);"
-                    ecmd.Parameters.AddWithValue("@span", nR.Item("span"))
-                Else
-                    tStr = "INSERT INTO  Poles (ID ,Height , Length , Sunk  ) VALUES (?, ?, ?, ?);"
-                End If
-                ecmd.CommandText = tStr
-                ecmd.ExecuteNonQuery()
-            Next
+                    nR = DT.Rows(iRow)
+                    ecmd.Parameters.Clear()
+                    ' OleDb binds the ? placeholders by position and ignores these names, so the order
+                    ' of the values must match the column list.
+                    ecmd.Parameters.AddWithValue("@id", nR.Item("id"))
+                    ecmd.Parameters.AddWithValue("@ht", nR.Item("ht"))
+                    ecmd.Parameters.AddWithValue("@len", nR.Item("len"))
+                    ecmd.Parameters.AddWithValue("@sunk", nR.Item("sunk"))
+                    ' The last pole has no span, so its insert leaves out that column and the cell
+                    ' stays blank.
+                    If iRow < DT.Rows.Count - 1 Then
+                        tStr = "INSERT INTO  Poles (ID ,Height , Length , Sunk , Span ) VALUES (?, ?, ?, ?, ?);"
+                        ecmd.Parameters.AddWithValue("@span", nR.Item("span"))
+                    Else
+                        tStr = "INSERT INTO  Poles (ID ,Height , Length , Sunk  ) VALUES (?, ?, ?, ?);"
+                    End If
+                    ecmd.CommandText = tStr
+                    ecmd.ExecuteNonQuery()
+                Next
 
             Finally
                 file_excel.Close()
