@@ -107,69 +107,69 @@ Partial Public Class frmProfile
             Dim values() As Object
 
             Using con As OleDb.OleDbConnection = New OleDb.OleDbConnection(cnstring)
-            con.Open()
+                con.Open()
 
-            Dim cmd As OleDb.OleDbCommand = New OleDb.OleDbCommand
-            cmd.Connection = con
+                Dim cmd As OleDb.OleDbCommand = New OleDb.OleDbCommand
+                cmd.Connection = con
 
-            ' DROP throws when there is no Poles sheet yet; that is expected and ignored.
-            Try
-                cmd.CommandText = "DROP TABLE Poles;"
-                cmd.ExecuteNonQuery()
-            Catch ex As Exception
+                ' DROP throws when there is no Poles sheet yet; that is expected and ignored.
+                Try
+                    cmd.CommandText = "DROP TABLE Poles;"
+                    cmd.ExecuteNonQuery()
+                Catch ex As Exception
 
-            End Try
+                End Try
 
-            Try
-                ' If the sheet survived the drop, CREATE fails and the old rows are deleted
-                ' instead, so the export always starts from an empty Poles table.
-                cmd.CommandText = "CREATE TABLE Poles (ID VARCHAR(50) ,[Pole Type] varchar(100), Chainage single,Height single, Length single,Sunk single,Construction varchar(50),[Attach Ht] single,[Distance from Tip] single,Easting double,Northing double,Elevation single);"
-                cmd.ExecuteNonQuery()
-            Catch ex As Exception
-                cmd.CommandText = "DELETE FROM  Poles;"
-                cmd.ExecuteNonQuery()
-            End Try
+                Try
+                    ' If the sheet survived the drop, CREATE fails and the old rows are deleted
+                    ' instead, so the export always starts from an empty Poles table.
+                    cmd.CommandText = "CREATE TABLE Poles (ID VARCHAR(50) ,[Pole Type] varchar(100), Chainage single,Height single, Length single,Sunk single,Construction varchar(50),[Attach Ht] single,[Distance from Tip] single,Easting double,Northing double,Elevation single);"
+                    cmd.ExecuteNonQuery()
+                Catch ex As Exception
+                    cmd.CommandText = "DELETE FROM  Poles;"
+                    cmd.ExecuteNonQuery()
+                End Try
 
-            For i As Short = 0 To PoleLayers.Rows.Count - 1
-                dr = PoleLayers.Rows(i)
-                ' A null id means a continuation row from an extra construction on the pole above.
-                If Not IsDBNull(dr("id")) Then
-                    If dr("construction").ToString.Length > 0 Then
-                        sqlstring = "INSERT INTO  Poles (ID ,[pole type],chainage,Height , Length , Sunk,construction,[attach ht],[distance from tip],easting,northing,elevation) VALUES (?,?,?,?,?,?,?,?,?,?,?,?);"
-                        values = New Object() {dr("id"), dr("poletype"), dr("chainage"), dr("ht"), dr("len"), dr("sunk"), dr("construction"), dr("attht"), dr("disttip"), dr("easting"), dr("northing"), dr("elevation")}
+                For i As Short = 0 To PoleLayers.Rows.Count - 1
+                    dr = PoleLayers.Rows(i)
+                    ' A null id means a continuation row from an extra construction on the pole above.
+                    If Not IsDBNull(dr("id")) Then
+                        If dr("construction").ToString.Length > 0 Then
+                            sqlstring = "INSERT INTO  Poles (ID ,[pole type],chainage,Height , Length , Sunk,construction,[attach ht],[distance from tip],easting,northing,elevation) VALUES (?,?,?,?,?,?,?,?,?,?,?,?);"
+                            values = New Object() {dr("id"), dr("poletype"), dr("chainage"), dr("ht"), dr("len"), dr("sunk"), dr("construction"), dr("attht"), dr("disttip"), dr("easting"), dr("northing"), dr("elevation")}
+                        Else
+                            sqlstring = "INSERT INTO  Poles (ID ,[pole type],chainage,Height , Length , Sunk,easting,northing,elevation) VALUES (?,?,?,?,?,?,?,?,?);"
+                            values = New Object() {dr("id"), dr("poletype"), dr("chainage"), dr("ht"), dr("len"), dr("sunk"), dr("easting"), dr("northing"), dr("elevation")}
+                        End If
                     Else
-                        sqlstring = "INSERT INTO  Poles (ID ,[pole type],chainage,Height , Length , Sunk,easting,northing,elevation) VALUES (?,?,?,?,?,?,?,?,?);"
-                        values = New Object() {dr("id"), dr("poletype"), dr("chainage"), dr("ht"), dr("len"), dr("sunk"), dr("easting"), dr("northing"), dr("elevation")}
+                        sqlstring = "INSERT INTO  Poles (construction,[attach ht],[distance from tip]) VALUES (?,?,?);"
+                        values = New Object() {dr("construction"), dr("attht"), dr("disttip")}
                     End If
-                Else
-                    sqlstring = "INSERT INTO  Poles (construction,[attach ht],[distance from tip]) VALUES (?,?,?);"
-                    values = New Object() {dr("construction"), dr("attht"), dr("disttip")}
-                End If
-                cmd.CommandText = sqlstring
-                ' OLE DB parameters here are positional "?" markers, so values must stay in the
-                ' same order as the column list.
-                cmd.Parameters.Clear()
-                For Each value As Object In values
-                    cmd.Parameters.AddWithValue("?", value)
+                    cmd.CommandText = sqlstring
+                    ' OLE DB parameters here are positional "?" markers, so values must stay in the
+                    ' same order as the column list.
+                    cmd.Parameters.Clear()
+                    For Each value As Object In values
+                        cmd.Parameters.AddWithValue("?", value)
+                    Next
+                    cmd.ExecuteNonQuery()
                 Next
+                cmd.Parameters.Clear()
+                ' A blank row separates the schedule from the footer lines.
+                cmd.CommandText = "INSERT INTO  Poles (ID  ) VALUES ('');"
                 cmd.ExecuteNonQuery()
-            Next
-            cmd.Parameters.Clear()
-            ' A blank row separates the schedule from the footer lines.
-            cmd.CommandText = "INSERT INTO  Poles (ID  ) VALUES ('');"
-            cmd.ExecuteNonQuery()
 
-            ' Parameters were cleared before the blank-row insert and it added none, so this
-            ' insert has only its own parameter.
-            cmd.CommandText = "INSERT INTO  Poles (ID  ) VALUES (?);"
-            cmd.Parameters.AddWithValue("?", "Pole schedule for project: " & ProjTitle)
-            cmd.ExecuteNonQuery()
+                ' Parameters were cleared before the blank-row insert and it added none, so this
+                ' insert has only its own parameter.
+                cmd.CommandText = "INSERT INTO  Poles (ID  ) VALUES (?);"
+                cmd.Parameters.AddWithValue("?", "Pole schedule for project: " & ProjTitle)
+                cmd.ExecuteNonQuery()
 
-            cmd.Parameters.Clear()
-            cmd.CommandText = "INSERT INTO  Poles (ID  ) VALUES (?);"
-            cmd.Parameters.AddWithValue("?", "Created by Poles n Wires. " & Now() & ". Serial No. " & LicColl("serial"))
-            cmd.ExecuteNonQuery()
-            con.Close()
+                cmd.Parameters.Clear()
+                cmd.CommandText = "INSERT INTO  Poles (ID  ) VALUES (?);"
+                cmd.Parameters.AddWithValue("?", "Created by Poles n Wires. " & Now() & ". Serial No. " & LicColl("serial"))
+                cmd.ExecuteNonQuery()
+                con.Close()
             End Using
 
             MsgBox("Exported OK", MsgBoxStyle.Information, "Export poles")
@@ -227,51 +227,51 @@ Partial Public Class frmProfile
             Dim sqlstring As String
 
             Using con As OleDb.OleDbConnection = New OleDb.OleDbConnection(cnstring)
-            con.Open()
+                con.Open()
 
-            Dim cmd As OleDb.OleDbCommand = New OleDb.OleDbCommand
-            cmd.Connection = con
+                Dim cmd As OleDb.OleDbCommand = New OleDb.OleDbCommand
+                cmd.Connection = con
 
-            Try
-                cmd.CommandText = "DROP TABLE Poles;"
-                cmd.ExecuteNonQuery()
-            Catch ex As Exception
+                Try
+                    cmd.CommandText = "DROP TABLE Poles;"
+                    cmd.ExecuteNonQuery()
+                Catch ex As Exception
 
-            End Try
+                End Try
 
-            Try
-                cmd.CommandText = "CREATE TABLE Poles (ID VARCHAR(50) ,Easting double,Northing double,Elevation single);"
-                cmd.ExecuteNonQuery()
-            Catch ex As Exception
-                cmd.CommandText = "DELETE FROM  Poles;"
-                cmd.ExecuteNonQuery()
-            End Try
+                Try
+                    cmd.CommandText = "CREATE TABLE Poles (ID VARCHAR(50) ,Easting double,Northing double,Elevation single);"
+                    cmd.ExecuteNonQuery()
+                Catch ex As Exception
+                    cmd.CommandText = "DELETE FROM  Poles;"
+                    cmd.ExecuteNonQuery()
+                End Try
 
-            For i As Short = 0 To PoleData.Rows.Count - 1
-                dr = PoleData.Rows(i)
+                For i As Short = 0 To PoleData.Rows.Count - 1
+                    dr = PoleData.Rows(i)
 
-                sqlstring = "INSERT INTO  Poles (ID ,easting,northing,elevation) VALUES (?,?,?,?);"
+                    sqlstring = "INSERT INTO  Poles (ID ,easting,northing,elevation) VALUES (?,?,?,?);"
 
-                cmd.CommandText = sqlstring
-                cmd.Parameters.Clear()
-                For Each value As Object In New Object() {dr("id"), dr("easting"), dr("northing"), dr("elevation")}
-                    cmd.Parameters.AddWithValue("?", value)
+                    cmd.CommandText = sqlstring
+                    cmd.Parameters.Clear()
+                    For Each value As Object In New Object() {dr("id"), dr("easting"), dr("northing"), dr("elevation")}
+                        cmd.Parameters.AddWithValue("?", value)
+                    Next
+                    cmd.ExecuteNonQuery()
                 Next
+                cmd.Parameters.Clear()
+                cmd.CommandText = "INSERT INTO  Poles (ID  ) VALUES ('');"
                 cmd.ExecuteNonQuery()
-            Next
-            cmd.Parameters.Clear()
-            cmd.CommandText = "INSERT INTO  Poles (ID  ) VALUES ('');"
-            cmd.ExecuteNonQuery()
 
-            cmd.CommandText = "INSERT INTO  Poles (ID  ) VALUES (?);"
-            cmd.Parameters.AddWithValue("?", "Pole positions schedule for project: " & ProjTitle)
-            cmd.ExecuteNonQuery()
+                cmd.CommandText = "INSERT INTO  Poles (ID  ) VALUES (?);"
+                cmd.Parameters.AddWithValue("?", "Pole positions schedule for project: " & ProjTitle)
+                cmd.ExecuteNonQuery()
 
-            cmd.Parameters.Clear()
-            cmd.CommandText = "INSERT INTO  Poles (ID  ) VALUES (?);"
-            cmd.Parameters.AddWithValue("?", "Created by Poles n Wires. " & Now() & ". Serial No. " & LicColl("serial"))
-            cmd.ExecuteNonQuery()
-            con.Close()
+                cmd.Parameters.Clear()
+                cmd.CommandText = "INSERT INTO  Poles (ID  ) VALUES (?);"
+                cmd.Parameters.AddWithValue("?", "Created by Poles n Wires. " & Now() & ". Serial No. " & LicColl("serial"))
+                cmd.ExecuteNonQuery()
+                con.Close()
             End Using
 
             MsgBox("Exported OK", MsgBoxStyle.Information, "Export pole positions")
