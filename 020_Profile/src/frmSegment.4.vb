@@ -462,58 +462,58 @@ Partial Public Class frmSegment
             End If
             Dim frm0 As New PNWReports.frmGrid0
             Try
-            frm0.Text = "Select segment to combine"
-            With frm0.DataGridView1
-                .RowHeadersVisible = False
-                .AllowUserToAddRows = False
-                .AllowUserToDeleteRows = False
-                .Columns.Add("segs", "Segment")
-                .Columns(0).Width = .Width - 3
-                For x As Short = 0 To segs.Count - 1
-                    .Rows.Add(segs.Item(x))
-                Next
-            End With
-            Dim res As DialogResult = frm0.ShowDialog
-            If Not res = Windows.Forms.DialogResult.Cancel Then
-                Dim seg As String = segs(frm0.ReturnedValue)
-                Dim xid As String
+                frm0.Text = "Select segment to combine"
+                With frm0.DataGridView1
+                    .RowHeadersVisible = False
+                    .AllowUserToAddRows = False
+                    .AllowUserToDeleteRows = False
+                    .Columns.Add("segs", "Segment")
+                    .Columns(0).Width = .Width - 3
+                    For x As Short = 0 To segs.Count - 1
+                        .Rows.Add(segs.Item(x))
+                    Next
+                End With
+                Dim res As DialogResult = frm0.ShowDialog
+                If Not res = Windows.Forms.DialogResult.Cancel Then
+                    Dim seg As String = segs(frm0.ReturnedValue)
+                    Dim xid As String
 
-                'If attpoles.strsection=seg (remove record) else set value to refer to
-                dr = dt_seg_attpt.Select("strsection='" & seg.Replace("'", "''") & "'", "chain")
-                ' The shared end pole is kept once. The current segment drops its copy of the
-                ' chosen segment's first pole, or failing that its last pole, before the chosen
-                ' segment's rows are relabelled to SName.
-                Dim row() As DataRow = dt_seg_attpt.Select("strsection='" & SName & "' AND id='" & dr(0).Item("id") & "'")
-                If row.Count > 0 Then
-                    dt_seg_attpt.Rows.Remove(row(0))
-                Else
-                    row = dt_seg_attpt.Select("strsection='" & SName & "' AND id='" & dr(dr.Count - 1).Item("id") & "'")
-                    dt_seg_attpt.Rows.Remove(row(0))
-                End If
-
-                'Remove row from dt_segments
-                BindS1.Position = BindS1.Find("strainsect", seg)
-                BindS1.RemoveCurrent()
-                'Set labels in attpoles to SName
-                For Each row1 As DataRow In dt_seg_attpt.Rows
-                    If row1("strsection") = seg Then
-                        row1.BeginEdit()
-                        row1("strsection") = SName
-                        row1.EndEdit()
+                    'If attpoles.strsection=seg (remove record) else set value to refer to
+                    dr = dt_seg_attpt.Select("strsection='" & seg.Replace("'", "''") & "'", "chain")
+                    ' The shared end pole is kept once. The current segment drops its copy of the
+                    ' chosen segment's first pole, or failing that its last pole, before the chosen
+                    ' segment's rows are relabelled to SName.
+                    Dim row() As DataRow = dt_seg_attpt.Select("strsection='" & SName & "' AND id='" & dr(0).Item("id") & "'")
+                    If row.Count > 0 Then
+                        dt_seg_attpt.Rows.Remove(row(0))
+                    Else
+                        row = dt_seg_attpt.Select("strsection='" & SName & "' AND id='" & dr(dr.Count - 1).Item("id") & "'")
+                        dt_seg_attpt.Rows.Remove(row(0))
                     End If
-                Next
-                ' Temperature cases of the absorbed segment are discarded, and the current
-                ' segment's cases apply to the combined one.
-                dr = dt_seg_temps.Select("strsection='" & seg.Replace("'", "''") & "'")
-                For Each row1 As DataRow In dr
-                    dt_seg_temps.Rows.Remove(row1)
-                Next
-                BindS1.Position = BindS1.Find("strainsect", SName)
 
-                'update combo list
-                PopulateSegDropdown()
-                TheProfForm.DrawPic(Nothing, "")
-            End If
+                    'Remove row from dt_segments
+                    BindS1.Position = BindS1.Find("strainsect", seg)
+                    BindS1.RemoveCurrent()
+                    'Set labels in attpoles to SName
+                    For Each row1 As DataRow In dt_seg_attpt.Rows
+                        If row1("strsection") = seg Then
+                            row1.BeginEdit()
+                            row1("strsection") = SName
+                            row1.EndEdit()
+                        End If
+                    Next
+                    ' Temperature cases of the absorbed segment are discarded, and the current
+                    ' segment's cases apply to the combined one.
+                    dr = dt_seg_temps.Select("strsection='" & seg.Replace("'", "''") & "'")
+                    For Each row1 As DataRow In dr
+                        dt_seg_temps.Rows.Remove(row1)
+                    Next
+                    BindS1.Position = BindS1.Find("strainsect", SName)
+
+                    'update combo list
+                    PopulateSegDropdown()
+                    TheProfForm.DrawPic(Nothing, "")
+                End If
             Finally
                 frm0.Dispose()
             End Try
