@@ -232,25 +232,25 @@ Partial Public Class frmProfile
             If DXFFilename.Length > 0 Then
                 If DXFFile.Create(DXFFilename) Then
                     Try
-                    ' The grid is drawn first because the point it returns places the circuit
-                    ' details written last.
-                    Dim gridDet As Point = DrawGrid_DXF()
-                    DrawGnd_DXF()
-                    ' The collection is indexed from 1, so the loop runs 1 To Count.
-                    For i As Int16 = 1 To CCTsegs.Count
-                        Dim mr As CCTDetails = CCTsegs.Item(i)
+                        ' The grid is drawn first because the point it returns places the circuit
+                        ' details written last.
+                        Dim gridDet As Point = DrawGrid_DXF()
+                        DrawGnd_DXF()
+                        ' The collection is indexed from 1, so the loop runs 1 To Count.
+                        For i As Int16 = 1 To CCTsegs.Count
+                            Dim mr As CCTDetails = CCTsegs.Item(i)
 
-                        mr.DrawCCT_DXF()
-                    Next
-                    For i As Int16 = 1 To PolesDet.Count
-                        Dim p As PoleDetails = PolesDet.Item(i)
-                        p.DrawPole_DXF()
-                    Next
-                    For Each dr As DataRow In dt_remarks.Rows
-                        ' Only y is scaled by Vs_DXF. x is written as stored.
-                        DXFFile.DXFText(dr("x").ToString, (dr("y") * Vs_DXF).ToString, "0", "2", dr("text"), "-1", "", "0", 0, 0, "0")
-                    Next
-                    DrawCCTDetails_DXF(gridDet.X, gridDet.Y)
+                            mr.DrawCCT_DXF()
+                        Next
+                        For i As Int16 = 1 To PolesDet.Count
+                            Dim p As PoleDetails = PolesDet.Item(i)
+                            p.DrawPole_DXF()
+                        Next
+                        For Each dr As DataRow In dt_remarks.Rows
+                            ' Only y is scaled by Vs_DXF. x is written as stored.
+                            DXFFile.DXFText(dr("x").ToString, (dr("y") * Vs_DXF).ToString, "0", "2", dr("text"), "-1", "", "0", 0, 0, "0")
+                        Next
+                        DrawCCTDetails_DXF(gridDet.X, gridDet.Y)
                     Finally
                         DXFFile.Close()
                     End Try
