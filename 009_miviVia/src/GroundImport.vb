@@ -80,188 +80,188 @@ Public Class GroundImport
                 ' HDR=NO makes the provider treat every row as data and name the columns F1, F2
                 ' and so on, so columns are read by position throughout.
                 Using excelConnection As New Data.OleDb.OleDbConnection("Provider=Microsoft.ace.OLEDB.12.0;Data Source=" & fName & ";Extended Properties='Excel 12.0;HDR=NO;'")
-                excelConnection.Open()
-                Dim dAdapterGnd As New Data.OleDb.OleDbDataAdapter("select * from [groundline$]", excelConnection)
-                Dim ds_GndLine As New DataSet
-                dAdapterGnd.Fill(ds_GndLine)
-                Dim distX As Single = 0
-                '   we're getting easting, northing, ground level and any pole ID...
-                For i = 1 To ds_GndLine.Tables(0).Rows.Count - 1
-                    Dim drow As DataRow = ds_GndLine.Tables(0).Rows(i)
-                    If Not IsDBNull(drow(0)) Then
-                        '2a. Populate ground profile
-                        Dim cols As Integer = drow.Table.Columns.Count
-                        ' Non-numeric coordinates or level throw here, and the outer catch ends
-                        ' the whole import.
-                        Dim Easting As Double = drow(0)
-                        Dim Northing As Double = drow(1)
-                        Dim GndElev As Single = drow(2)
-                        If i = 1 Then
-                            Putin(dt_ground, 0, GndElev, Easting, Northing)
-                        Else
-                            ' Chainage is the running total of straight-line distances between
-                            ' consecutive survey points. Example: (100,200), (103,204), (103,210)
-                            ' give chainages 0, 5 and 11.
-                            Dim dist As Single = ((Easting - x1) ^ 2 + (Northing - y1) ^ 2) ^ 0.5
-                            distX += dist
-                            Putin(dt_ground, distX, GndElev, Easting, Northing)
-                        End If
-                        x1 = Easting
-                        y1 = Northing
-                        '2b. Populate poles
-                        If cols > 3 Then
-                            Dim PoleHt As Single = 0
-                            Dim PoleDia As Single = 0
-                            Dim Sunk As Single = 0
-                            Dim StuctCode As String = ""
-                            If cols > 4 Then
-                                If drow(4) IsNot DBNull.Value Then
-                                    If Len(drow(4).ToString & "") > 0 Then StuctCode = drow(4)
+                    excelConnection.Open()
+                    Dim dAdapterGnd As New Data.OleDb.OleDbDataAdapter("select * from [groundline$]", excelConnection)
+                    Dim ds_GndLine As New DataSet
+                    dAdapterGnd.Fill(ds_GndLine)
+                    Dim distX As Single = 0
+                    '   we're getting easting, northing, ground level and any pole ID...
+                    For i = 1 To ds_GndLine.Tables(0).Rows.Count - 1
+                        Dim drow As DataRow = ds_GndLine.Tables(0).Rows(i)
+                        If Not IsDBNull(drow(0)) Then
+                            '2a. Populate ground profile
+                            Dim cols As Integer = drow.Table.Columns.Count
+                            ' Non-numeric coordinates or level throw here, and the outer catch ends
+                            ' the whole import.
+                            Dim Easting As Double = drow(0)
+                            Dim Northing As Double = drow(1)
+                            Dim GndElev As Single = drow(2)
+                            If i = 1 Then
+                                Putin(dt_ground, 0, GndElev, Easting, Northing)
+                            Else
+                                ' Chainage is the running total of straight-line distances between
+                                ' consecutive survey points. Example: (100,200), (103,204), (103,210)
+                                ' give chainages 0, 5 and 11.
+                                Dim dist As Single = ((Easting - x1) ^ 2 + (Northing - y1) ^ 2) ^ 0.5
+                                distX += dist
+                                Putin(dt_ground, distX, GndElev, Easting, Northing)
+                            End If
+                            x1 = Easting
+                            y1 = Northing
+                            '2b. Populate poles
+                            If cols > 3 Then
+                                Dim PoleHt As Single = 0
+                                Dim PoleDia As Single = 0
+                                Dim Sunk As Single = 0
+                                Dim StuctCode As String = ""
+                                If cols > 4 Then
+                                    If drow(4) IsNot DBNull.Value Then
+                                        If Len(drow(4).ToString & "") > 0 Then StuctCode = drow(4)
+                                    End If
                                 End If
-                            End If
-                            If cols > 7 AndAlso drow(7) IsNot DBNull.Value Then
-                                If Len(drow(7).ToString & "") > 0 Then Sunk = drow(7)
-                            End If
+                                If cols > 7 AndAlso drow(7) IsNot DBNull.Value Then
+                                    If Len(drow(7).ToString & "") > 0 Then Sunk = drow(7)
+                                End If
 
-                            ' Only rows with a structure code become poles and can be named in
-                            ' segments.
-                            If StuctCode.Length > 0 Then
-                                ' stuID is set only for rows with a structure code and keeps its
-                                ' value after the row. Construction rows that follow without
-                                ' coordinates therefore attach to the last such pole. It must be
-                                ' assigned before PutinConstru runs for the same row.
-                                stuID = drow(3)
-                                Dim nPoles As Integer = dt_pole.Rows.Count
-                                PutinPole(dt_pole, distX, Easting, Northing, stuID, Sunk, StuctCode)
-                                If dt_pole.Rows.Count > nPoles Then pList.Add(stuID)
-                            End If
+                                ' Only rows with a structure code become poles and can be named in
+                                ' segments.
+                                If StuctCode.Length > 0 Then
+                                    ' stuID is set only for rows with a structure code and keeps its
+                                    ' value after the row. Construction rows that follow without
+                                    ' coordinates therefore attach to the last such pole. It must be
+                                    ' assigned before PutinConstru runs for the same row.
+                                    stuID = drow(3)
+                                    Dim nPoles As Integer = dt_pole.Rows.Count
+                                    PutinPole(dt_pole, distX, Easting, Northing, stuID, Sunk, StuctCode)
+                                    If dt_pole.Rows.Count > nPoles Then pList.Add(stuID)
+                                End If
 
-                            ''2c. Populate poles' constructions
-                            '      drow   0 Easting  1 Northing  2 elevation 3 pole id  4 structure code  5 general remarks  6 height  7 ground line code 8 constr name 9 constr ht 10 constr outreach 11 constr outward orientation
-                            If cols > 8 AndAlso Not IsDBNull(drow(8)) Then PutinConstru(drow)
+                                ''2c. Populate poles' constructions
+                                '      drow   0 Easting  1 Northing  2 elevation 3 pole id  4 structure code  5 general remarks  6 height  7 ground line code 8 constr name 9 constr ht 10 constr outreach 11 constr outward orientation
+                                If cols > 8 AndAlso Not IsDBNull(drow(8)) Then PutinConstru(drow)
+                            End If
+                        Else    '   probably a construction for a pole in the column D of a new coord row...
+                            ' A row with no easting adds no ground point. A construction in column 8
+                            ' is filed under the current stuID, i.e. the last pole read above this
+                            ' row.
+                            If drow.Table.Columns.Count > 8 AndAlso Not IsDBNull(drow(8)) Then PutinConstru(drow)
                         End If
-                    Else    '   probably a construction for a pole in the column D of a new coord row...
-                        ' A row with no easting adds no ground point. A construction in column 8
-                        ' is filed under the current stuID, i.e. the last pole read above this
-                        ' row.
-                        If drow.Table.Columns.Count > 8 AndAlso Not IsDBNull(drow(8)) Then PutinConstru(drow)
-                    End If
-                Next
+                    Next
 
-                ''#############################################################################
-                ''3. loop through the segments tab and process
-                ''#############################################################################
-                Dim ss As DataTable = excelConnection.GetOleDbSchemaTable(Data.OleDb.OleDbSchemaGuid.Tables, New Object() {Nothing, Nothing, Nothing, Nothing})
-                For j As Int16 = 0 To ss.Rows.Count - 1 '   loop through the tabs in the spreadsheet 
-                    ' Sheet names carry a trailing $ in the schema table. Only the sheet named
-                    ' segments is read; without it, the segment, attachment and temperature tables
-                    ' stay empty.
-                    If ss.Rows(j)("TABLE_TYPE").ToString = "TABLE" AndAlso ss.Rows(j)("TABLE_NAME").ToString = "segments$" Then
-                        Dim ds_Segments As New DataSet
-                        Dim dAdapterSeg As New Data.OleDb.OleDbDataAdapter("select * from [" & ss.Rows(j)("TABLE_NAME").ToString & "]", excelConnection)
-                        dAdapterSeg.Fill(ds_Segments)
-                        Dim numrows As Int16 = ds_Segments.Tables(0).Rows.Count
-                        Dim cols As Int32 = ds_Segments.Tables(0).Columns.Count
+                    ''#############################################################################
+                    ''3. loop through the segments tab and process
+                    ''#############################################################################
+                    Dim ss As DataTable = excelConnection.GetOleDbSchemaTable(Data.OleDb.OleDbSchemaGuid.Tables, New Object() {Nothing, Nothing, Nothing, Nothing})
+                    For j As Int16 = 0 To ss.Rows.Count - 1 '   loop through the tabs in the spreadsheet 
+                        ' Sheet names carry a trailing $ in the schema table. Only the sheet named
+                        ' segments is read; without it, the segment, attachment and temperature tables
+                        ' stay empty.
+                        If ss.Rows(j)("TABLE_TYPE").ToString = "TABLE" AndAlso ss.Rows(j)("TABLE_NAME").ToString = "segments$" Then
+                            Dim ds_Segments As New DataSet
+                            Dim dAdapterSeg As New Data.OleDb.OleDbDataAdapter("select * from [" & ss.Rows(j)("TABLE_NAME").ToString & "]", excelConnection)
+                            dAdapterSeg.Fill(ds_Segments)
+                            Dim numrows As Int16 = ds_Segments.Tables(0).Rows.Count
+                            Dim cols As Int32 = ds_Segments.Tables(0).Columns.Count
 
-                        '3a. loop down the rows...
-                        For i = 1 To numrows - 1
-                            Dim drow As DataRow = ds_Segments.Tables(0).Rows(i)
-                            '3b. populate the segments table
-                            If drow(0) & "" <> "" Then
-                                ' A new conductor in column 0 closes the previous segment, which
-                                ' is validated and written only now. Row 1 is the first segment,
-                                ' so it has nothing to close. Any failed check jumps to SkipSeg
-                                ' and drops only the previous segment.
-                                If i > 1 Then '   Process the previous segment then work on the new segment
+                            '3a. loop down the rows...
+                            For i = 1 To numrows - 1
+                                Dim drow As DataRow = ds_Segments.Tables(0).Rows(i)
+                                '3b. populate the segments table
+                                If drow(0) & "" <> "" Then
+                                    ' A new conductor in column 0 closes the previous segment, which
+                                    ' is validated and written only now. Row 1 is the first segment,
+                                    ' so it has nothing to close. Any failed check jumps to SkipSeg
+                                    ' and drops only the previous segment.
+                                    If i > 1 Then '   Process the previous segment then work on the new segment
+                                        Dim badint As Integer = 0
+                                        If Not clsPnWAPI.CondDB.Contains(conductor) Then
+                                            MsgBox("Couldn't locate a Conductor code matching: " & conductor, MsgBoxStyle.Information, "Import")
+                                            GoTo SkipSeg
+                                        End If
+                                        If numPoles = 0 Then
+                                            MsgBox("Ensure all Segments contain at least 2 poles.", MsgBoxStyle.Information, "Import")
+                                            GoTo SkipSeg
+                                        End If  '   extract pole id's from the sequence...
+                                        Dim sPoles() As String = Split(poles, ",")
+                                        ' Every listed pole must have been imported from the
+                                        ' groundline sheet with a structure code.
+                                        For ii As Int16 = 0 To numPoles
+                                            If Not pList.Contains(sPoles(ii)) Then
+                                                MsgBox("Couldn't locate a Pole matching " & sPoles(ii), MsgBoxStyle.Information, "Import")
+                                                GoTo SkipSeg
+                                            End If
+                                        Next
+                                        PutInSegment(conductor, numConds, tension, tensionStr, conditionStr, numconditions, poles, numPoles, attHts, construct)
+                                    End If
+    ' Reached both after writing and after rejecting the previous segment, so the current row always
+    ' starts a new segment.
+    SkipSeg:
+                                    ' initialise the segment variables
+                                    conductor = drow(0)
+                                    numConds = drow(1)
+                                    ' Tension source in priority order: column 2 as %CBL, else column
+                                    ' 3 as a tension value, else column 4 as a table name wrapped in
+                                    ' single quotes.
+                                    If drow(2).ToString.Length > 0 Then
+                                        tension = drow(2)
+                                        tensionStr = "%CBL"
+                                    ElseIf drow(3).ToString.Length > 0 Then
+                                        tension = drow(3)
+                                        tensionStr = "tension"
+                                    Else
+                                        tension = "'" & drow(4) & "'"
+                                        tensionStr = "table"
+                                    End If
+                                    Dim tmp As String = drow(5) & ""
+                                    Dim aTmp() As String = Split(tmp, ",")
+                                    ' UBound gives the last index, so "5,15,50" yields 2, one less
+                                    ' than the number of conditions. An empty cell also gives 0.
+                                    numconditions = UBound(aTmp)
+                                    conditionStr = tmp
+                                    poles = drow(6) & ""
+                                    ' numPoles is recounted only when a continuation row is appended.
+                                    ' Until then it stays 0, whatever drow(6) holds.
+                                    numPoles = 0
+                                    construct = drow(7) & ""
+                                    attHts = drow(8) & ""
+                                Else    '   it's probably a continuation line for the previous attribute...
+                                    ' Continuation rows extend the current segment. The pole,
+                                    ' construction and attachment height lists grow in step, so
+                                    ' position n in each list refers to the same pole. numPoles is the
+                                    ' last index, e.g. "P1,P2,P3" gives 2.
+                                    poles = poles & "," & drow(6) & ""
+                                    Dim tmp() As String = Split(poles, ",")
+                                    numPoles = UBound(tmp)
+                                    construct = construct & "," & drow(7) & ""
+                                    attHts = attHts & "," & drow(8) & ""
+                                End If
+                                ' The final segment has no following header row to close it, so it is
+                                ' validated and written here with the same checks as above.
+                                If i = numrows - 1 Then '   last row
                                     Dim badint As Integer = 0
                                     If Not clsPnWAPI.CondDB.Contains(conductor) Then
-                                        MsgBox("Couldn't locate a Conductor code matching: " & conductor, MsgBoxStyle.Information, "Import")
-                                        GoTo SkipSeg
+                                        MsgBox("Couldn't locate a Conductor matching: " & conductor, MsgBoxStyle.OkOnly)
+                                        GoTo NextSd
                                     End If
                                     If numPoles = 0 Then
-                                        MsgBox("Ensure all Segments contain at least 2 poles.", MsgBoxStyle.Information, "Import")
-                                        GoTo SkipSeg
+                                        MsgBox("Please ensure all Segments contain at least 2 poles.", MsgBoxStyle.OkOnly)
+                                        GoTo NextSd
                                     End If  '   extract pole id's from the sequence...
                                     Dim sPoles() As String = Split(poles, ",")
-                                    ' Every listed pole must have been imported from the
-                                    ' groundline sheet with a structure code.
                                     For ii As Int16 = 0 To numPoles
                                         If Not pList.Contains(sPoles(ii)) Then
-                                            MsgBox("Couldn't locate a Pole matching " & sPoles(ii), MsgBoxStyle.Information, "Import")
-                                            GoTo SkipSeg
+                                            MsgBox("Couldn't locate a Pole matching: " & sPoles(ii), MsgBoxStyle.OkOnly)
+                                            GoTo NextSd
                                         End If
                                     Next
                                     PutInSegment(conductor, numConds, tension, tensionStr, conditionStr, numconditions, poles, numPoles, attHts, construct)
                                 End If
-' Reached both after writing and after rejecting the previous segment, so the current row always
-' starts a new segment.
-SkipSeg:
-                                ' initialise the segment variables
-                                conductor = drow(0)
-                                numConds = drow(1)
-                                ' Tension source in priority order: column 2 as %CBL, else column
-                                ' 3 as a tension value, else column 4 as a table name wrapped in
-                                ' single quotes.
-                                If drow(2).ToString.Length > 0 Then
-                                    tension = drow(2)
-                                    tensionStr = "%CBL"
-                                ElseIf drow(3).ToString.Length > 0 Then
-                                    tension = drow(3)
-                                    tensionStr = "tension"
-                                Else
-                                    tension = "'" & drow(4) & "'"
-                                    tensionStr = "table"
-                                End If
-                                Dim tmp As String = drow(5) & ""
-                                Dim aTmp() As String = Split(tmp, ",")
-                                ' UBound gives the last index, so "5,15,50" yields 2, one less
-                                ' than the number of conditions. An empty cell also gives 0.
-                                numconditions = UBound(aTmp)
-                                conditionStr = tmp
-                                poles = drow(6) & ""
-                                ' numPoles is recounted only when a continuation row is appended.
-                                ' Until then it stays 0, whatever drow(6) holds.
-                                numPoles = 0
-                                construct = drow(7) & ""
-                                attHts = drow(8) & ""
-                            Else    '   it's probably a continuation line for the previous attribute...
-                                ' Continuation rows extend the current segment. The pole,
-                                ' construction and attachment height lists grow in step, so
-                                ' position n in each list refers to the same pole. numPoles is the
-                                ' last index, e.g. "P1,P2,P3" gives 2.
-                                poles = poles & "," & drow(6) & ""
-                                Dim tmp() As String = Split(poles, ",")
-                                numPoles = UBound(tmp)
-                                construct = construct & "," & drow(7) & ""
-                                attHts = attHts & "," & drow(8) & ""
-                            End If
-                            ' The final segment has no following header row to close it, so it is
-                            ' validated and written here with the same checks as above.
-                            If i = numrows - 1 Then '   last row
-                                Dim badint As Integer = 0
-                                If Not clsPnWAPI.CondDB.Contains(conductor) Then
-                                    MsgBox("Couldn't locate a Conductor matching: " & conductor, MsgBoxStyle.OkOnly)
-                                    GoTo NextSd
-                                End If
-                                If numPoles = 0 Then
-                                    MsgBox("Please ensure all Segments contain at least 2 poles.", MsgBoxStyle.OkOnly)
-                                    GoTo NextSd
-                                End If  '   extract pole id's from the sequence...
-                                Dim sPoles() As String = Split(poles, ",")
-                                For ii As Int16 = 0 To numPoles
-                                    If Not pList.Contains(sPoles(ii)) Then
-                                        MsgBox("Couldn't locate a Pole matching: " & sPoles(ii), MsgBoxStyle.OkOnly)
-                                        GoTo NextSd
-                                    End If
-                                Next
-                                PutInSegment(conductor, numConds, tension, tensionStr, conditionStr, numconditions, poles, numPoles, attHts, construct)
-                            End If
-NextSd:
-                        Next
-                        excelConnection.Close()
+    NextSd:
+                            Next
+                            excelConnection.Close()
 
-                    End If
-                Next
+                        End If
+                    Next
                 End Using
             Else
                 MsgBox("That is not a valid import file", MsgBoxStyle.Information, "Import")
