@@ -54,210 +54,210 @@ Public Class GroundImport
                     ' named groundline.
                     Dim strconnection As String = "Provider=Microsoft.ace.OLEDB.12.0;Data Source=" & sPath & ";Extended Properties='Excel 12.0;HDR=NO;'"
                     Using Conn As New OleDb.OleDbConnection(strconnection)
-                    Dim olecmd As System.Data.OleDb.OleDbDataAdapter
-                    Dim olecmd_segs As System.Data.OleDb.OleDbDataAdapter
-                    Dim dsn As String
-                    Dim dsc As Object
-                    Dim ds As DataSet
-                    Dim ds_segs As DataSet
-                    Dim dr As DataRow()
-                    Conn.Open()
+                        Dim olecmd As System.Data.OleDb.OleDbDataAdapter
+                        Dim olecmd_segs As System.Data.OleDb.OleDbDataAdapter
+                        Dim dsn As String
+                        Dim dsc As Object
+                        Dim ds As DataSet
+                        Dim ds_segs As DataSet
+                        Dim dr As DataRow()
+                        Conn.Open()
 
-                    olecmd = New OleDb.OleDbDataAdapter("select * from [groundline$]", Conn)
-                    ds = New DataSet
-                    olecmd.Fill(ds)
+                        olecmd = New OleDb.OleDbDataAdapter("select * from [groundline$]", Conn)
+                        ds = New DataSet
+                        olecmd.Fill(ds)
 
-                    Dim rw As DataRow
+                        Dim rw As DataRow
 
 
-                    Dim ch As Single
-                    Dim slope As Single
-                    Dim X, Y, Xclone, Yclone As Double
-                    Dim Level As Single
-                    Dim Value As Integer
-                    Dim XTemp, YTemp As Double
-                    Dim ch_cum As Single = 0
-                    Dim StuID As String
-                    Dim stID As List(Of String) = New List(Of String)
-                    Dim myColumns As Integer
-                    Dim segID, segTypeIn As String
-                    Dim attHts As String
-                    Dim numPole, numAtPts, polesList, numConds As String
-                    Dim segTension As Object
-                    Dim arrayVal As Object
-                    Dim j, p As Int16
-                    Dim txtCondition As String
-                    Dim sTensUnits As String
-                    Dim condCode As String
-                    Dim criticalMapping As String
-                    Dim condMap As String
-                    ' With HDR=NO the header row comes back as row 0, so reading starts at row 1,
-                    ' and that row defines chainage 0. Rows with an empty column 0 are skipped
-                    ' without breaking the chainage.
-                    For cnt = 1 To ds.Tables(0).Rows.Count - 1
-                        rw = ds.Tables(0).Rows(cnt)
-                        If Not IsDBNull(rw(0)) Then
-                            myColumns = rw.Table.Columns.Count
-                            X = rw(0)
-                            Y = rw(1)
-                            Level = rw(2)
-                            If cnt = 1 Then
-                                Putin(dt_ground, 0, Level, X, Y) 'setup first entry at chainage 0...we base all else on this
-                            Else
-                                ' Plan distance from the previous point, e.g. (100,200) to
-                                ' (103,204) adds 5 to the running chainage.
-                                ch = ((X - Xclone) ^ 2 + (Y - Yclone) ^ 2) ^ 0.5 'ch = delta from previous 
-                                ch_cum += ch
-                                Putin(dt_ground, ch_cum, Level, X, Y)
-                            End If
-                            Xclone = X
-                            Yclone = Y
-                            If myColumns > 3 Then 'have at least a pole
-                                Dim PoleHTAG As Single = 0
-                                Dim sPoleUG As Single = 0
-                                Dim sPoleLength As Single = 0
-                                ' An empty cell can arrive as DBNull or as an empty string. Both
-                                ' leave the value at 0.
-                                If myColumns > 4 Then If Not rw(4) Is DBNull.Value Then If Len(rw(4).ToString & "") > 0 Then PoleHTAG = rw(4)
-                                If myColumns > 5 Then If Not rw(5) Is DBNull.Value Then If Len(rw(5).ToString & "") > 0 Then sPoleUG = rw(5)
-                                If myColumns > 6 Then If Not rw(6) Is DBNull.Value Then If Len(rw(6).ToString & "") > 0 Then sPoleLength = rw(6)
-                                ' Column 5 holds the total pole length and column 6 the depth
-                                ' sunk. Whichever one is missing is derived from the other and the
-                                ' height above ground. For example, height 9 and sunk 1.5 give
-                                ' length 10.5. With neither given, the length equals the height
-                                ' and the pole is not sunk.
-                                If sPoleUG <> 0 And sPoleLength = 0 Then sPoleLength = sPoleUG - PoleHTAG
-                                If sPoleLength <> 0 And sPoleUG = 0 Then sPoleUG = PoleHTAG + sPoleLength
-                                If sPoleUG = 0 And sPoleLength = 0 Then sPoleUG = PoleHTAG 'sunk=0
-                                If Not rw(3) Is DBNull.Value Then
-                                    If CStr(rw(3)) <> "" Then
-                                        StuID = CType(rw(3), String)
-                                        ' Only poles with a positive height get a pole row. Every
-                                        ' ID is still added to stID, and the segment checks test
-                                        ' against stID.
-                                        If PoleHTAG > 0 Then
-                                            PutinPole(dt_pole, ch_cum, X, Y, StuID, PoleHTAG, sPoleUG)
-                                        End If
-                                        stID.Add(StuID)
-                                    End If
+                        Dim ch As Single
+                        Dim slope As Single
+                        Dim X, Y, Xclone, Yclone As Double
+                        Dim Level As Single
+                        Dim Value As Integer
+                        Dim XTemp, YTemp As Double
+                        Dim ch_cum As Single = 0
+                        Dim StuID As String
+                        Dim stID As List(Of String) = New List(Of String)
+                        Dim myColumns As Integer
+                        Dim segID, segTypeIn As String
+                        Dim attHts As String
+                        Dim numPole, numAtPts, polesList, numConds As String
+                        Dim segTension As Object
+                        Dim arrayVal As Object
+                        Dim j, p As Int16
+                        Dim txtCondition As String
+                        Dim sTensUnits As String
+                        Dim condCode As String
+                        Dim criticalMapping As String
+                        Dim condMap As String
+                        ' With HDR=NO the header row comes back as row 0, so reading starts at row 1,
+                        ' and that row defines chainage 0. Rows with an empty column 0 are skipped
+                        ' without breaking the chainage.
+                        For cnt = 1 To ds.Tables(0).Rows.Count - 1
+                            rw = ds.Tables(0).Rows(cnt)
+                            If Not IsDBNull(rw(0)) Then
+                                myColumns = rw.Table.Columns.Count
+                                X = rw(0)
+                                Y = rw(1)
+                                Level = rw(2)
+                                If cnt = 1 Then
+                                    Putin(dt_ground, 0, Level, X, Y) 'setup first entry at chainage 0...we base all else on this
+                                Else
+                                    ' Plan distance from the previous point, e.g. (100,200) to
+                                    ' (103,204) adds 5 to the running chainage.
+                                    ch = ((X - Xclone) ^ 2 + (Y - Yclone) ^ 2) ^ 0.5 'ch = delta from previous 
+                                    ch_cum += ch
+                                    Putin(dt_ground, ch_cum, Level, X, Y)
                                 End If
+                                Xclone = X
+                                Yclone = Y
+                                If myColumns > 3 Then 'have at least a pole
+                                    Dim PoleHTAG As Single = 0
+                                    Dim sPoleUG As Single = 0
+                                    Dim sPoleLength As Single = 0
+                                    ' An empty cell can arrive as DBNull or as an empty string. Both
+                                    ' leave the value at 0.
+                                    If myColumns > 4 Then If Not rw(4) Is DBNull.Value Then If Len(rw(4).ToString & "") > 0 Then PoleHTAG = rw(4)
+                                    If myColumns > 5 Then If Not rw(5) Is DBNull.Value Then If Len(rw(5).ToString & "") > 0 Then sPoleUG = rw(5)
+                                    If myColumns > 6 Then If Not rw(6) Is DBNull.Value Then If Len(rw(6).ToString & "") > 0 Then sPoleLength = rw(6)
+                                    ' Column 5 holds the total pole length and column 6 the depth
+                                    ' sunk. Whichever one is missing is derived from the other and the
+                                    ' height above ground. For example, height 9 and sunk 1.5 give
+                                    ' length 10.5. With neither given, the length equals the height
+                                    ' and the pole is not sunk.
+                                    If sPoleUG <> 0 And sPoleLength = 0 Then sPoleLength = sPoleUG - PoleHTAG
+                                    If sPoleLength <> 0 And sPoleUG = 0 Then sPoleUG = PoleHTAG + sPoleLength
+                                    If sPoleUG = 0 And sPoleLength = 0 Then sPoleUG = PoleHTAG 'sunk=0
+                                    If Not rw(3) Is DBNull.Value Then
+                                        If CStr(rw(3)) <> "" Then
+                                            StuID = CType(rw(3), String)
+                                            ' Only poles with a positive height get a pole row. Every
+                                            ' ID is still added to stID, and the segment checks test
+                                            ' against stID.
+                                            If PoleHTAG > 0 Then
+                                                PutinPole(dt_pole, ch_cum, X, Y, StuID, PoleHTAG, sPoleUG)
+                                            End If
+                                            stID.Add(StuID)
+                                        End If
+                                    End If
 
+                                End If
                             End If
-                        End If
-                    Next
-                    Dim schemaTable As DataTable = Conn.GetOleDbSchemaTable(OleDb.OleDbSchemaGuid.Tables, New Object() {Nothing, Nothing, Nothing, Nothing})
+                        Next
+                        Dim schemaTable As DataTable = Conn.GetOleDbSchemaTable(OleDb.OleDbSchemaGuid.Tables, New Object() {Nothing, Nothing, Nothing, Nothing})
 
-                    ' Go through each table in the database
-                    For j = 0 To schemaTable.Rows.Count - 1
-                        ' Sheet names come back with a trailing "$", and Option Compare Text makes
-                        ' this match ignore case. Without such a sheet, no segments are imported.
-                        If schemaTable.Rows(j).Item("TABLE_TYPE").ToString = "TABLE" Then
-                            If schemaTable.Rows(j).Item("TABLE_NAME").ToString = "segments$" Then
-                                ' Load the data from the table to DataSet
-                                ds_segs = New DataSet()
-                                olecmd_segs = New OleDb.OleDbDataAdapter("select * from [" & schemaTable.Rows(j).Item("TABLE_NAME").ToString & "]", Conn)
-                                olecmd_segs.Fill(ds_segs)
-                                Dim numOnConds As Int16
-                                numOnConds = ds_segs.Tables(0).Rows.Count
+                        ' Go through each table in the database
+                        For j = 0 To schemaTable.Rows.Count - 1
+                            ' Sheet names come back with a trailing "$", and Option Compare Text makes
+                            ' this match ignore case. Without such a sheet, no segments are imported.
+                            If schemaTable.Rows(j).Item("TABLE_TYPE").ToString = "TABLE" Then
+                                If schemaTable.Rows(j).Item("TABLE_NAME").ToString = "segments$" Then
+                                    ' Load the data from the table to DataSet
+                                    ds_segs = New DataSet()
+                                    olecmd_segs = New OleDb.OleDbDataAdapter("select * from [" & schemaTable.Rows(j).Item("TABLE_NAME").ToString & "]", Conn)
+                                    olecmd_segs.Fill(ds_segs)
+                                    Dim numOnConds As Int16
+                                    numOnConds = ds_segs.Tables(0).Rows.Count
 
-                                myColumns = ds_segs.Tables(0).Columns.Count
-                                For cnt = 1 To numOnConds - 1
-                                    rw = ds_segs.Tables(0).Rows(cnt)
-                                    ' A non-empty conductor code starts a new segment. Rows with
-                                    ' an empty column 0 continue the current segment and only add
-                                    ' poles (column 6) and mappings (column 7). A segment is
-                                    ' checked and written only when the next one starts or the
-                                    ' sheet ends.
-                                    If rw(0) & "" <> "" Then
-                                        'should do all but the top row
-                                        If cnt > 1 Then
-                                            Value = 0
+                                    myColumns = ds_segs.Tables(0).Columns.Count
+                                    For cnt = 1 To numOnConds - 1
+                                        rw = ds_segs.Tables(0).Rows(cnt)
+                                        ' A non-empty conductor code starts a new segment. Rows with
+                                        ' an empty column 0 continue the current segment and only add
+                                        ' poles (column 6) and mappings (column 7). A segment is
+                                        ' checked and written only when the next one starts or the
+                                        ' sheet ends.
+                                        If rw(0) & "" <> "" Then
+                                            'should do all but the top row
+                                            If cnt > 1 Then
+                                                Value = 0
 
-                                            'start off by checking the poles of the previous segment are all declared in dt_pole 
-                                            If clsPnWAPI.CondDB.Contains(condCode) = False Then
-                                                MsgBox("Couldn't locate a Conductor code matching: " & condCode, MsgBoxStyle.Information, "Import")
-                                                GoTo skipseg
-                                            End If
-                                            ' criticalMapping is the highest index in the pole
-                                            ' list, so 0 means a single pole. It is reset to 0 on
-                                            ' each starting row and recounted only on continuation
-                                            ' rows.
-                                            If criticalMapping = 0 Then
-                                                MsgBox("Ensure all Segments contain at least 2 poles.", MsgBoxStyle.Information, "Import")
-                                                GoTo skipseg
-                                            End If
-
-                                            arrayVal = Split(polesList, ",")
-                                            For p = 0 To criticalMapping
-                                                If (stID.Contains(arrayVal(p)) = False) Then
-                                                    MsgBox("Couldn't locate a Pole matching " & arrayVal(p), MsgBoxStyle.Information, "Import")
+                                                'start off by checking the poles of the previous segment are all declared in dt_pole 
+                                                If clsPnWAPI.CondDB.Contains(condCode) = False Then
+                                                    MsgBox("Couldn't locate a Conductor code matching: " & condCode, MsgBoxStyle.Information, "Import")
                                                     GoTo skipseg
                                                 End If
-                                            Next
-                                            ' Arguments bind by position: column 1 fills numconds,
-                                            ' the column 5 list is read as the segment
-                                            ' temperatures, and the joined column 7 list is read
-                                            ' as the per-pole attachment heights.
-                                            PutInSegment(condCode, segID, segTension, segTypeIn, attHts, numAtPts, polesList, criticalMapping, condMap)
-
-                                        End If
-                                        condCode = rw(0)
-                                        segID = rw(1)
-                                        If rw(2).ToString.Length > 0 Then
-                                            segTension = rw(2)
-                                            segTypeIn = "%CBL"
-                                        ElseIf rw(3).ToString.Length > 0 Then
-                                            segTension = rw(3)
-                                            segTypeIn = "tension"
-                                        Else
-                                            ' A table name is passed wrapped in single quotes.
-                                            ' %CBL and tension values are passed as read.
-                                            segTension = "'" & rw(4) & "'"
-                                            segTypeIn = "table"
-                                        End If
-                                        attHts = rw(5) & ""
-                                        arrayVal = Split(attHts, ",")
-                                        ' numAtPts is one less than the number of comma entries,
-                                        ' e.g. "8.5,9" gives 1.
-                                        numAtPts = UBound(arrayVal)
-                                        polesList = rw(6) & ""
-                                        criticalMapping = 0
-                                        condMap = rw(7) & ""
-skipseg:
-                                    Else
-                                        ' The pole count is recomputed from the whole joined list.
-                                        ' For example, "P1" followed by rows "P2" and "P3" gives
-                                        ' "P1,P2,P3" and a count of 2.
-                                        polesList = polesList & "," & rw(6) & "" 'concatenate next line
-                                        arrayVal = Split(polesList, ",")
-                                        criticalMapping = UBound(arrayVal)
-                                        condMap = condMap & "," & rw(7) & "" 'concatenate next line
-                                    End If
-                                    ' The last row always flushes the pending segment, whether
-                                    ' that row started the segment or continued it.
-                                    If cnt = numOnConds - 1 Then 'last row
-                                        Value = 0
-                                        If clsPnWAPI.CondDB.Contains(condCode) = False Then
-                                            MsgBox("Couldn't locate a Conductor matching: " & condCode)
-                                        ElseIf criticalMapping = 0 Then
-                                            MsgBox("Please ensure all Segments contain at least 2 poles.")
-                                        Else
-                                            arrayVal = Split(polesList, ",")
-                                            For p = 0 To criticalMapping
-                                                If (stID.Contains(arrayVal(p)) = False) Then
-                                                    MsgBox("Couldn't locate a Pole matching: " & arrayVal(p))
-                                                    GoTo nextseg
+                                                ' criticalMapping is the highest index in the pole
+                                                ' list, so 0 means a single pole. It is reset to 0 on
+                                                ' each starting row and recounted only on continuation
+                                                ' rows.
+                                                If criticalMapping = 0 Then
+                                                    MsgBox("Ensure all Segments contain at least 2 poles.", MsgBoxStyle.Information, "Import")
+                                                    GoTo skipseg
                                                 End If
-                                            Next
-                                            PutInSegment(condCode, segID, segTension, segTypeIn, attHts, numAtPts, polesList, criticalMapping, condMap)
+
+                                                arrayVal = Split(polesList, ",")
+                                                For p = 0 To criticalMapping
+                                                    If (stID.Contains(arrayVal(p)) = False) Then
+                                                        MsgBox("Couldn't locate a Pole matching " & arrayVal(p), MsgBoxStyle.Information, "Import")
+                                                        GoTo skipseg
+                                                    End If
+                                                Next
+                                                ' Arguments bind by position: column 1 fills numconds,
+                                                ' the column 5 list is read as the segment
+                                                ' temperatures, and the joined column 7 list is read
+                                                ' as the per-pole attachment heights.
+                                                PutInSegment(condCode, segID, segTension, segTypeIn, attHts, numAtPts, polesList, criticalMapping, condMap)
+
+                                            End If
+                                            condCode = rw(0)
+                                            segID = rw(1)
+                                            If rw(2).ToString.Length > 0 Then
+                                                segTension = rw(2)
+                                                segTypeIn = "%CBL"
+                                            ElseIf rw(3).ToString.Length > 0 Then
+                                                segTension = rw(3)
+                                                segTypeIn = "tension"
+                                            Else
+                                                ' A table name is passed wrapped in single quotes.
+                                                ' %CBL and tension values are passed as read.
+                                                segTension = "'" & rw(4) & "'"
+                                                segTypeIn = "table"
+                                            End If
+                                            attHts = rw(5) & ""
+                                            arrayVal = Split(attHts, ",")
+                                            ' numAtPts is one less than the number of comma entries,
+                                            ' e.g. "8.5,9" gives 1.
+                                            numAtPts = UBound(arrayVal)
+                                            polesList = rw(6) & ""
+                                            criticalMapping = 0
+                                            condMap = rw(7) & ""
+    skipseg:
+                                        Else
+                                            ' The pole count is recomputed from the whole joined list.
+                                            ' For example, "P1" followed by rows "P2" and "P3" gives
+                                            ' "P1,P2,P3" and a count of 2.
+                                            polesList = polesList & "," & rw(6) & "" 'concatenate next line
+                                            arrayVal = Split(polesList, ",")
+                                            criticalMapping = UBound(arrayVal)
+                                            condMap = condMap & "," & rw(7) & "" 'concatenate next line
                                         End If
-                                    End If
-nextseg:
-                                Next
-                                Conn.Close()
+                                        ' The last row always flushes the pending segment, whether
+                                        ' that row started the segment or continued it.
+                                        If cnt = numOnConds - 1 Then 'last row
+                                            Value = 0
+                                            If clsPnWAPI.CondDB.Contains(condCode) = False Then
+                                                MsgBox("Couldn't locate a Conductor matching: " & condCode)
+                                            ElseIf criticalMapping = 0 Then
+                                                MsgBox("Please ensure all Segments contain at least 2 poles.")
+                                            Else
+                                                arrayVal = Split(polesList, ",")
+                                                For p = 0 To criticalMapping
+                                                    If (stID.Contains(arrayVal(p)) = False) Then
+                                                        MsgBox("Couldn't locate a Pole matching: " & arrayVal(p))
+                                                        GoTo nextseg
+                                                    End If
+                                                Next
+                                                PutInSegment(condCode, segID, segTension, segTypeIn, attHts, numAtPts, polesList, criticalMapping, condMap)
+                                            End If
+                                        End If
+    nextseg:
+                                    Next
+                                    Conn.Close()
+                                End If
                             End If
-                        End If
-                    Next
+                        Next
                     End Using
 
 
