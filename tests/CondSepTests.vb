@@ -20,6 +20,10 @@ Public Class CondSepTests
         Assert.Equal("7.46", frm.txtSag.Text)
         frm.txtX.Text = "2"   ' an input change blanks the result
         Assert.Equal("", frm.txtSag.Text)
+        ' spacing 0.1, 0.05 below 33/150 = 0.22: ((0.1166 - 0.22) / 0.4)^2 = 0.07 short, a negative sag
+        frm.txtVolt.Text = "33" : frm.txtX.Text = "0.1" : frm.txtY.Text = "0.05" : frm.txtX1.Text = "0.1" : frm.txtY1.Text = "0.05"
+        frm.cmdSag.PerformClick()
+        Assert.Equal("-0.07", frm.txtSag.Text)
         frm.Close()
     End Sub
 

@@ -118,15 +118,20 @@ Public Class GroundImportTests
                 "VERTEX|PNWGROUND|10|506.0|20|320.0|30|19.0", "VERTEX|other|10|0|20|0|30|0", "SEQEND|PNWGROUND")
         c = Import("import_ENE_excel.dll", f, seen)
         Assert.Equal("0,20,500,300|10,21.5,506,308|22,19,506,320", Rows(c(1), "Chainage", "Level", "Easting", "Northing"))
+        ' the same drawing saved as 2000 (AC1015), and cut short before its ENDSEC
+        File.WriteAllText(f, File.ReadAllText(f).Replace("AC1009", "AC1015"))
+        Assert.Equal("0,20|10,21.5|22,19", Rows(Import("import_ENE_excel.dll", f, seen)(1), "Chainage", "Level"))
+        File.WriteAllText(f, File.ReadAllText(f).Replace("0" & vbCrLf & "ENDSEC" & vbCrLf & "0" & vbCrLf & "EOF" & vbCrLf, ""))
+        Assert.Equal("0,20|10,21.5|22,19", Rows(Import("import_ENE_excel.dll", f, seen)(1), "Chainage", "Level"))
 
-        Assert.Null(Import("import_ENE_excel.dll", Dxf(Path.Combine(dir, "new.dxf"), "AC1015", "VERTEX|pnwground|10|1|20|1|30|1"), seen))
+        Assert.Null(Import("import_ENE_excel.dll", Dxf(Path.Combine(dir, "new.dxf"), "AC1027", "VERTEX|pnwground|10|1|20|1|30|1"), seen))
         Assert.Contains(seen, Function(s) s.StartsWith("Import DXF|Not a valid DXF version"))
     End Sub
 
     <Fact>
     Public Sub GndDxfReadsGroundPolylinesAndPolesFromTheSettingsDialogAndRefusesANewerDxf()
         Dim dir = NewTempDir(), seen As New List(Of String)
-        Dim f = Dxf(Path.Combine(dir, "profile.dxf"), "AC1018",
+        Dim f = Dxf(Path.Combine(dir, "profile.dxf"), "AC1015",
                     "LWPOLYLINE|Ground|90|3|70|0|10|1000.0|20|100.0|10|1200.0|20|110.0|10|1500.0|20|104.0",
                     "LWPOLYLINE|Ground|90|2|70|0|10|1500.0|20|104.0|10|1800.0|20|96.0",
                     "POLYLINE|Ground|66|1|10|0.0|20|0.0|30|0.0", "VERTEX|Ground|10|2000.0|20|100.0|30|0.0", "SEQEND|Ground",
@@ -140,8 +145,11 @@ Public Class GroundImportTests
         Assert.Equal("0,0|20,5|50,2|50,2|80,-2|100,0", Rows(c(1), "Chainage", "Level"))
         ' vertical lines only; a pole takes the label at its x, else Auto + its number
         Assert.Equal("P1,0,12|P2,50,11|Auto3,80,10", Rows(c(2), "ID", "Distance", "HeightAG"))
+        ' cut short before its ENDSEC: read to the end of the file
+        File.WriteAllText(f, File.ReadAllText(f).Replace("0" & vbCrLf & "ENDSEC" & vbCrLf & "0" & vbCrLf & "EOF" & vbCrLf, ""))
+        Assert.Equal("0,0|20,5|50,2|50,2|80,-2|100,0", Rows(Import("import_gndDXF.dll", Nothing, seen, settings)(1), "Chainage", "Level"))
 
-        settings("txtFile") = Dxf(Path.Combine(dir, "new.dxf"), "AC1015", "LINE|Ground|10|0|20|0|11|1|21|1")
+        settings("txtFile") = Dxf(Path.Combine(dir, "new.dxf"), "AC1027", "LINE|Ground|10|0|20|0|11|1|21|1")
         Assert.Null(Import("import_gndDXF.dll", Nothing, seen, settings))
         Assert.Contains(seen, Function(s) s.StartsWith("Import DXF|Not a valid DXF version"))
     End Sub

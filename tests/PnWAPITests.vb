@@ -35,13 +35,17 @@ Public Class PnWAPITests
         Dim frm = open()
         Dim names = frm.ToolStripComboBox1.Items.Cast(Of String)().Skip(1).ToList()
         Assert.Equal({"Conductors", "Poles", "Species", "Plant", "Constructions", "Soil Conditions"}, names)
+        Dim suspension As DataGridViewColumn = Nothing
         Dim seen = Answering(Sub(d) Press(d, "OK"), Sub()
                                                          For Each n In names
                                                              frm.ToolStripComboBox1.SelectedItem = n
+                                                             If n = "Constructions" Then suspension = frm.dgConds.Columns("suspen")
                                                          Next
                                                          frm.ToolStripComboBox1.SelectedItem = "Conductors"
                                                      End Sub)
         Assert.Empty(seen)
+        ' the constructions' suspension insulator is shown as a box
+        Assert.Equal("Suspension Ins.", suspension?.HeaderText)
 
         ' locked: an edit is not offered for saving
         frm.dgConds("name2", 0).Value = "locked edit"
@@ -54,6 +58,8 @@ Public Class PnWAPITests
         frm.UnlockToolStripMenuItem.PerformClick()
         frm.dgConds("name2", 0).Value = "edited name"
         frm.dgConds.EndEdit()
+        ' another table looked at before closing: the edit is still offered
+        frm.ToolStripComboBox1.SelectedItem = "Poles"
         seen = Answering(Sub(d) Press(d, If(HasYes(d), "Yes", "OK")), Sub() frm.Close())
         Assert.Contains("edited name", File.ReadAllText(PnWDB))
 

@@ -109,6 +109,20 @@ Public Class PoleStrengthTests
         Dim row = ds.Tables("Structures1").Select("code = 'PS-TEST'").Single()
         Assert.Equal(frm.lblResult1.Text, row("limitultimate"))
         Assert.Equal("9.2", row("defHeight"))
+
+        ' saved for this time only: the pole is there to choose, and the database file is as it was
+        frm.txtID.Text = "PS-ONCE"
+        Dim dbText = File.ReadAllText(PnWDB)
+        Try
+            PNWCommon.modVarious.TrialMode = False
+            Answering(Sub(d) Press(d, If(AllControls(d).Any(Function(c) c.Text = "This time"), "This time", "OK")),
+                      Sub() frm.SavePoleToDatabaseToolStripMenuItem.PerformClick())
+        Finally
+            PNWCommon.modVarious.TrialMode = False
+        End Try
+        Assert.True(StructuresDB.Contains("PS-ONCE"))
+        Assert.True(StructuresDB.Contains("PS-TEST"))
+        Assert.Equal(dbText, File.ReadAllText(PnWDB))
         frm.Close()
     End Sub
 
@@ -120,8 +134,9 @@ Public Class PoleStrengthTests
         ' the sheet: heading row, then ID, length, height, sunk, species, HARD/SOFT, GL diameter, solid 1, solid 2, decay 1, remarks
         Dim sheet = Workbook(Path.Combine(dir, "poles.xlsx"), "Sheet1", {
             "ID|Length|Height|Sunk|Species|Type|GL diam|Solid1|Solid2|Decay1|Remarks",
-            "B1|11|9.2|1.8|SPG|HARD|300|150|||first",
-            "B2|12.5|10.6|1.9|BBT|SOFT|280|140|||second"})
+            "B1|11|9.2|1.8|SPG|HARD|300|100|200||first",
+            "B2|12.5|10.6|1.9|BBT|SOFT|280|100||30|second",
+            "B3|12.5|10.6|1.9|BBT|SOFT|280|140|||third"})
         ' the v6 database (Jet .mdb; its stand-in keeps the tables as DataSet XML)
         Dim mdb = Path.Combine(dir, "v6.mdb")
         Dim v6 As New DataSet("v6")
@@ -147,9 +162,12 @@ Public Class PoleStrengthTests
         Dim back As New DataSet
         back.ReadXml(mdb, XmlReadMode.ReadSchema)
         Dim saved = back.Tables("Structures1").Rows.Cast(Of DataRow)().ToList()
-        Assert.Equal({"B1", "B2"}, saved.Select(Function(r) CStr(r("code"))).ToArray())
-        Assert.Equal({"first", "second"}, saved.Select(Function(r) CStr(r("remarks"))).ToArray())
+        Assert.Equal({"B1", "B2", "B3"}, saved.Select(Function(r) CStr(r("code"))).ToArray())
+        Assert.Equal({"first", "second", "third"}, saved.Select(Function(r) CStr(r("remarks"))).ToArray())
         Assert.All(saved, Sub(r) Assert.Equal(3, CStr(r("limitLong")).Split(","c).Length))
+        ' B2's decay (one side) leaves it weaker than B3, the same pole solid, whatever B1 read before it
+        Dim ultimate = Function(r As DataRow) Double.Parse(CStr(r("limitLong")).Split(","c)(2), Globalization.CultureInfo.CurrentCulture)
+        Assert.True(ultimate(saved(1)) < ultimate(saved(2)))
         Using doc = PdfSharp.Pdf.IO.PdfReader.Open(pdfs.Single(), PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
             Assert.True(doc.PageCount >= 2)
         End Using

@@ -67,6 +67,14 @@ Public Class ProfileOutputsTests
                End Sub
     End Function
 
+    ''' <summary>Pumps messages while the drawing's ground worker (it reads dt_gnd) finishes.</summary>
+    Private Shared Sub Settle()
+        For i = 1 To 30
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        Next
+    End Sub
+
     ''' <summary>Closes the window without saving.</summary>
     Private Shared Sub Shut(frm As frmProfile)
         Answering(Sub(d) Press(d, "No"), Sub() frm.Close())
@@ -168,17 +176,23 @@ Public Class ProfileOutputsTests
     <Fact>
     Public Sub DxfHasGroundAndPolesLayersWithThePoleLinesAtTheirChainages()
         Dim frm = NewProfile()
+        Settle()
+        ' the second ground row has no clearances of its own (the options' 5.5 and 7.5 stand)
+        dt_gnd.Select(Nothing, "chainage")(1)("clearance1") = DBNull.Value
+        dt_gnd.Select(Nothing, "chainage")(1)("clearance2") = DBNull.Value
         Dim dxf = IO.Path.Combine(NewTempDir(), "profile.dxf")
         Dim seen = Gated(Answer(dxf), Sub() frm.ExportToDXFToolStripMenuItem1.PerformClick())
         Shut(frm)
         Assert.Contains(seen, Function(s) s.StartsWith("DXF Export"))
+        Assert.DoesNotContain(seen, Function(s) s.Contains("Error in drawgnd"))
         Dim pairs = DxfPairs(dxf)
         For Each l In {"GROUND", "POLES", "S1_CCTS"}
             Assert.Contains(pairs, Function(p) p.Key = 2 AndAlso p.Value = l)
         Next
         Assert.Equal("EOF", pairs.Last().Value)
         Dim ents = DxfEntities(dxf)
-        Assert.Contains(ents, Function(e) e(0) = "POLYLINE" AndAlso e(8) = "GROUND")
+        ' the ground and its two clearance lines
+        Assert.Equal(3, ents.Where(Function(e) e(0) = "POLYLINE" AndAlso e(8) = "GROUND").Count())
         Dim poleLines = ents.Where(Function(e) e(0) = "LINE" AndAlso e(8) = "POLES" AndAlso e(10) = e(11) AndAlso e(20) <> e(21))
         Assert.Equal({0.0, 100.0, 200.0}, poleLines.Select(Function(e) CDbl(e(10))).Distinct().OrderBy(Function(x) x))
     End Sub
@@ -302,19 +316,39 @@ Public Class ProfileOutputsTests
         Assert.True(colours.Count > 4, colours.Count.ToString)
     End Sub
 
-    <Fact>
-    Public Sub IntercircuitCheckListsASecondCircuitHungTooClose()
-        Dim frm = NewProfile()
-        ' S2 1.5 m under S1 on the same poles: S1 hot (sag 1.79) over S2 cold (0.72) leaves 0.43 m mid-span
+    ''' <summary>A second strain section S2 of BANANA, 9.5 m up on the same poles (the middle one at
+    ''' <paramref name="midHt"/>), at 75 and 15 degrees.</summary>
+    Private Shared Sub AddS2(Optional midHt As Single = 9.5)
         Dim s = dt_segments.NewRow
         s("strainsect") = "S2" : s("conductor") = "BANANA" : s("numconds") = 3 : s("useconstr") = False
         s("tension") = "20" : s("tensionunits") = "%CBL" : s("mes") = -2 : s("mestype") = -2
         dt_segments.Rows.Add(s)
         For i = 0 To 2
-            dt_seg_attpt.Rows.Add("S2", True, Poles(i), i * 100, 9.5, "", False)
+            dt_seg_attpt.Rows.Add("S2", True, Poles(i), i * 100, If(i = 1, midHt, 9.5), "", False)
         Next
         dt_seg_temps.Rows.Add("S2", True, "Max operating", 75, 255, 0)
         dt_seg_temps.Rows.Add("S2", True, "Everyday", 15, 65280, 0)
+    End Sub
+
+    <Fact>
+    Public Sub EachSectionWithoutTheUpliftTemperatureIsCheckedForUpliftAtIt()
+        Dim frm = NewProfile()
+        ' S1 takes the uplift temperature (0, pnw.ini) among its own; S2 does not, and pulls its
+        ' middle pole up (hung 1 m up between ends at 9.5 m)
+        dt_seg_temps.Rows.Add("S1", True, "Cold", 0, 16711680, 0)
+        AddS2(1)
+        Answering(Sub(d) Press(d, "OK"), Sub() frm.DrawPic())
+        Settle()
+        Dim uplift = Poles.Where(Function(p) CType(Common_Variables.PolesDet(p), PoleDetails).Uplift).ToArray()
+        Shut(frm)
+        Assert.Equal({"PB2"}, uplift)
+    End Sub
+
+    <Fact>
+    Public Sub IntercircuitCheckListsASecondCircuitHungTooClose()
+        Dim frm = NewProfile()
+        ' S2 1.5 m under S1 on the same poles: S1 hot (sag 1.79) over S2 cold (0.72) leaves 0.43 m mid-span
+        AddS2()
         Answering(Sub(d) Press(d, "OK"), Sub() frm.DrawPic())
         Answering(Answer("", "2"), Sub() frm.CheckIntercircuitClearancesToolStripMenuItem.PerformClick())
         Dim grid = Application.OpenForms.OfType(Of PNWReports.frmGrid0)().Single()

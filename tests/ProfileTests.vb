@@ -140,6 +140,19 @@ Public Class ProfileTests
     End Function
 
     <Fact>
+    Public Sub VerticalScalingTypedAsTextIsRefusedWithAMessage()
+        Dim said = Told(Sub() frm.SetVerticalScalingToolStripMenuItem.PerformClick(),
+                        Sub(d)
+                            answered.Add(d)
+                            Dim box = AllControls(d).OfType(Of TextBox)().FirstOrDefault()
+                            If box IsNot Nothing Then box.Text = "abc"
+                            Press(d, "OK")
+                        End Sub)
+        Assert.Single(said)
+        Assert.StartsWith("Scaling|", said(0))
+    End Sub
+
+    <Fact>
     Public Sub NewProfileWithGroundPolesAndSegmentDrawsCircuitSagsFromSagCalc()
         Build()
         Assert.Equal({"P1@50:10.65", "P2@150:10.65", "P3@250:10.65"}, PoleRows())

@@ -106,6 +106,24 @@ Public Class TipLoadTests
     End Sub
 
     <Fact>
+    Public Sub ARectangularPoleIsCheckedOnItsFaceAgainstTheLimitOfTheLoadsStrengthClass()
+        Dim frm = NewForm("Sustained load")
+        ' a square 250 mm pole: ultimate 20 kN, no wind (the sustained load's class 2) 5 kN, transverse 20 kN
+        Dim sq As New StructParameters With {.code = "SQ250", .geometry = False, .diamAvLong = 250, .diamAvTrans = 250, .defLength = 12.5,
+                                             .defHeight = 10.65, .defSunk1 = 1.85, .limitultimate = 20, .limitnowind = 5, .limitTrans = 20}
+        frm.PolesDB.Add(sq, "SQ250")
+        StructuresDB_orig.Add(sq, "SQ250")
+        frm.cmbPoles.Items.Add("SQ250")
+        frm.cmbPoles.SelectedItem = "SQ250"
+        AddCct("A", 0, "MARS", 3, 10.5, 80, 10)
+        Calc(frm)
+        Dim face = CDbl(Result("Sustained load", "worst-face"))
+        Assert.True(face > 0.5)
+        Assert.Equal(Math.Abs(Math.Round(face / 5 * 100)), CDbl(Result("Sustained load", "%face")))
+        frm.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub SecondPlantAddsItsWeightToTheVerticalLoad()
         Dim frm = NewForm("Sustained load")
         AddCct("A", 0, "MARS", 3, 10.5, 80, 10)
@@ -502,6 +520,21 @@ Public Class TipLoadTests
         Assert.Single(seen)
         Assert.Equal(36, ends.Count)
         Assert.Equal(100, ends.Max(), 3)                       ' the worst angle reaches the outer ring
+
+        ' every 1°: the last direction, 359°, has its load too
+        Dim api As New clsPnWAPI("blahblah")
+        api.SetPnWOpt("tiploads", "step", "1")
+        api.iStep = 1
+        Calc(frm)
+        Dim last As DataGridViewRow = Nothing
+        Answering(Sub(d)
+                      Dim fr = CType(d, frmFullReport)
+                      fr.Combo1.SelectedItem = "Maximum wind"
+                      last = fr.Grid1.Rows(359)
+                      fr.Close()
+                  End Sub, Sub() frm.FullReportToolStripMenuItem1.PerformClick())
+        Assert.Equal("359", CStr(last.Cells("dirn").Value))
+        Assert.True(CDbl(last.Cells("total").Value) > 0)
         frm.Dispose()
     End Sub
 

@@ -382,7 +382,7 @@ Module Start
             Dim tmp As String = Path.GetTempFileName()
             Dim sData As String
             Try
-                wc.DownloadFile("http://isylavia.com/downloads/updatev7.txt", tmp)
+                wc.DownloadFile("https://isylavia.com/downloads/updatev7.txt", tmp)
 
                 Dim sr As New StreamReader(tmp)
                 sData = sr.ReadToEnd()
@@ -434,7 +434,7 @@ Module Start
             Dim sPath As String = Path.GetDirectoryName(PnWAPI.clsPnWAPI.Options("polesnwiresinipath")) & "\updates\" & sFile
             Try
                 If Not File.Exists(sPath) Then
-                    wc.DownloadFile("http://isylavia.com/downloads/files/" & sFile, sPath)
+                    wc.DownloadFile("https://isylavia.com/downloads/files/" & sFile, sPath)
                 End If
             Catch
                 If File.Exists(sPath) Then File.Delete(sPath)

@@ -591,7 +591,7 @@ Partial Public Class frmMain
                 Case DialogResult.No
                     GetPoleDetails()
                     Dim pret As Boolean
-                    pret = api.AddPole2DB(ThePole)
+                    pret = api.AddPole2DB(ThePole, False)
                     If pret = True Then
                         MsgBox("Pole has been saved", 64, "Save pole")
                     Else

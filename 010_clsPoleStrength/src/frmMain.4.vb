@@ -203,8 +203,9 @@ Partial Public Class frmMain
                     Solid1 = CSng(oDR(7))
 
                     ' Both column 8 and column 9 empty means no decay, so Solid2 copies Solid1.
-                    ' Column 9 alone gives section 3 with Decay1. Otherwise column 8 becomes
-                    ' Solid2 and column 9 is not read.
+                    ' Column 9 alone gives section 3 with Decay1, whose shell is Solid1 all round,
+                    ' so Solid2 copies Solid1 there too. Otherwise column 8 becomes Solid2 and
+                    ' column 9 is not read.
                     If IsDBNull(oDR(8)) And IsDBNull(oDR(9)) Then
                         ' no decay
                         Solid2 = CSng(oDR(7))
@@ -213,6 +214,7 @@ Partial Public Class frmMain
                     ElseIf IsDBNull(oDR(8)) And Not IsDBNull(oDR(9)) Then
                         GndSection = 3
                         Decay1 = oDR(9)
+                        Solid2 = CSng(oDR(7))
                     Else
                         Solid2 = oDR(8)
                         GndSection = 2

@@ -78,7 +78,7 @@ Public Class GroundImport : Implements PnWAPI.Interfaces.GroundImport
                     Select Case acadVer
                         ' A file without a $ACADVER header is not checked here. acadVer then stays
                         ' unset and polyline z values become 0.
-                        Case "AC1009", "AC1010", "AC1018", "AC1021", "AC1024"
+                        Case "AC1009", "AC1010", "AC1012", "AC1014", "AC1015", "AC1018", "AC1021", "AC1024"
                         Case Else
                             MsgBox("Not a valid DXF version. Please convert to ACAD 2007 DXF or earlier.", MsgBoxStyle.Exclamation, "Import DXF")
                             objReader.Close()
@@ -206,7 +206,7 @@ Public Class GroundImport : Implements PnWAPI.Interfaces.GroundImport
                 ' the type of the entity whose pairs the next call reads.
                 sEntType = sValue
 
-            Loop Until sEntType = "ENDSEC"
+            Loop Until sEntType = "ENDSEC" Or objReader.EndOfStream
 
             objReader.Close()
             ' The file is reopened so the entities are read again from the start, now that the
@@ -268,7 +268,7 @@ Public Class GroundImport : Implements PnWAPI.Interfaces.GroundImport
 
                 End If
                 sEntType = sValue
-            Loop Until sEntType = "ENDSEC"
+            Loop Until sEntType = "ENDSEC" Or objReader.EndOfStream
 
             objReader.Close()
             frmMain.Close()

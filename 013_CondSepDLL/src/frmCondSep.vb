@@ -95,8 +95,9 @@ Public Class frmCondSep
             ' U=11, k=0.4, lI=0 gives LHS 1.1662, then ((1.1662 - 0.0733)/0.4)^2 = 7.46 m.
             LHS = CSng(((X ^ 2 + (1.2 * Y) ^ 2) ^ 0.5))
             ' Single division by a zero k gives Infinity rather than an exception, so the box
-            ' shows that text instead of a message.
-            d = CSng(((((LHS - U / 150) / k) ^ 2) - lI))
+            ' shows that text instead of a message. A spacing below U/150 keeps its sign, so the
+            ' sag comes out negative: no sag meets the rule.
+            d = CSng(Math.Sign(LHS - U / 150) * (((LHS - U / 150) / k) ^ 2) - lI)
             txtSag.Text = CStr(Math.Round(d, 2))
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information, "Calc")

@@ -357,7 +357,7 @@ Public Class GroundImport
                             lnCnt += 1
                             Dim sDxfVer As String = line
                             Select Case sDxfVer
-                                Case "AC1009", "AC1010", "AC1018", "AC1021", "AC1024"
+                                Case "AC1009", "AC1010", "AC1012", "AC1014", "AC1015", "AC1018", "AC1021", "AC1024"
                                 Case Else
                                     MsgBox("Not a valid DXF version. Convert to ACAD 2007 DXF or earlier.", MsgBoxStyle.Exclamation, "Import DXF")
                                     f1.Close()
@@ -447,7 +447,7 @@ Public Class GroundImport
                         ' entity that follows. It is kept here so the next pass knows which entity
                         ' type its pairs belong to.
                         sEntType = sValue
-                        If sEntType = "ENDSEC" Then
+                        If sEntType = "ENDSEC" Or f1.EndOfStream Then
                             f1.Close()
                             Exit Do
                         End If

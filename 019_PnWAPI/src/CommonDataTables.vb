@@ -298,9 +298,10 @@ Public Module CommonDataTables
 
     ''' <summary>
     ''' Each key must be a column name of structures1. An unknown key throws, and the function
-    ''' returns False without saving.
+    ''' returns False without saving. Not permanent, the pole joins the collections only, for this
+    ''' run of the program, and the file is not written.
     ''' </summary>
-    Public Function mAddPole2DB(ByVal aPole As Dictionary(Of String, String)) As Boolean
+    Public Function mAddPole2DB(ByVal aPole As Dictionary(Of String, String), Optional ByVal permanent As Boolean = True) As Boolean
         Dim ds0 As New DataSet
         Try
             Using levelRec As XmlReader = XmlReader.Create(clsPnWAPI.PnWDB, New XmlReaderSettings())
@@ -313,9 +314,9 @@ Public Module CommonDataTables
             Next
             table.Rows.Add(newrow)
             table = Nothing
-            SaveTablestoXML(ds0, "")
+            If permanent Then SaveTablestoXML(ds0, "")
             ClearCollections()
-            LoadDBs()
+            LoadDBs(If(permanent, Nothing, ds0))
             ' True means the row was added. A failed write is reported inside SaveTablestoXML and
             ' does not change this result.
             Return True

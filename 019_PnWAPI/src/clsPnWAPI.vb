@@ -829,8 +829,8 @@ Public Class clsPnWAPI
 
     '======================================================================================================================
 
-    Public Function AddPole2DB(ByVal aColl As Dictionary(Of String, String)) As Boolean
-        Return CommonDataTables.mAddPole2DB(aColl)
+    Public Function AddPole2DB(ByVal aColl As Dictionary(Of String, String), Optional ByVal permanent As Boolean = True) As Boolean
+        Return CommonDataTables.mAddPole2DB(aColl, permanent)
     End Function
 
     '======================================================================================================================

@@ -330,6 +330,7 @@ Public Class frmCondLibrary
                             .Name = "suspen"
                             .DisplayIndex = dgConds.Columns("suspenInsu").DisplayIndex + 1
                         End With
+                        dgConds.Columns.Add(col)
                         col2 = New DataGridViewButtonColumn
                         With col2
                             .HeaderText = "Attachments"
@@ -414,7 +415,8 @@ Public Class frmCondLibrary
                     dgConds.Columns("ConcantenatedConductorName").Frozen = True
                 Catch ex As Exception
                 End Try
-                HasBeenUnlocked = False
+                ' The new table opens locked; edits made while unlocked stay offered for saving.
+                HasBeenUnlocked = HasBeenUnlocked AndAlso ds.HasChanges()
             End If
         Catch ex As Exception
             MsgBox("Error in LoadaTable" & vbNewLine & ex.Message)

@@ -225,11 +225,11 @@ Friend Module modCommonAPI
 
     ''' <summary>
     ''' Fills the conductor, pole, species, plant and construction collections from the PnWDB XML
-    ''' file. It returns False on the first section that fails, except the cases noted below, which
-    ''' only report and carry on. Call ClearCollections first when reloading, or the keys will
-    ''' clash.
+    ''' file, or from ds0 when one is given. It returns False on the first section that fails, except
+    ''' the cases noted below, which only report and carry on. Call ClearCollections first when
+    ''' reloading, or the keys will clash.
     ''' </summary>
-    Public Function LoadDBs() As Boolean
+    Public Function LoadDBs(Optional ds0 As DataSet = Nothing) As Boolean
 
         Dim OK As Boolean
         Dim condparam0 As New clsPnWAPI.CondParameters
@@ -248,6 +248,7 @@ Friend Module modCommonAPI
                 reader = XmlReader.Create(PnWDB, New XmlReaderSettings())
 
                 ds.ReadXml(reader)
+                If ds0 IsNot Nothing Then ds = ds0
 
                 Dim sNow As New clsPnWAPI
                 Dim bStressStrain As Boolean = CType(sNow.GetPnWOpt("misc", "stressstrain", False), Boolean)

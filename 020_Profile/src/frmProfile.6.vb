@@ -137,6 +137,7 @@ Partial Public Class frmProfile
                     'check if the temps
                     drTempsCur = dt_seg_temps.Select("strsection='" & strsect & "'")
                     NumtempstoDo = drTempsCur.Count
+                    ShowUplCCT = False
                     For n = 0 To NumtempstoDo - 1
                         ' The uplift curve counts as user-chosen only when an included row has
                         ' exactly the temperature VT.

@@ -84,7 +84,7 @@ LineProfileGround:
                                         ' When the clearance changes, an extra vertex is put at
                                         ' the previous chainage with the new clearance, giving a
                                         ' vertical step in the line.
-                                        If clearLev <> dr(iPole - 1)("clearance1") Then
+                                        If clearLev <> If(dr(iPole - 1)("clearance1").ToString = "", clear1, CSng(dr(iPole - 1)("clearance1"))) Then
                                             DXFFile.DXFPoly(2, dr(iPole - 1)("chainage"), CStr((dr(iPole - 1)("level") + clearLev) * Vs_DXF), "0", ColCode, "GROUND", LineType, "-1")
                                         End If
                                     End If
@@ -95,7 +95,7 @@ LineProfileGround:
                                 Else
                                     clearLev = dr(iPole)("clearance2")
                                     If iPole > 0 Then
-                                        If clearLev <> dr(iPole - 1)("clearance2") Then
+                                        If clearLev <> If(dr(iPole - 1)("clearance2").ToString = "", clear2, CSng(dr(iPole - 1)("clearance2"))) Then
                                             DXFFile.DXFPoly(2, dr(iPole - 1)("chainage"), CStr((dr(iPole - 1)("level") + clearLev) * Vs_DXF), "0", ColCode, "GROUND", LineType, "-1")
                                         End If
                                     End If
@@ -219,11 +219,15 @@ LineProfileGround:
     Private Sub SetVerticalScalingToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SetVerticalScalingToolStripMenuItem.Click
         Dim vsInput As String
         ' Cancel returns an empty string and leaves Vs unchanged. CShort rounds fractions to even
-        ' (2.5 becomes 2) and throws on non-numeric text.
-        vsInput = InputBox("Enter relative vertical scaling", "Scaling", Common_Variables.Vs)
-        If vsInput.Length > 0 Then
-            Common_Variables.Vs = CShort(vsInput)
-        End If
+        ' (2.5 becomes 2); non-numeric text is reported and leaves Vs unchanged.
+        Try
+            vsInput = InputBox("Enter relative vertical scaling", "Scaling", Common_Variables.Vs)
+            If vsInput.Length > 0 Then
+                Common_Variables.Vs = CShort(vsInput)
+            End If
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Information, "Scaling")
+        End Try
     End Sub
 
     Private Sub WindowToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WindowToolStripMenuItem.Click

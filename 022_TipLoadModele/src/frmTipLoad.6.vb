@@ -286,7 +286,7 @@ Partial Public Class frmTipLoad
 
                     If IsNothing(resultsTip("array")) = False Then
                         'full report first 
-                        Array.Copy(resultsTip("array"), stUltimate, 359)
+                        Array.Copy(resultsTip("array"), stUltimate, 360)
                         For a As Short = 0 To 359
                             FullReport(LoadsTicked, a) = stUltimate(a)
                         Next
@@ -346,7 +346,7 @@ Partial Public Class frmTipLoad
                             End If
                         Else
                             ''get %s?
-                            pct = Math.Abs(Math.Round((resultsTip("worst-face") / (strf * sp.limitultimate)) * 100, 0))
+                            pct = Math.Abs(Math.Round((resultsTip("worst-face") / (strf * limitup)) * 100, 0))
                             TipResult &= pct.ToString & "% loaded (face)" & vbCrLf
                             resultsTip.Add("%face", pct.ToString)
                             pct = Math.Abs(Math.Round((resultsTip("worst-side") / (strf * sp.limitTrans)) * 100, 0))
@@ -354,20 +354,20 @@ Partial Public Class frmTipLoad
                             resultsTip.Add("%side", pct.ToString)
 
                             If limitdown <= 0 Then
-                                If strf * sp.limitultimate >= Math.Abs(resultsTip("worst-face")) And strf * sp.limitTrans >= Math.Abs(resultsTip("worst-side")) Then
+                                If strf * limitup >= Math.Abs(resultsTip("worst-face")) And strf * sp.limitTrans >= Math.Abs(resultsTip("worst-side")) Then
                                     TipResult &= "PASS (horizontal)" & vbCrLf
                                 Else
                                     TipResult &= "FAIL (horizontal)" & vbCrLf
                                 End If
                                 TipResult &= "(Combined load not checked)" & vbCrLf
                             Else
-                                worstfract = Math.Max(Math.Abs(resultsTip("worst-face")) / sp.limitultimate, Math.Abs(resultsTip("worst-side")) / sp.limitTrans)
+                                worstfract = Math.Max(Math.Abs(resultsTip("worst-face")) / limitup, Math.Abs(resultsTip("worst-side")) / sp.limitTrans)
                                 ' Rectangular combined check. The worse of the face and side
                                 ' fractions, each taken against its own limit and divided by
                                 ' strf, is added to the vertical fraction, and the sum must
                                 ' stay below 1. Face and side are also checked separately
                                 ' against their limits.
-                                If strf * sp.limitultimate >= Math.Abs(resultsTip("worst-face")) And strf * sp.limitTrans >= Math.Abs(resultsTip("worst-side")) And (((worstfract) / strf) + (resultsTip("vert") / (strf * limitdown))) < 1 Then
+                                If strf * limitup >= Math.Abs(resultsTip("worst-face")) And strf * sp.limitTrans >= Math.Abs(resultsTip("worst-side")) And (((worstfract) / strf) + (resultsTip("vert") / (strf * limitdown))) < 1 Then
                                     TipResult &= "PASS (combined)" & vbCrLf
                                 Else
                                     TipResult &= "FAIL (combined)" & vbCrLf

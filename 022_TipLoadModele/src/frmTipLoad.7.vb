@@ -462,11 +462,11 @@ Partial Public Class frmTipLoad
         Try
             If Not IsNothing(dgCcts.CurrentCell) And e.RowIndex >= 0 Then
 
-                Dim rowindex = dgCcts.CurrentCell.RowIndex
+                Dim rowindex = e.RowIndex
                 Dim arow As DataGridViewRow = dgCcts.Rows(e.RowIndex)
 
-                ' Defaults are written only into the grid's new-entry row, and the writes go to
-                ' the current cell's row.
+                ' Defaults are written only into the grid's new-entry row, the clicked one; a click
+                ' on its header may leave the current cell in another row.
                 If arow.IsNewRow Then
                     dgCcts("Include", rowindex).Value = True
                     dgCcts("iceperc", rowindex).Value = 1
