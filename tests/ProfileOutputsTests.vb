@@ -67,14 +67,6 @@ Public Class ProfileOutputsTests
                End Sub
     End Function
 
-    ''' <summary>Pumps messages while the drawing's ground worker (it reads dt_gnd) finishes.</summary>
-    Private Shared Sub Settle()
-        For i = 1 To 30
-            Application.DoEvents()
-            Threading.Thread.Sleep(50)
-        Next
-    End Sub
-
     ''' <summary>Closes the window without saving.</summary>
     Private Shared Sub Shut(frm As frmProfile)
         Answering(Sub(d) Press(d, "No"), Sub() frm.Close())
@@ -176,7 +168,7 @@ Public Class ProfileOutputsTests
     <Fact>
     Public Sub DxfHasGroundAndPolesLayersWithThePoleLinesAtTheirChainages()
         Dim frm = NewProfile()
-        Settle()
+        ProfileTests.Settle()
         ' the second ground row has no clearances of its own (the options' 5.5 and 7.5 stand)
         dt_gnd.Select(Nothing, "chainage")(1)("clearance1") = DBNull.Value
         dt_gnd.Select(Nothing, "chainage")(1)("clearance2") = DBNull.Value
@@ -338,7 +330,7 @@ Public Class ProfileOutputsTests
         dt_seg_temps.Rows.Add("S1", True, "Cold", 0, 16711680, 0)
         AddS2(1)
         Answering(Sub(d) Press(d, "OK"), Sub() frm.DrawPic())
-        Settle()
+        ProfileTests.Settle()
         Dim uplift = Poles.Where(Function(p) CType(Common_Variables.PolesDet(p), PoleDetails).Uplift).ToArray()
         Shut(frm)
         Assert.Equal({"PB2"}, uplift)

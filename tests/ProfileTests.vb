@@ -119,7 +119,7 @@ Public Class ProfileTests
 
     ''' <summary>Pumps messages until the drawing's background workers have posted their results
     ''' (xunit waits for them after the test; with no dialog shown nothing else pumps).</summary>
-    Private Shared Sub Settle()
+    Friend Shared Sub Settle()
         For i = 1 To 30
             Application.DoEvents()
             Threading.Thread.Sleep(50)
