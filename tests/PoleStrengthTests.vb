@@ -113,13 +113,8 @@ Public Class PoleStrengthTests
         ' saved for this time only: the pole is there to choose, and the database file is as it was
         frm.txtID.Text = "PS-ONCE"
         Dim dbText = File.ReadAllText(PnWDB)
-        Try
-            PNWCommon.modVarious.TrialMode = False
-            Answering(Sub(d) Press(d, If(AllControls(d).Any(Function(c) c.Text = "This time"), "This time", "OK")),
-                      Sub() frm.SavePoleToDatabaseToolStripMenuItem.PerformClick())
-        Finally
-            PNWCommon.modVarious.TrialMode = False
-        End Try
+        Answering(Sub(d) Press(d, If(AllControls(d).Any(Function(c) c.Text = "This time"), "This time", "OK")),
+                  Sub() frm.SavePoleToDatabaseToolStripMenuItem.PerformClick())
         Assert.True(StructuresDB.Contains("PS-ONCE"))
         Assert.True(StructuresDB.Contains("PS-TEST"))
         Assert.Equal(dbText, File.ReadAllText(PnWDB))
